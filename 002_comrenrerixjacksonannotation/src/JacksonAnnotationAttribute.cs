@@ -1,0 +1,32 @@
+using System;
+using System.ComponentModel;
+using IKVM.Attributes;
+using IKVM.Runtime;
+
+#pragma warning disable 1591
+
+namespace com.renrerix.jackson.annotation
+{
+    /// <summary>
+    /// Marker attribute with no members; it is allowed on interfaces only, so it tags other
+    /// annotation types rather than user members.
+    /// </summary>
+    [Implements(new string[] { "com.renrerix.jackson.annotation.JacksonAnnotation" })]
+    [AttributeUsage(AttributeTargets.Interface)]
+    [Modifiers(Modifiers.Final)]
+    [InnerClass("com.renrerix.jackson.annotation.$ProxyJacksonAnnotation", Modifiers.Final)]
+    public sealed class JacksonAnnotationAttribute : ikvm.@internal.AnnotationAttributeBase, JacksonAnnotation
+    {
+        [EditorBrowsable(EditorBrowsableState.Never)]
+        public JacksonAnnotationAttribute(object[] a)
+            : this()
+        {
+            base.setDefinition(a);
+        }
+        
+        public JacksonAnnotationAttribute()
+            : base(ClassLiteral<com.renrerix.jackson.annotation.JacksonAnnotation>.Value)
+        {
+        }
+    }
+}

@@ -1,0 +1,45 @@
+using System;
+using System.ComponentModel;
+using IKVM.Attributes;
+using IKVM.Runtime;
+
+#pragma warning disable 1591
+
+namespace com.renrerix.jackson.annotation
+{
+    /// <summary>
+    /// Attribute form of JsonIgnore; the bool constructor sets the value explicitly, while the
+    /// parameterless one keeps the default.
+    /// </summary>
+    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonIgnore" })]
+    [AttributeUsage(AttributeTargets.Constructor | AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface)]
+    [Modifiers(Modifiers.Final)]
+    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonIgnore", Modifiers.Final)]
+    public sealed class JsonIgnoreAttribute : ikvm.@internal.AnnotationAttributeBase, JsonIgnore
+    {
+        [EditorBrowsable(EditorBrowsableState.Never)]
+        public JsonIgnoreAttribute(object[] a)
+            : this()
+        {
+            base.setDefinition(a);
+        }
+        
+        public JsonIgnoreAttribute()
+            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonIgnore>.Value)
+        {
+        }
+        
+        [HideFromJava]
+        public JsonIgnoreAttribute(bool value)
+            : this()
+        {
+            base.setValue("value", value);
+        }
+
+        bool com.renrerix.jackson.annotation.JsonIgnore.value()
+        {
+            // Read as a primitive bool, so no null is ever returned.
+            return this.getBooleanValue("value");
+        }
+    }
+}

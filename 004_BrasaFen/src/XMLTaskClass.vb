@@ -1,0 +1,6 @@
+''' <summary>
+''' This class has no members, so its instances carry no data.
+''' </summary>
+Public Class XMLTaskClass
+
+End Class

@@ -1,0 +1,61 @@
+Imports Microsoft.Office.Interop
+Imports Microsoft.Office.Interop.MSProject
+
+Imports Microsoft.Office.Interop.MSProject.PjSummary
+Imports Microsoft.Office.Interop.MSProject.PjAssignmentUnits
+Imports System
+Imports System.IO
+Imports System.Windows.Forms
+Imports Microsoft.Win32
+Imports BrasaFen.MPCWizMain
+
+''' <summary>
+''' Shows the refresh report. OK hides the form and then ends the session through CleanupAndEnd.
+''' </summary>
+Public Class FormRefreshReport
+
+    Public TextToBePrinted As String
+    Private printFont As Font
+    Private streamToPrint As StreamReader
+
+    Private Sub BTNPrintReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        FileClose(MPCRefreshMain.filenumber)
+        TryPrinting()
+    End Sub
+    Public Sub TryPrinting()
+        Try
+            ' The refresh file is closed before it is read. A failure here is only shown, and
+            ' printing is still tried.
+            FileClose(MPCRefreshMain.filenumber)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+        Try
+            Dim MyPrintDocument As New System.Drawing.Printing.PrintDocument
+            Dim MyPrintDialog As New PrintDialog
+            MyPrintDialog.Document = MyPrintDocument
+            MyPrintDialog.Document = MyPrintDocument
+            streamToPrint = New StreamReader(MPCRefreshMain.refreshfilename)
+            Try
+                printFont = New Font("Arial", 10)
+                MyPrintDocument.Print()
+            Finally
+                streamToPrint.Close()
+            End Try
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub BTNOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNOK.Click
+
+        ' Hides the form before cleanup, so the report is gone from the screen while cleanup runs.
+        Me.Hide()
+        CleanupAndEnd(tempprojobject, tempmilesobject)
+        Exit Sub
+    End Sub
+
+    Private Sub FormRefreshReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+    End Sub
+End Class
