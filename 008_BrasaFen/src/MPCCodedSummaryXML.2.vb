@@ -17,7 +17,7 @@ Partial Public Module MPCCodedSummaryXML
         Dim columnvalue, strBaselineFinishDate As String
         Dim j, MaxSectionsAllowed, duration As Integer
         Dim startstring, FinishString As String
-        Dim l1, co, cnt As Integer
+        Dim l1, co, cnt, lastrow As Integer
         Dim durationstring As Integer
         Dim ColumnValues(22) As String
         Dim t2 As String

@@ -328,30 +328,30 @@ Partial Public Module MPCMain
             temp = "none"
             Mpcwizmain.Columnright(5) = Getregistrysetting(regname, temp)
 
-            ' These raw string reads replace the integers parsed from the same graphcum1 and
-            ' graphcum2 keys earlier, with "none" as the default instead of "0".
+            ' These reads replace the integers parsed from the same graphcum1 and
+            ' graphcum2 keys earlier.
             regname = "graphcum1"
-            temp = "none"
+            temp = "0"
             graphcum1 = Getregistrysetting(regname, temp)
 
             regname = "graphcum2"
-            temp = "none"
+            temp = "0"
             graphcum2 = Getregistrysetting(regname, temp)
 
             regname = "graphcum3"
-            temp = "none"
+            temp = "0"
             graphcum3 = Getregistrysetting(regname, temp)
 
             regname = "graphcum4"
-            temp = "none"
+            temp = "0"
             graphcum4 = Getregistrysetting(regname, temp)
 
             regname = "graphcum5"
-            temp = "none"
+            temp = "0"
             graphcum5 = Getregistrysetting(regname, temp)
 
             regname = "graphcum6"
-            temp = "none"
+            temp = "0"
             graphcum6 = Getregistrysetting(regname, temp)
 
             'wbs6

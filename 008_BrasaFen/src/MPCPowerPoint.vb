@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports System.IO
 Imports System.Threading
 
-Module MPCPowerPoint
+Public Module MPCPowerPoint
 
     Public objPowerPointApplication As Microsoft.Office.Interop.PowerPoint.Application
 

@@ -6,7 +6,7 @@ Partial Public Module MPCRefreshMain
 
     '**********************
     Public Function Symboldatefield(ByVal matchtype As String, ByVal ObjProject As MSProject.Project,
-                                    ByVal ObjMilestones) As Date
+                                    ByVal ObjMilestones As Object) As Date
         ' Returns one date of the task in tsk, chosen by matchtype. It is kept as Object so it can
         ' hold whatever the task field or the general lookup returns. It stays Nothing when no
         ' case matches or when the read throws.

@@ -36,7 +36,7 @@ Partial Module MPCSummaryGraphs
     ''' function to get the greatest finish for a task line. Returns the project start date when there are no symbols on the task line.
     ''' date is compared to the most recent so far
     ''' </summary>
-    Function Getrowlastdate(rownumber As Integer, ObjMilestones) As Date
+    Function Getrowlastdate(rownumber As Integer, ObjMilestones As Object) As Date
 
         Dim lastdate As Date
         Dim symbolsinline As Integer
@@ -165,7 +165,7 @@ Partial Module MPCSummaryGraphs
     ''' Collects finish dates into one lane per level 1 task, up to the user's outline level, then
     ''' hands all lanes to WriteScatterLanes in a single call.
     ''' </summary>
-    Public Sub PutOutTasksFinishDatesScattered(ObjProject As MSProject.Project, ObjMilestones)
+    Public Sub PutOutTasksFinishDatesScattered(ObjProject As MSProject.Project, ObjMilestones As Object)
 
         ' Step 1 - gather tasks organized by scatter lane (level 1 parent each lane)
         Dim lanes As New List(Of ScatterLane)
@@ -364,7 +364,7 @@ nexttask:
     ''' Shifts a 1-based level to the 0-based level the chart expects. Values outside 1 to 11 pass
     ''' through unchanged.
     ''' </summary>
-    Public Sub Setsymbollevel(ByVal milesrow As Integer, ByVal symbolcount As Integer, ByVal symbollevel As Integer, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones)
+    Public Sub Setsymbollevel(ByVal milesrow As Integer, ByVal symbolcount As Integer, ByVal symbollevel As Integer, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object)
         Select Case symbollevel
             Case 1 : symbollevel = 0
             Case 2 : symbollevel = 1
@@ -388,7 +388,7 @@ nexttask:
     ''' Sets every symbol to 0.7 and the global size to 0.5. It recomputes LinesPerPage from the
     ''' schedule height and row height.
     ''' </summary>
-    Public Sub Dosymbolsizeslppanddates(ByRef rowheight As Double, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones)
+    Public Sub Dosymbolsizeslppanddates(ByRef rowheight As Double, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object)
         Dim maxsymbolcount As Integer
         Dim nrows As Integer
         Dim i As Integer
@@ -428,7 +428,7 @@ skip69:
         End With
     End Sub
 
-    Public Sub DosymbolsizeslppanddatesScatter(ByRef rowheight As Double, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones)
+    Public Sub DosymbolsizeslppanddatesScatter(ByRef rowheight As Double, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object)
         Dim nrows As Integer
         Dim i As Integer
         Dim j As Integer
@@ -463,7 +463,7 @@ skip69:
     End Sub
 
 
-    Public Sub PutOutSymbolText(ByRef milesrow As Integer, ByRef symbolsontaskline As Integer, ByRef symtext As String, ByRef symtextpos As Integer, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones, Optional ByVal keepSymbol As Boolean = False)
+    Public Sub PutOutSymbolText(ByRef milesrow As Integer, ByRef symbolsontaskline As Integer, ByRef symtext As String, ByRef symtextpos As Integer, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object, Optional ByVal keepSymbol As Boolean = False)
         'puts out the symbol text according to symtextpos.
         Dim Objmilestones2 As Object    'the milestones object
         FNname = "putoutSymbolText"
@@ -528,7 +528,7 @@ skip69:
         Objmilestones2 = Nothing        'dispense with the object
     End Sub
 
-    Private Sub TimelineChildShape(ObjMilestones, row As Integer, n As Integer, shape As Integer, keepSymbol As Boolean)
+    Private Sub TimelineChildShape(ObjMilestones As Object, row As Integer, n As Integer, shape As Integer, keepSymbol As Boolean)
         ' Without keepSymbol the shape is simply replaced.
         If Not keepSymbol Then
             ObjMilestones.setsymbolproperty(row, n, "SymbolType", shape)
@@ -552,7 +552,7 @@ skip69:
     ''' Places one start or end symbol on the row and sets its type, level and text position from
     ''' its index on the line. Text near either end of the span is moved so it stays on the chart.
     ''' </summary>
-    Public Sub PutOutSymbolText2(ByRef milesrow As Integer, ByRef symbolsontaskline As Integer, ByRef symtext As String, ByRef symtextpos As Integer, ByRef startoffset As Integer, ByRef endoffset As Integer, ByRef totalspan As Integer, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones)
+    Public Sub PutOutSymbolText2(ByRef milesrow As Integer, ByRef symbolsontaskline As Integer, ByRef symtext As String, ByRef symtextpos As Integer, ByRef startoffset As Integer, ByRef endoffset As Integer, ByRef totalspan As Integer, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object)
         'puts out the symbol text according to symtextpos. used for start and end symbols
         Dim Objmilestones2 As Object    'the milestones object
         Objmilestones2 = ObjMilestones
@@ -711,7 +711,7 @@ skip69:
     ''' Puts the date in the note position and the text left of centre for the symbol tagged tag on
     ''' row nrow.
     ''' </summary>
-    Public Sub Setsymboldateshow(ByRef nrow As Integer, ByRef tag As String, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones)
+    Public Sub Setsymboldateshow(ByRef nrow As Integer, ByRef tag As String, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object)
     'sets the symbol date show flag appropriately for the tag specified. nrow is the table line number of the symbol
         Logthis("1 - set symbol date show" & symtext, "setsymboldateshow", ObjMilestones)
 
@@ -745,7 +745,7 @@ skip1:
     ''' <summary>
     ''' Colours the first non-bar symbol on row nrow that carries the tag.
     ''' </summary>
-    Public Sub Setsymbolcolor(ByRef nrow As Integer, ByRef tag As String, ByRef SymbolColor As Integer, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones)
+    Public Sub Setsymbolcolor(ByRef nrow As Integer, ByRef tag As String, ByRef SymbolColor As Integer, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object)
         ' sets the color of the symbol to the color passed to the function (current color constant) according to the SymbolTag passed to this funciton
         'nrow is the table line number of the symbol
         Dim Objmilestones2 As Object    'the milestones object
@@ -784,7 +784,7 @@ skip1:
     ''' <summary>
     ''' Writes a comma-separated refresh tag to both the schedule tag and the expanded schedule tag.
     ''' </summary>
-    Public Sub Tagthescheduledynamicrollup(ByVal ObjMilestones, ByVal WizMajortypestring As String, ByVal WizPtemplatename As String, ByVal WizMsprojectversion As Integer, ByVal WizProjectrefreshvariable As String)
+    Public Sub Tagthescheduledynamicrollup(ByVal ObjMilestones As Object, ByVal WizMajortypestring As String, ByVal WizPtemplatename As String, ByVal WizMsprojectversion As Integer, ByVal WizProjectrefreshvariable As String)
     'tags the schedule with tags
         Dim tagstring As String
         Dim nchild As Integer

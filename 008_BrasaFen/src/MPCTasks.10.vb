@@ -7,7 +7,7 @@ Partial Public Module MPCTasks
     ''' Returns 0 when no symbol's tag contains ",start" after its first character, or when reading
     ''' a symbol property fails; symbols are numbered from 1 to numbsymbs.
     ''' </summary>
-    Public Function GetStartSymbolIndex(ByRef target As Integer, ByRef numbsymbs As Integer, ObjMilestones) As Integer
+    Public Function GetStartSymbolIndex(ByRef target As Integer, ByRef numbsymbs As Integer, ObjMilestones As Object) As Integer
         '   gets the index to the start symbol
         FNname = "GetStartSymbolIndex"
         Logthis("1", "GetStartSymbolIndex", ObjMilestones)
@@ -46,7 +46,7 @@ Partial Public Module MPCTasks
         ' locale.
         Return sw.Elapsed.TotalSeconds.ToString("0.0", CultureInfo.InvariantCulture) & " s"
     End Function
-    Public Sub PutTaggedCell(ObjMilestones, taskno As Integer, col As Integer, cellstring As String, Optional useColumnCache As Boolean = False) ' Converts to a double if it's a value column
+    Public Sub PutTaggedCell(ObjMilestones As Object, taskno As Integer, col As Integer, cellstring As String, Optional useColumnCache As Boolean = False) ' Converts to a double if it's a value column
         Dim IsValuesColumn As Boolean = False
         ' Only columns 1 to 20 fit the cache arrays, so other columns are looked up every time.
         Dim canCacheColumn As Boolean = (useColumnCache AndAlso col >= 1 AndAlso col <= 20)
@@ -80,7 +80,7 @@ Partial Public Module MPCTasks
 
         ObjMilestones.putcell(taskno, col, cellstring)
     End Sub
-    Public Sub PutOutColumnValues(ByRef taskin As Microsoft.Office.Interop.MSProject.Task, ByRef taskno As Integer, ObjProject As Microsoft.Office.Interop.MSProject.Project, ObjMilestones, Optional useColumnCache As Boolean = False)
+    Public Sub PutOutColumnValues(ByRef taskin As Microsoft.Office.Interop.MSProject.Task, ByRef taskno As Integer, ObjProject As Microsoft.Office.Interop.MSProject.Project, ObjMilestones As Object, Optional useColumnCache As Boolean = False)
         Dim returnstuff As String
         Dim cc As Integer
         Dim ndxcolumn As Integer
@@ -123,7 +123,7 @@ Partial Public Module MPCTasks
 
         errortext = "finish"
     End Sub
-    Public Sub PutOutSpecialIndicatorColumns(ByRef taskin As Microsoft.Office.Interop.MSProject.Task, ByRef taskno As Integer, ObjMilestones)
+    Public Sub PutOutSpecialIndicatorColumns(ByRef taskin As Microsoft.Office.Interop.MSProject.Task, ByRef taskno As Integer, ObjMilestones As Object)
         Dim taskid As String
         Dim cv As Double
         Dim ontime As Boolean

@@ -189,12 +189,6 @@ Partial Public Module MPCTasks
 
 
     End Sub
-    Public Sub Setsymbolflag(ByVal taskno As Integer, ByVal symno As Integer, ByVal flagval As Integer, ObjMilestones As Object)
-
-        ObjMilestones.setsymbolproperty(taskno, symno, "AutomationInt", flagval)
-
-
-    End Sub
 
 
 End Module

@@ -8,7 +8,7 @@ Imports Microsoft
 Partial Public Module MPCTasks
     '_______________________________________
     Public Sub AddVerticalConnector(ByRef starttask As Integer, ByRef which As Integer, ByRef successortype As String, _
-                                    ByRef targettask As Integer, ByVal ObjMilestones)
+                                    ByRef targettask As Integer, ByVal ObjMilestones As Object)
 
         FNname = "AddVerticalConnector"
         Logthis("1", "AddVerticalConnector", ObjMilestones)
@@ -138,7 +138,7 @@ Finish:
         errortext = "finish" '1076
     End Sub
     '___________________________________
-    Public Function TargetTask(ByRef whichtask As Integer, ByRef whichsuccess As Integer, ByVal ObjMilestones) As Integer
+    Public Function TargetTask(ByRef whichtask As Integer, ByRef whichsuccess As Integer, ByVal ObjMilestones As Object) As Integer
         FNname = "TargetTask"
         Logthis("1", "TargetTask", ObjMilestones)
 
@@ -204,7 +204,7 @@ Finish:
     '___________________________________
 
 
-    Public Function GetFinishSymbolIndex(ByRef target As Integer, ByRef numbsymbs As Integer, ByVal ObjMilestones) As Integer
+    Public Function GetFinishSymbolIndex(ByRef target As Integer, ByRef numbsymbs As Integer, ByVal ObjMilestones As Object) As Integer
         Dim texty As String '5.0
         GetFinishSymbolIndex = 0
         FNname = "GetFinishSymbolIndex"

@@ -1,7 +1,6 @@
 Imports Microsoft.Office.Interop.MSProject
 
 Partial Public Module MPCWizMain
-    Public WithEvents formstatusformx As FormStatusform
 
     ''' <summary>
     ''' getset = 1 loads every setting from the registry; any other value saves them. The argument

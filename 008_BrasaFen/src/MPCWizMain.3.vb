@@ -2,7 +2,6 @@ Imports Microsoft.Office.Interop
 
 Partial Module MPCWizMain
 
-    Public ReadOnly Property formstatusformx As FormStatusform
 
     Public Sub Cleanupwithcancelmessage(ByVal ObjMilestones)
 
@@ -233,7 +232,7 @@ KillTempFilesTmp:
 
     End Sub
 
-    Public Function Checkforescapekey(ByVal objproject As MSProject.Project, ByVal ObjMilestones) As Boolean
+    Public Function Checkforescapekey(ByVal objproject As MSProject.Project, ByVal ObjMilestones As Object) As Boolean
         FNname = "checkforescapekey"
         Checkforescapekey = False
         If bcanceltasks Then Return True
@@ -275,7 +274,7 @@ KillTempFilesTmp:
 
     End Function
 
-    Private Function RowHasCellText(ByVal ObjMilestones, ByVal row As Integer) As Boolean
+    Private Function RowHasCellText(ByVal ObjMilestones As Object, ByVal row As Integer) As Boolean
 
         Try
             Dim col As Integer = 1

@@ -100,7 +100,7 @@ Partial Public Module MPCXml
                         If MDateChkxml(xmlActualStartDate(ntask)) = False Then
                             ' Colour 18 goes on the start symbol only when the task has no valid
                             ' actual start date.
-                            .setsymbolproperty(MPCWizMain.currenttask, nsymbol, "SymbolColor", MPCWizFns.Getrgbcolor(18, , ObjMilestones))
+                            .setsymbolproperty(MPCWizMain.currenttask, nsymbol, "SymbolColor", MPCWizFns.Getrgbcolor(18, Nothing, ObjMilestones))
                         End If
 
                         nsymbol += 1
@@ -120,7 +120,7 @@ Partial Public Module MPCXml
 
                         ' NOV 2019 added to check the percent complete and match it to the RED if complete on the plan
                         If xmlPercentComplete(ntask) = 100 Then
-                            .setsymbolproperty(MPCWizMain.currenttask, nsymbol, "SymbolColor", MPCWizFns.Getrgbcolor(18, , ObjMilestones))
+                            .setsymbolproperty(MPCWizMain.currenttask, nsymbol, "SymbolColor", MPCWizFns.Getrgbcolor(18, Nothing, ObjMilestones))
                         End If
 
                     End If    ' dates present
@@ -155,9 +155,9 @@ Partial Public Module MPCXml
                         MPCWizMain.FinishSymbolNoteString = MPCWizFns.FormatSymbolText(MPCWizMain.FinishSymbolNoteString, MPCWizMain.FinishSymbolNoteField)
                     End If
                     'put the schedule notes at the offset in front of the start symbol
-                    MPCAltezo.PutOutNotesOnSchedule(MPCWizMain.currenttask, "start", MPCWizMain.StartSymbolNoteString, -3, 3, , ObjMilestones)
+                    MPCAltezo.PutOutNotesOnSchedule(MPCWizMain.currenttask, "start", MPCWizMain.StartSymbolNoteString, -3, 3, Nothing, ObjMilestones)
                     'now work on the project finishes
-                    MPCAltezo.PutOutNotesOnSchedule(MPCWizMain.currenttask, "finish", MPCWizMain.FinishSymbolNoteString, 3, -3, , ObjMilestones)
+                    MPCAltezo.PutOutNotesOnSchedule(MPCWizMain.currenttask, "finish", MPCWizMain.FinishSymbolNoteString, 3, -3, Nothing, ObjMilestones)
                 End If
             End With
 

@@ -33,7 +33,7 @@ Partial Public Module MPCXml
             Logerrormessage(sFun, "PutOutSingleRowOfSymbologyXML")
         End Try
         Dim AllText As String
-        AllText = GetAllTextandNotesxml(ntask, ObjMilestones)
+        GetAllTextandNotesxml(ntask, ObjMilestones)
         With ObjMilestones
             ' These templates draw the whole row themselves. Jumping to FinishTask keeps the
             ' colour cycle advancing for them.

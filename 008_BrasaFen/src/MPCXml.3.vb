@@ -3,10 +3,6 @@ Imports System.Reflection
 
 
 Public Module MPCXml
-    Public xmlFinishDate() As Date
-    Public xmlPercentComplete() As Double
-    Public xmlStartDate() As Date
-    Public xmlTaskName() As String
 
     Function Getstatusvaluexml(ntask As Integer, ObjMilestones As Object) As String
         ' Returned when an exception is caught and logged; its casing differs from the "on

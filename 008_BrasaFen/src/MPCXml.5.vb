@@ -356,7 +356,7 @@ Partial Public Module MPCXml
         AreWeOpeninganXMLfile = IsAnyXmlRouteType(ProjectInterfaceType)
     End Function
 
-    Public Function GetSymbolNoteorTextXML(SymbolTextfield As String, taskno As Integer, ObjMilestones) As String
+    Public Function GetSymbolNoteorTextXML(SymbolTextfield As String, taskno As Integer, ObjMilestones As Object) As String
         If SymbolTextfield <> "none" Then
             GetSymbolNoteorTextXML = GetTaskValuexml(taskno, SymbolTextfield, ObjMilestones)
             ' A value of one character or less is returned unformatted.

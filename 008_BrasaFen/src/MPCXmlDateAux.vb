@@ -35,7 +35,7 @@ Partial Public Module MPCXml
                             If bcanceltasks = True Then Exit For
                             tasktype = GetTaskValuexml(i, projectrefreshvariable, ObjMilestones)
                             PutOutColumnValuesxml(i, currenttask, ObjMilestones)
-                            SetFixOutlineLevel(currenttask, tasklev, , ObjMilestones)
+                            SetFixOutlineLevel(currenttask, tasklev, Nothing, ObjMilestones)
                             Putouttaskcelltagsxml(currenttask, i, ObjMilestones)
                             ' The dates are held here as strings, and a symbol is added only when
                             ' SmarterIsDate accepts the text before CDate converts it back.
@@ -95,7 +95,7 @@ Partial Public Module MPCXml
                     End If
                 Next i
 
-                Refreshmilestones(, ObjMilestones)
+                Refreshmilestones(Nothing, ObjMilestones)
             End With
         Catch ex As Exception
             Logerrormessage("E1", "DateComparisonP6")
@@ -157,7 +157,7 @@ Partial Public Module MPCXml
                             If bcanceltasks = True Then Exit For
                             tasktypecode = GetTaskValuexml(i, projectrefreshvariable, ObjMilestones)
                             PutOutColumnValuesxml(i, currenttask, ObjMilestones)
-                            SetFixOutlineLevel(currenttask, tasklev, , ObjMilestones)
+                            SetFixOutlineLevel(currenttask, tasklev, Nothing, ObjMilestones)
                             Putouttaskcelltagsxml(currenttask, i, ObjMilestones)
                             selectedfinishdate = xmlFinishDate(i)
                             finishsizestring = GetTaskValuexml(i, FinishSymbolTextLine1, ObjMilestones)
@@ -181,7 +181,7 @@ Partial Public Module MPCXml
                 If currenttask = 0 Then
                     .displaymessagebox("No zero duration tasks")
                 End If
-                Refreshmilestones(, ObjMilestones)
+                Refreshmilestones(Nothing, ObjMilestones)
             End With
         Catch ex As Exception
             Logerrormessage("E1", "ZeroDurationTasksP6")

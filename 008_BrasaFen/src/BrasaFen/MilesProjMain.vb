@@ -8,6 +8,26 @@ Namespace BrasaFen
 ''' </summary>
 Public Class MilesProjMain
     Public Images As New Dictionary(Of String, Drawing.Image)()
+    Public Sub ShowMessage1(ByVal message1 As String)
+        MsgBox(message1)
+    End Sub
+
+    Public Sub Loadimage(name As String, path As String)
+        ' A name already present is ignored and the new path is not read.
+        If Images.ContainsKey(name) Then Return
+        ' If the file is missing or unreadable, no image is registered, so DrawImage draws
+        ' nothing for that name.
+        Try
+            Dim image As Image = Drawing.Image.FromFile(path)
+            Images.Add(name, image)
+        Catch
+        End Try
+    End Sub
+
+    Public Sub Removeimage(name As String)
+        If Images.ContainsKey(name) Then Images.Remove(name)
+    End Sub
+
     Public Sub RefreshSingle(ByVal ProjectApplication As Microsoft.Office.Interop.MSProject.Application, objproject As Project, milestonesobject As Object)
 
         MPCMain.MicrosoftProjectObject = ProjectApplication
