@@ -26,7 +26,7 @@ Module CalendarSchedules
         symboltextfield1 = Getregistrysetting("OLCalendarSymbolTextField1", "none")
         symboltextfield2 = Getregistrysetting("OLCalendarSymbolTextField2", "none")
         symboltextfield3 = Getregistrysetting("OLCalendarSymbolTextField3", "none")
-        symbolnotefield = Getregistrysetting("OLCalendarSymbolnotefield", "none")
+        symbolnotefield = Getregistrysetting("OLCalendarSymbolNoteField", "none")
 
         items = pickedfolder.Items
         Dodebugmessage("pickedfolder: " & pickedfolder.Name, "MakeACalendarSchedule")

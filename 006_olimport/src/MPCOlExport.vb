@@ -345,7 +345,7 @@ skipsym:                    Next sym
         ' References are released here because End, on the next lines, stops the process at once
         ' without further cleanup.
         ReleaseAllObjects(False)
-        frmExportStatus.Hide()
+        frmWizardPickFolderExport.Hide()
         End ' go home
 
     End Sub

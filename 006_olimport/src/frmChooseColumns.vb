@@ -118,27 +118,27 @@ Public Class frmChooseColumns
             ' name not in the list still shows. A missing setting shows "none".
             If foldertype = 1 Then
                 Column1.Text = "Subject"
-                Column2.Text = Getregistrysetting("OLCalendarcolumn2", "none")
-                Column3.Text = Getregistrysetting("OLCalendarcolumn3", "none")
-                Column4.Text = Getregistrysetting("OLCalendarcolumn4", "none")
-                Column5.Text = Getregistrysetting("OLCalendarcolumn5", "none")
-                Column6.Text = Getregistrysetting("OLCalendarcolumn6", "none")
-                Column7.Text = Getregistrysetting("OLCalendarcolumn7", "none")
-                Column8.Text = Getregistrysetting("OLCalendarcolumn8", "none")
-                Column9.Text = Getregistrysetting("OLCalendarcolumn9", "none")
-                Column10.Text = Getregistrysetting("OLCalendarcolumn10", "none")
+                Column2.Text = Getregistrysetting("olCalendarColumn2", "none")
+                Column3.Text = Getregistrysetting("olCalendarColumn3", "none")
+                Column4.Text = Getregistrysetting("olCalendarColumn4", "none")
+                Column5.Text = Getregistrysetting("olCalendarColumn5", "none")
+                Column6.Text = Getregistrysetting("olCalendarColumn6", "none")
+                Column7.Text = Getregistrysetting("olCalendarColumn7", "none")
+                Column8.Text = Getregistrysetting("olCalendarColumn8", "none")
+                Column9.Text = Getregistrysetting("olCalendarColumn9", "none")
+                Column10.Text = Getregistrysetting("olCalendarColumn10", "none")
 
             Else
                 Column1.Text = "Subject"
-                Column2.Text = Getregistrysetting("OLTaskcolumn2", "none")
-                Column3.Text = Getregistrysetting("OLTaskcolumn3", "none")
-                Column4.Text = Getregistrysetting("OLTaskcolumn4", "none")
-                Column5.Text = Getregistrysetting("OLTaskcolumn5", "none")
-                Column6.Text = Getregistrysetting("OLTaskcolumn6", "none")
-                Column7.Text = Getregistrysetting("OLTaskcolumn7", "none")
-                Column8.Text = Getregistrysetting("OLTaskcolumn8", "none")
-                Column9.Text = Getregistrysetting("OLTaskcolumn9", "none")
-                Column10.Text = Getregistrysetting("OLTaskcolumn10", "none")
+                Column2.Text = Getregistrysetting("olTaskColumn2", "none")
+                Column3.Text = Getregistrysetting("olTaskColumn3", "none")
+                Column4.Text = Getregistrysetting("olTaskColumn4", "none")
+                Column5.Text = Getregistrysetting("olTaskColumn5", "none")
+                Column6.Text = Getregistrysetting("olTaskColumn6", "none")
+                Column7.Text = Getregistrysetting("olTaskColumn7", "none")
+                Column8.Text = Getregistrysetting("olTaskColumn8", "none")
+                Column9.Text = Getregistrysetting("olTaskColumn9", "none")
+                Column10.Text = Getregistrysetting("olTaskColumn10", "none")
 
             End If
         Catch Ex As Exception
@@ -161,89 +161,89 @@ Public Class frmChooseColumns
     End Sub
 
     ''' <summary>
-    ''' foldertype decides the key prefix, OLCalendar or OLTask, and must match the one used when
+    ''' foldertype decides the key prefix, olCalendar or olTask, and must match the one used when
     ''' loading.
     ''' </summary>
     Public Sub SaveColumnFieldsToRegistry(ByVal foldertype As Integer)
         Dim item
         If foldertype = 1 Then
             item = Column1.Text
-            Saveregistrysetting("OLCalendarcolumn1", item)
+            Saveregistrysetting("olCalendarColumn1", item)
 
             Column1.Text = item
             item = Column2.Text
-            Saveregistrysetting("OLCalendarcolumn2", item)
+            Saveregistrysetting("olCalendarColumn2", item)
             Column2.Text = item
 
             item = Column3.Text
-            Saveregistrysetting("OLCalendarcolumn3", item)
+            Saveregistrysetting("olCalendarColumn3", item)
             Column3.Text = item
 
             item = Column4.Text
-            Saveregistrysetting("OLCalendarcolumn4", item)
+            Saveregistrysetting("olCalendarColumn4", item)
             Column4.Text = item
 
             item = Column5.Text
-            Saveregistrysetting("OLCalendarcolumn5", item)
+            Saveregistrysetting("olCalendarColumn5", item)
             Column5.Text = item
 
             item = Column6.Text
-            Saveregistrysetting("OLCalendarcolumn6", item)
+            Saveregistrysetting("olCalendarColumn6", item)
             Column6.Text = item
 
             item = Column7.Text
-            Saveregistrysetting("OLCalendarcolumn7", item)
+            Saveregistrysetting("olCalendarColumn7", item)
             Column7.Text = item
 
             item = Column8.Text
-            Saveregistrysetting("OLCalendarcolumn8", item)
+            Saveregistrysetting("olCalendarColumn8", item)
             Column8.Text = item
 
             item = Column9.Text
-            Saveregistrysetting("OLCalendarcolumn9", item)
+            Saveregistrysetting("olCalendarColumn9", item)
             Column9.Text = item
 
             item = Column10.Text
-            Saveregistrysetting("OLCalendarcolumn10", item)
+            Saveregistrysetting("olCalendarColumn10", item)
             Column10.Text = item
         Else
             ' The task branch always saves the literal "Subject" for column 1 instead of reading
             ' Column1.
-            Saveregistrysetting("OLTaskcolumn1", "Subject")
+            Saveregistrysetting("olTaskColumn1", "Subject")
             item = Column2.Text
-            Saveregistrysetting("OLTaskcolumn2", item)
+            Saveregistrysetting("olTaskColumn2", item)
             Column2.Text = item
 
             item = Column3.Text
-            Saveregistrysetting("OLTaskcolumn3", item)
+            Saveregistrysetting("olTaskColumn3", item)
             Column3.Text = item
 
             item = Column4.Text
-            Saveregistrysetting("OLTaskcolumn4", item)
+            Saveregistrysetting("olTaskColumn4", item)
             Column4.Text = item
 
             item = Column5.Text
-            Saveregistrysetting("OLTaskcolumn5", item)
+            Saveregistrysetting("olTaskColumn5", item)
             Column5.Text = item
 
             item = Column6.Text
-            Saveregistrysetting("OLTaskcolumn6", item)
+            Saveregistrysetting("olTaskColumn6", item)
             Column6.Text = item
 
             item = Column7.Text
-            Saveregistrysetting("OLTaskcolumn7", item)
+            Saveregistrysetting("olTaskColumn7", item)
             Column7.Text = item
 
             item = Column8.Text
-            Saveregistrysetting("OLTaskcolumn8", item)
+            Saveregistrysetting("olTaskColumn8", item)
             Column8.Text = item
 
             item = Column9.Text
-            Saveregistrysetting("OLTaskcolumn9", item)
+            Saveregistrysetting("olTaskColumn9", item)
             Column9.Text = item
 
             item = Column10.Text
-            Saveregistrysetting("OLTaskcolumn10", item)
+            Saveregistrysetting("olTaskColumn10", item)
             Column10.Text = item
 
         End If

@@ -59,14 +59,14 @@ Public Class frmScheduleType
         If WizardTop = 0 Then
             WizardTop = Top
             WizardLeft = Left
-            Saveregistrysetting("WizardTop", CStr(WizardTop))
+            Saveregistrysetting("wizardtop", CStr(WizardTop))
             Saveregistrysetting("WizardLeft", CStr(WizardLeft))
         End If
 
         ScheduleStartDate = CDate(Getregistrysetting("olScheduleStartDate", "01/01/2015"))
         ScheduleFinishDate = CDate(Getregistrysetting("olScheduleFinishDate", "12/31/2015"))
         StartDateAndTimePicker.Value = ScheduleStartDate
-        FinishDateAndTimePicker.Text = ScheduleFinishDate
+        FinishDateAndTimePicker.Value = ScheduleFinishDate
         Call refreshpictures()
         frmChooseColumns.addcolumnnamestolist()
         setscheduletypedescription()

@@ -85,7 +85,7 @@ Public Class frmWizardPickFolderExport
             ' FolderNumber starts at 1, so every type is appended after a comma. Two folders give
             ' ",a,b".
             If FolderNumber > 0 Then
-                TempOutlookfolderList = TempOutlookfolderList + "," + outlookfoldertype(FolderNumber)
+                TempOutlookfolderList = TempOutlookfolderList & "," & outlookfoldertype(FolderNumber)
             Else
                 TempOutlookfolderList = outlookfoldertype(FolderNumber)
             End If
