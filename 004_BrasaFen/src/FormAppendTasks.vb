@@ -42,7 +42,7 @@ Public Partial Class FormAppendTasks
         ' overrides.
         Addenterprisefieldstoflaglistcontrol()
         AppendFlag = Getregistrysetting("AppendFlag", "Flag 1")
-        WizardSymbologyType = Getregistrysetting("wizardsymbologytype", "Gantt bars - current")
+        WizardSymbologyType = Getregistrysetting("WizardSymbologyType", "Gantt bars - current")
         AppendFlag = GetFullUpperCaseText(AppendFlag, AppendFlag)
         Me.CBFlagged.Text = AppendFlag
         Try
@@ -51,7 +51,7 @@ Public Partial Class FormAppendTasks
             Logerrormessage("E1", "frmAppendOptions_Load")
         End Try
         'get current registry settings
-        IAppendAllTasks = Getregistrysettinginteger("iAppendAllTasks", "1")
+        IAppendAllTasks = Getregistrysettinginteger("IAppendAllTasks", "1")
         If IAppendAllTasks = 1 Then
             RBAppendAllTasks.Checked = True
             CBFlagged.Enabled = False
@@ -108,7 +108,7 @@ Public Partial Class FormAppendTasks
         ' make the append options reflect the chart: a refresh adds tasks under the chart's template, and a coded chart's new tasks must merge on the row field with the project symbology fields.
         Try
             If objmilestones Is Nothing Then Exit Sub
-            GetScheduleTags(objmilestones)
+            BrasaFen.MPCAltezo.GetScheduleTags(objmilestones)
             Dim strtempl As String = ptemplatename & ""
             ' Any other template, or no chart, keeps the saved registry choices.
             If FixedUpText(strtempl) <> "codedsymbolsandbars" Then Exit Sub
@@ -125,7 +125,7 @@ Public Partial Class FormAppendTasks
             CBsymbologyfield.Text = GetFullUpperCaseText(codedsymbolsandbarsSymbology, "Number 2")
             CBToolboxrow.Text = GetFullUpperCaseText(codedsymbolsandbarsToolbox, "Number 3")
             EnableSymbologyControls()
-            Dim strFlag As String = Trim(Getregistrysetting("selectionflag", "") & "")
+            Dim strFlag As String = Trim(Getregistrysetting("SelectionFlag", "") & "")
             ' Only a saved flag name starting with "flag" switches to the flagged filter. Anything
             ' else, including empty, keeps the current filter.
             If LCase(strFlag).StartsWith("flag") Then
@@ -224,14 +224,14 @@ Public Partial Class FormAppendTasks
                 Saveregistrysetting("AppendFlag", CBFlagged.Text)
                 AppendFlag = FixedUpText(CBFlagged.Text)
             End If
-            Saveregistrysetting("iAppendAllTasks", CStr(IAppendAllTasks))
+            Saveregistrysetting("IAppendAllTasks", CStr(IAppendAllTasks))
             Saveregistrysetting("iAppendMergeMode", CStr(iAppendMergeMode))
             ' "0" means project-field symbology and "1" means custom, matching the test in Load.
             Saveregistrysetting("iAppendSymbologyMode", If(RBUseTheseFieldsForSymbology.Checked, "0", "1"))
             Saveregistrysetting("AppendSymbologyField", FixedUpText(CBsymbologyfield.Text))
             Saveregistrysetting("AppendToolboxRowField", FixedUpText(CBToolboxrow.Text))
             Saveregistrysetting("AppendSymbologyRowNumberfield", AppendSymbologyRowNumberfield)
-            Saveregistrysetting("wizardsymbologytype", FixedUpText(WizardSymbologyType))
+            Saveregistrysetting("WizardSymbologyType", FixedUpText(WizardSymbologyType))
             Me.Hide()
         End If
     End Sub

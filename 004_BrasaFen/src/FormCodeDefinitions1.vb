@@ -629,7 +629,7 @@ Public Class FormCodeDefinitions1
         ' Zero also comes back when reading the field failed, because LoadCodesFromFile logs the
         ' error and returns the count so far.
         If LoadCodesFromFile() = 0 Then
-            MsgBox(If(MPCMain.bIsFileXML, "No new codes were found in the file.", "No new codes were found in the project."), MsgBoxStyle.OkOnly, "Project to Milestones Wizard")
+            MsgBox(If(BrasaFen.MPCMain.bIsFileXML, "No new codes were found in the file.", "No new codes were found in the project."), MsgBoxStyle.OkOnly, "Project to Milestones Wizard")
         End If
     End Sub
 
@@ -907,6 +907,6 @@ Public Class FormCodeDefinitions1
 #End Region
 
     Private Sub FormCodeDefinitions1_CardLoad(sender As Object, e As EventArgs) Handles Me.Load
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
     End Sub
 End Class

@@ -753,7 +753,7 @@ Public Class FormCodeDefinitions2
     End Sub
 
     Private Sub FormCodeDefinitions2_CardLoad(sender As Object, e As EventArgs) Handles Me.Load
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
     End Sub
 
 End Class

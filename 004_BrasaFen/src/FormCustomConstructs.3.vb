@@ -231,7 +231,7 @@ ilevels As String, psymnote As String
             Else
                 FormCustomConstructsChooseSymbol.CHKSetPercentComplete.Checked = False
             End If
-            FormCustomConstructsChooseSymbol.SymbolImage.Image = ToolboxPicture(SymbolBitmapNames.Item(CCSymShape(WhichCustomConstructSymbol)), FormCustomConstructsChooseSymbol.SymbolImage.Size)
+            FormCustomConstructsChooseSymbol.SymbolImage.Image = ToolboxPicture(SymbolBitmapNames(CCSymShape(WhichCustomConstructSymbol)), FormCustomConstructsChooseSymbol.SymbolImage.Size)
             ' If any line in this Try throws, the controls after it keep the values from the
             ' previously edited slot, because the Catch only logs the error.
             FormCustomConstructsChooseSymbol.UpdownCustomSymbolShape.Value = CCSymShape(WhichCustomConstructSymbol)
@@ -268,7 +268,7 @@ ilevels As String, psymnote As String
             ' so a later save writes 0 for them.
             Select Case CCBarType(WhichCustomConstructConnector)
                 Case Is > 0
-                    FormCustomConstructsChooseBar.BTNBar1.Image = ToolboxPicture(ConnectorBitmapNames.Item(CCBarType(WhichCustomConstructConnector)), Nothing)
+                    FormCustomConstructsChooseBar.BTNBar1.Image = ToolboxPicture(ConnectorBitmapNames(CCBarType(WhichCustomConstructConnector)), Nothing)
                     FormCustomConstructsChooseBar.RBNoConnector.Checked = False
                     FormCustomConstructsChooseBar.RBChooseConnector.Checked = True
                     FormCustomConstructsChooseBar.UPDOWNToolbox1.Value = CCBarType(WhichCustomConstructConnector)

@@ -186,7 +186,7 @@ Public Class FormCustomConstructsChooseBar
     End Sub
 
     Private Sub FormCustomConstructsChooseBar_CardLoad(sender As Object, e As EventArgs) Handles MyBase.Load
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
     End Sub
 
 End Class

@@ -356,6 +356,6 @@ Public Class FormCustomConstructsChooseSymbol
         HANDLEOK()
     End Sub
     Private Sub FormCustomConstructsChooseSymbol_CardLoad(sender As Object, e As EventArgs) Handles Me.Load
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
     End Sub
 End Class

@@ -86,7 +86,7 @@ Public Class FormExportToProject
         Else
             Iresizerows = 0
         End If
-        Saveregistrysetting("iresizerows", CStr(Iresizerows))
+        Saveregistrysetting("iResizerows", CStr(Iresizerows))
 
         Dim Placement As Integer = CB_Placement.SelectedIndex
         If Placement < 0 Then Placement = 0

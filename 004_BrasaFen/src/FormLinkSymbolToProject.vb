@@ -215,9 +215,9 @@ Public Class FormLinkSymbolToProject
 
             saveregistrysetting("updatedate", "0")
             If CHKUpdateSymbolText.CheckState = CheckState.Checked Then
-                saveregistrysetting("tagSymbolTextandnotes", "1")
+                saveregistrysetting("TagSymbolTextAndNotes", "1")
             Else
-                saveregistrysetting("tagSymbolTextandnotes", "0")
+                saveregistrysetting("TagSymbolTextAndNotes", "0")
             End If
 
             If retval >= 1 Then
@@ -299,9 +299,9 @@ Public Class FormLinkSymbolToProject
 
             saveregistrysetting("updatedate", "0")
             If CHKUpdateSymbolText.CheckState = CheckState.Checked Then
-                saveregistrysetting("tagSymbolTextandnotes", "1")
+                saveregistrysetting("TagSymbolTextAndNotes", "1")
             Else
-                saveregistrysetting("tagSymbolTextandnotes", "0")
+                saveregistrysetting("TagSymbolTextAndNotes", "0")
             End If
 
             ' With no symbol setting of 1 or more, nothing is linked, but every setting above has
@@ -362,9 +362,9 @@ Public Class FormLinkSymbolToProject
 
             saveregistrysetting("updatedate", "1")
             If CHKUpdateSymbolText.CheckState = CheckState.Checked Then
-                saveregistrysetting("tagSymbolTextandnotes", "1")
+                saveregistrysetting("TagSymbolTextAndNotes", "1")
             Else
-                saveregistrysetting("tagSymbolTextandnotes", "0")
+                saveregistrysetting("TagSymbolTextAndNotes", "0")
             End If
 
             If retval >= 1 Then

@@ -71,7 +71,7 @@ Public Class FormLinkToProjectTasks
             ' need to set up the keyed uniqueid stuff.
             iOutlineTasks = Getregistrysetting("iOutlineTasks", "0")
             iSetIndividualPercentComplete = Getregistrysetting("iSetIndividualPercentComplete", "1")
-            iTagTaskRows = Getregistrysetting("iTagTaskRows", "1")
+            iTagTaskRows = Getregistrysetting("itagtaskrows", "1")
             UseStandardSymbology = Getregistrysetting("UseStandardSymbology", "1")
             If iTagTaskRows = 1 Then
                 CHKTagTaskRows.CheckState = CheckState.Checked
@@ -109,7 +109,7 @@ Public Class FormLinkToProjectTasks
             statusdatefield = Getregistrysetting("statusdatefield", "%complete")
             '        name custom fields, set up arrays of real fields and field names
             Setupfieldsfortagtask()
-            iOptimizeSymbology = Getregistrysetting("ioptimizesymbology", "1")
+            iOptimizeSymbology = Getregistrysetting("iOptimizeSymbology", "1")
 
             'set up check boxes:
             If iOutlineTasks = 1 Then

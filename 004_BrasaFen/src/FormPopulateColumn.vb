@@ -3,8 +3,8 @@ Imports BrasaFen
 Public Class FormPopulateColumn
     Private Sub BTNOK_Click(sender As Object, e As EventArgs)
         CBrefreshwith.Text = MPCWizFns.FixedUpText(CBrefreshwith.Text)
-        MPCMain.projectrefreshvariable = CBrefreshwith.Text
-        MPCWizFns.Setcommonuniqueid(MPCMain.projectrefreshvariable)
+        BrasaFen.MPCMain.projectrefreshvariable = CBrefreshwith.Text
+        MPCWizFns.Setcommonuniqueid(BrasaFen.MPCMain.projectrefreshvariable)
         Me.Hide()
         MPCWizFns.Populatecolumn()
     End Sub
@@ -18,16 +18,16 @@ Public Class FormPopulateColumn
     End Sub
     Private Sub BTNFinish_Click(sender As Object, e As EventArgs)
         CBrefreshwith.Text = MPCWizFns.FixedUpText(CBrefreshwith.Text)
-        MPCMain.projectrefreshvariable = CBrefreshwith.Text
-        MPCWizFns.Setcommonuniqueid(MPCMain.projectrefreshvariable)
+        BrasaFen.MPCMain.projectrefreshvariable = CBrefreshwith.Text
+        MPCWizFns.Setcommonuniqueid(BrasaFen.MPCMain.projectrefreshvariable)
         Me.Hide()
         MPCWizFns.Populatecolumn()
     End Sub
     Private Sub HANDLEFINISH()
         ' Normalised once here so the stored choice and the shared unique ID get the same text.
         CBrefreshwith.Text = MPCWizFns.FixedUpText(CBrefreshwith.Text)
-        MPCMain.projectrefreshvariable = CBrefreshwith.Text
-        MPCWizFns.Setcommonuniqueid(MPCMain.projectrefreshvariable)
+        BrasaFen.MPCMain.projectrefreshvariable = CBrefreshwith.Text
+        MPCWizFns.Setcommonuniqueid(BrasaFen.MPCMain.projectrefreshvariable)
         ' Hidden before the fill so the top-most dialog does not cover the schedule meanwhile.
         Me.Hide()
         MPCWizFns.Populatecolumn()
@@ -52,6 +52,6 @@ Public Class FormPopulateColumn
     ''' A second handler on the same Load event.
     ''' </summary>
     Private Sub FormPopulateColumn_CardLoad(sender As Object, e As EventArgs) Handles MyBase.Load
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
     End Sub
 End Class

@@ -83,7 +83,7 @@ Public Class FormRefreshTextOptions
             Else
                 RBUpdateonlysymbolswithSymbolTexttags.Checked = True
             End If
-            If Getregistrysettinginteger("refreshsymbolnotetype", "1") = 2 Then
+            If Getregistrysettinginteger("refreshSymbolnotetype", "1") = 2 Then
                 RBUpdatesymbolnotesusingfieldsspecified.Checked = True
             Else
                 RBUpdateonlysymbolswithsymbolnotetags.Checked = True
@@ -180,17 +180,17 @@ Public Class FormRefreshTextOptions
             MPCWizMain.StartSymbolTextLine1 = start1
             MPCWizMain.StartSymbolTextLine2 = start2
             MPCWizMain.StartSymbolTextLine3 = start3
-            Saveregistrysetting("StartsymbolTextLine1", start1)
-            Saveregistrysetting("StartsymbolTextLine2", start2)
-            Saveregistrysetting("StartsymbolTextLine3", start3)
+            Saveregistrysetting("StartSymbolTextLine1", start1)
+            Saveregistrysetting("StartSymbolTextLine2", start2)
+            Saveregistrysetting("StartSymbolTextLine3", start3)
 
             Call PackLines(CBFinishSymbolTextLine1.Text, CBFinishSymbolTextLine2.Text, CBFinishSymbolTextLine3.Text, finish1, finish2, finish3)
             MPCWizMain.FinishSymbolTextLine1 = finish1
             MPCWizMain.FinishSymbolTextLine2 = finish2
             MPCWizMain.FinishSymbolTextLine3 = finish3
-            Saveregistrysetting("FinishsymbolTextLine1", finish1)
-            Saveregistrysetting("FinishsymbolTextLine2", finish2)
-            Saveregistrysetting("FinishsymbolTextLine3", finish3)
+            Saveregistrysetting("FinishSymbolTextLine1", finish1)
+            Saveregistrysetting("FinishSymbolTextLine2", finish2)
+            Saveregistrysetting("FinishSymbolTextLine3", finish3)
 
             ' Note fields are saved as typed, without packing or trimming.
             MPCWizMain.StartSymbolNoteField = CBStartSymbolNote.Text
@@ -221,7 +221,7 @@ Public Class FormRefreshTextOptions
     End Sub
 
     Private Sub FormRefreshTextOptions_CardLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Call MPCCardStyle.MakeCard(Me)
+        Call MPCCardStyleD.MakeCard(Me)
     End Sub
 
 End Class

@@ -85,7 +85,7 @@ Partial Public Class FormRefreshscreen
 
         ' refreshsymbolnotetype 1 = add, 2 = replace notes, 3 = append to notes
         DefaultStr = "1"
-        SubKeyStr = "refreshsymbolnotetype"
+        SubKeyStr = "refreshSymbolnotetype"
         refreshsymbolnotetype = Getregistrysettinginteger(SubKeyStr, DefaultStr)
 
         SubKeyStr = "refreshnotes"
@@ -134,7 +134,7 @@ Partial Public Class FormRefreshscreen
         SetCheckBoxValue(CHKReportInactive, "iReportInactiveTasks")
 
         DefaultStr = "1"
-        SubKeyStr = "iReportExceptions"
+        SubKeyStr = "IReportExceptions"
         iReportExceptions = Getregistrysettinginteger(SubKeyStr, DefaultStr)
         SubKeyStr = "PercentCompleteField"
         DefaultStr = "%complete"
@@ -428,7 +428,7 @@ Partial Public Class FormRefreshscreen
 
         iLeaveSchedulesOpen = Getcheckboxvalue(LeavescheduleOpen, "iLeaveSchedulesOpen")
 
-        Saveregistrysetting("refreshsymbolnotetype", CStr(refreshsymbolnotetype))
+        Saveregistrysetting("refreshSymbolnotetype", CStr(refreshsymbolnotetype))
 
 
         iReportTasksNotTagged = Getcheckboxvalue(CHKReportTasksNotTagged, "iReportRasksNotTagged")
@@ -508,13 +508,13 @@ Partial Public Class FormRefreshscreen
         Saveregistrysetting("refreshSymbolTexttype", CStr(refreshSymbolTexttype))
 
         ' saves data selected on multiple refresh
-        Saveregistrysetting("StartsymbolTextLine1", StartSymbolTextLine1)
-        Saveregistrysetting("StartsymbolTextLine2", StartSymbolTextLine2)
-        Saveregistrysetting("StartsymbolTextLine3", StartSymbolTextLine3)
+        Saveregistrysetting("StartSymbolTextLine1", StartSymbolTextLine1)
+        Saveregistrysetting("StartSymbolTextLine2", StartSymbolTextLine2)
+        Saveregistrysetting("StartSymbolTextLine3", StartSymbolTextLine3)
 
-        Saveregistrysetting("FinishsymbolTextLine1", FinishSymbolTextLine1)
-        Saveregistrysetting("FinishsymbolTextLine2", FinishSymbolTextLine2)
-        Saveregistrysetting("FinishsymbolTextLine3", FinishSymbolTextLine3)
+        Saveregistrysetting("FinishSymbolTextLine1", FinishSymbolTextLine1)
+        Saveregistrysetting("FinishSymbolTextLine2", FinishSymbolTextLine2)
+        Saveregistrysetting("FinishSymbolTextLine3", FinishSymbolTextLine3)
 
         Saveregistrysetting("PercentCompleteField", PercentCompleteField)
 
@@ -557,7 +557,7 @@ Partial Public Class FormRefreshscreen
                 GetAProjectAppObject()
                 HandlerefreshMain(objproject.Application, objproject, objmilestonestemp)
             ElseIf InStr(projectinterfacetype, "multi") = 0 And InStr(projectinterfacetype, "psrefresh") = 0 Then
-                MSProjectFileName = Getregistrysetting("msprojectfilename", "")
+                MSProjectFileName = Getregistrysetting("MSProjectFileName", "")
                 If Len(MSProjectFileName) > 5 Then
                     objproject = GetObjectForNamedFile()
                     HandlerefreshMain(objproject.Application, objproject, objmilestonestemp)

@@ -51,7 +51,7 @@ Public Class FormStartupform
     Public Function isInstalled(ByVal appname As String) As Boolean
         ' GetTypeFromProgID only looks up the ProgID registration and returns Nothing when it is
         ' absent. It does not start the application.
-        If Type.GetTypeFromProgID(appname) Is Nothing Then
+        If GetTypeFromProgID(appname) Is Nothing Then
             Return False
         End If
         Return True
@@ -65,9 +65,9 @@ Public Class FormStartupform
                 checkforproject()
             End If
             If IsAnyXmlRouteType(ProjectInterfaceType) Then
-                Call Saveregistrysetting("ProjectXML", "yes")
+                Call Saveregistrysetting("Projectxml", "yes")
             Else
-                Call Saveregistrysetting("ProjectXML", "No")
+                Call Saveregistrysetting("Projectxml", "No")
             End If
             If LCase(ProjectInterfaceType) = "buildp6xml" OrElse LCase(ProjectInterfaceType) = "refreshp6xml" Then
                 bIsFileP6XML = True
@@ -80,7 +80,7 @@ Public Class FormStartupform
             InitializeMainPhase1()
             bIsFileXML = False
             ' Stored values below 2 become 3, e.g. "1" gives 3, while "2" stays 2.
-            waitlooplength = SmartStringToInt(GetRegistrySetting("waitlooplength", 2))
+            waitlooplength = SmartStringToInt(GetRegistrySetting("waitlooplength", 2), 2)
             If waitlooplength < 2 Then
                 waitlooplength = 3
             End If
@@ -121,7 +121,7 @@ Public Class FormStartupform
                 Exit Sub
             End If
             ' Otherwise, show the Main Milestones Dialog
-            Dim projectname As String = GetRegistrySetting("msprojectfilename", "none")
+            Dim projectname As String = GetRegistrySetting("MSProjectFileName", "none")
             ' this code ensures that am automation object has been initiated
             objmilestonestemp = Getmilestonesobject()
             objmilestones = objmilestonestemp

@@ -68,7 +68,7 @@ Public Class FormWizardChartTitle
         Call mpcFileOps.GetProjectInformation(objproject)
 
         'check to see if we are supposed to get the title from the project, or supposed to use one entered by the user
-        MPCWizMain.iOverrideTitle = Getregistrysettinginteger("ioverridetitle", "1")  ' 0 = from file, 1 = user entered
+        MPCWizMain.iOverrideTitle = Getregistrysettinginteger("iOverrideTitle", "1")  ' 0 = from file, 1 = user entered
         ' XML files are not Project files, so the option is relabelled to match.
         If bIsFileXML Then
             RBFromProject.Text = "Get title from file"
@@ -152,7 +152,7 @@ Public Class FormWizardChartTitle
             If MPCWizMain.title3override <> vbNullString And MPCWizMain.title3override <> "" Then
                 TBtitle3override.Text = MPCWizMain.title3override
             End If
-            Saveregistrysetting("ioverridetitle", CStr(MPCWizMain.iOverrideTitle))
+            Saveregistrysetting("iOverrideTitle", CStr(MPCWizMain.iOverrideTitle))
             UpdateTitle()
         End If
     End Sub

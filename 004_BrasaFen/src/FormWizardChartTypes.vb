@@ -107,12 +107,12 @@ Partial Public Class FormWizardChartTypes
             MPCFormsFns.bShowPercentControls = True
             CBExtraList.Visible = False
             Dim objmilestonestemp = MPCFormsFns.objmilestonestemp
-            MPCMain.iOptionalSymbology = 0
+            BrasaFen.MPCMain.iOptionalSymbology = 0
             MoveTheForm(Me)
             valuesetalignment = GetValuesetalignmentSetting()
             MPCFormsFns.bChartTypesInitialized = False
             picturepub = Picture1.Image
-            iOverrideTitle = Getregistrysettinginteger("iOverridetitle", "0")
+            iOverrideTitle = Getregistrysettinginteger("iOverrideTitle", "0")
             If bTitleInitialized Then
                 If iOverrideTitle = 1 Then
                     FormWizardChartTitle.RBEntered.Checked = True
@@ -146,7 +146,7 @@ Partial Public Class FormWizardChartTypes
 
 			bIsFileXML = AreWeOpeninganXMLfile()
             ' Any interface type that is not an XML route is stored as "build".
-            If Not IsAnyXmlRouteType(ProjectInterfaceType) Then Saveregistrysetting("ProjectInterfaceType", "build")
+            If Not IsAnyXmlRouteType(ProjectInterfaceType) Then Saveregistrysetting("projectinterfacetype", "build")
 
             CBMajorType.Items.Add("Top Templates")
             CBMajorType.Items.Add("Gantt")
@@ -192,7 +192,7 @@ Partial Public Class FormWizardChartTypes
 			' catch below then skips the description, the preview and the second
 			' SetControlsForBuiltInAndCoded call, with bChartTypesInitialized already True.
 			LinesPerPage = CInt(CStr(objmilestonestemp.GetLinesPerPage))
-            Saveregistrysetting("LinesPerPage", CStr(LinesPerPage))
+            Saveregistrysetting("linesperpage", CStr(LinesPerPage))
 
             MPCFormsFns.bChartTypesInitialized = True ' this should be left here in case there is any error
 
@@ -854,7 +854,7 @@ Partial Public Class FormWizardChartTypes
                 MPCWizMain.pagesizex = Smartstringtodouble(objmilestonestemp.getpagewidth)
                 MPCWizMain.pagesizey = Smartstringtodouble(objmilestonestemp.getpageheight)
                 LinesPerPage = CInt(CStr(objmilestonestemp.GetLinesPerPage))
-                Saveregistrysetting("LinesPerPage", CStr(LinesPerPage))
+                Saveregistrysetting("linesperpage", CStr(LinesPerPage))
                 Saveregistrysetting("pagesizex", CStr(MPCWizMain.pagesizex))
                 Saveregistrysetting("pagesizey", CStr(MPCWizMain.pagesizey))
             Catch s As Exception
@@ -1660,7 +1660,7 @@ Partial Public Class FormWizardChartTypes
     ''' A second handler for the form's Load event; it only applies MPCCardStyle to the form.
     ''' </summary>
     Private Sub FormWizardChartTypes_CardLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
     End Sub
 
 End Class

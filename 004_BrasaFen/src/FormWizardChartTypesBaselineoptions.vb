@@ -23,7 +23,7 @@ Partial Public Class FormWizardChartTypesBaselineoptions
         Me.TopMost = True
 		' Only X and Y are applied, so the zero width and height are ignored. The dialog sits 500
 		' right and 200 down from the stored position.
-		Call Me.SetBounds(MPCWizFns.SmarterC1INT(MPCFormsFns.Milesxpos + 500), MPCWizFns.SmarterC1INT(MPCFormsFns.Milesypos + 200), 0, 0, Windows.Forms.BoundsSpecified.X Or Windows.Forms.BoundsSpecified.Y)
+		Call Me.SetBounds(BrasaFen.MPCWizFns.SmarterC1INT(MPCFormsFns.Milesxpos + 500), BrasaFen.MPCWizFns.SmarterC1INT(MPCFormsFns.Milesypos + 200), 0, 0, Windows.Forms.BoundsSpecified.X Or Windows.Forms.BoundsSpecified.Y)
 
 		CHKBaseline.Visible = True
 		CHKBaseline1.Visible = True

@@ -13,7 +13,7 @@ Public Class FormWizardChartTypessummaryoptions
     iScatterSymbolsonPresentationTimeline = SetCheckBoxValue(CHKscattersymbolsvertically, "iScatterSymbolsonPresentationTimeline")
     ' For XML files the designer visibility stays: the checkbox is shown and the symbols-per-row
     ' list is hidden.
-    If Not MPCMain.bIsFileXML Then
+    If Not BrasaFen.MPCMain.bIsFileXML Then
       Me.CBScatterChartNumSyms.Visible = False
       ' The checkbox is shown only for the presentationtimeline template.
       If ptemplatename = "presentationtimeline" Then

@@ -653,6 +653,6 @@ Public Class FormWizardChooseColumns
     ''' A second handler on the same Load event as Formchoosecolumns_Load.
     ''' </summary>
     Private Sub FormWizardChooseColumns_CardLoad(sender As Object, e As EventArgs) Handles MyBase.Load
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
     End Sub
 End Class

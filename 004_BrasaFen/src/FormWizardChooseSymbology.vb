@@ -144,7 +144,7 @@ Partial Public Class FormWizardChooseSymbology
 
                 standardtemplatesfolder = objmilestonestemp.getstandardtemplatesfolder()
                 templatefilename = sysfolder & "msp\" & myTemplateName
-                loadresult = SmartStringToInt(objmilestonestemp.LoadFileAsTemplate(templatefilename))
+                loadresult = SmartStringToInt(objmilestonestemp.LoadFileAsTemplate(templatefilename), 1)
 
                 Call PageSizeFromLoadedTemplate(templatefilename, False)
 
@@ -160,7 +160,7 @@ Partial Public Class FormWizardChooseSymbology
 
                 standardtemplatesfolder = objmilestonestemp.getstandardtemplatesfolder()
                 templatefilename = sysfolder & "msp\" & myTemplateName
-                loadresult = SmartStringToInt(objmilestonestemp.LoadFileAsTemplate(templatefilename))
+                loadresult = SmartStringToInt(objmilestonestemp.LoadFileAsTemplate(templatefilename), 1)
 
                 Call PageSizeFromLoadedTemplate(templatefilename, False)
 
@@ -234,7 +234,7 @@ Partial Public Class FormWizardChooseSymbology
 
         ' Used only when the stored type matches no Case below.
         myTemplateName = "ganttwizard.mlr"
-        tempstring = Getregistrysetting("wizardsymbologytype", "ganttbars-current")
+        tempstring = Getregistrysetting("WizardSymbologyType", "ganttbars-current")
         WizardSymbologyType = FixedUpText(tempstring)
 
         ' Older stored types are mapped to current ones and written back, so the next load reads
@@ -263,7 +263,7 @@ Partial Public Class FormWizardChooseSymbology
                 myTemplateName = "Ganttplusbaselinewizard1.mlr"
                 CBsymbology.Text = "Gantt bars - Current and Baseline"
                 ishowbaseline = 1
-                Call Saveregistrysetting("ishowbaseline", "1")
+                Call Saveregistrysetting("iShowBaseline", "1")
 
                 Updownsymbologyset.Show()
 
@@ -371,14 +371,14 @@ Partial Public Class FormWizardChooseSymbology
 
         ' Any failure logs E1 and skips the rest of the steps, including the legend height.
         Try
-            Call Saveregistrysetting("wizardsymbologytype", WizardSymbologyType)
+            Call Saveregistrysetting("WizardSymbologyType", WizardSymbologyType)
             Call Saveregistrysetting("symbologytemplatename", myTemplateName)
             Call Saveregistrysetting("whichmain", WhichMain)
 
             standardtemplatesfolder = objmilestonestemp.getstandardtemplatesfolder()
             templatefilename = sysfolder & "msp\" & myTemplateName
 
-            Call SmartStringToInt(objmilestonestemp.LoadFileAsTemplate(templatefilename))
+            Call SmartStringToInt(objmilestonestemp.LoadFileAsTemplate(templatefilename), 1)
 
             Call PageSizeFromLoadedTemplate(templatefilename, False)
 
@@ -386,7 +386,7 @@ Partial Public Class FormWizardChooseSymbology
 
             ApplyColumnPicksToTemplate()
 
-            iShowLegend = Getregistrysettinginteger("ishowlegend", "0")
+            iShowLegend = Getregistrysettinginteger("iShowLegend", "0")
 
             ' iShowLegend is compared with False, that is 0. A stored 0 gives a legend height of
             ' 0.0 and any other value gives 0.7.
@@ -712,7 +712,7 @@ Partial Public Class FormWizardChooseSymbology
 
     Private Sub FormWizardChooseSymbology_CardLoad(sender As Object, e As EventArgs) Handles Me.Load
 
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
 
     End Sub
 End Class

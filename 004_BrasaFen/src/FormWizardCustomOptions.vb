@@ -266,6 +266,6 @@ Public Class FormWizardCustomOptions
 
     Private Sub FormWizardCustomOptions_CardLoad(sender As Object, e As EventArgs) Handles Me.Load
         ' The card styling runs on the same Load event as the setup above.
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
     End Sub
 End Class

@@ -317,8 +317,8 @@ Public Class FormWizardCustomTemplate
             starttag = "iResetDateRangeCustomImport"
 
             ' Defaults to 1, so the reset box starts checked when nothing is saved.
-            MPCMain.iResetDateRangeCustomImport = Getregistrysettinginteger(starttag, "1")
-            If MPCMain.iResetDateRangeCustomImport = 1 Then
+            BrasaFen.MPCMain.iResetDateRangeCustomImport = Getregistrysettinginteger(starttag, "1")
+            If BrasaFen.MPCMain.iResetDateRangeCustomImport = 1 Then
                 CHKResetDateRange.Checked = True
             Else
                 CHKResetDateRange.Checked = False
@@ -377,7 +377,7 @@ LoadDone:
 
     Private Sub setcustomvalues()
 
-        ResetDates = Getregistrysettinginteger("resetdates", 0)
+        ResetDates = Getregistrysettinginteger("ResetDates", 0)
 
         StartSymbolTextLine1 = Getregistrysetting("StartSymbolTextLine1", "none")
         StartSymbolTextLine2 = Getregistrysetting("StartSymbolTextLine2", "none")
@@ -547,7 +547,7 @@ LoadDone:
 
         ' same for critical red.
         If CHKColorCriticalTasksRed.Enabled Then MPCWizMain.icriticaltasksRed = If(CHKColorCriticalTasksRed.Checked, 1, 0)
-        Saveregistrysetting("icriticaltasksRed", MPCWizMain.icriticaltasksRed)
+        Saveregistrysetting("icriticaltasksred", MPCWizMain.icriticaltasksRed)
         SaveCriticalChoice()
 
     End Sub

@@ -323,7 +323,7 @@ Inherits System.Windows.Forms.Form
                 ' are rebuilt and the pictures redrawn.
                 objmilestones = objmilestonestemp
 
-                CreateValueSets()
+                CreateValueSets(objproject, objmilestones)
                 Refreshpictures()
 
             End If

@@ -590,7 +590,7 @@ Partial Public Class FormWizardDatagraph1
                     objmilestones = objmilestonestemp
                     objmilestones = objmilestonestemp
 
-                    CreateValueSets()
+                    CreateValueSets(objproject, objmilestones)
                     Refreshpictures()
 
                 End If

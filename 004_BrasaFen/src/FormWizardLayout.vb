@@ -90,7 +90,7 @@ Sub Initfinaloptions()
     MPCWizMain.LinesPerPage = Getregistrysettinginteger("linesperpage", "10")
     iAddProjectSummaryBars = Getregistrysettinginteger("iAddProjectSummaryBars", "1")
     iShowLegend = Getregistrysettinginteger("iShowLegend", "1")
-    icriticaltasksRed = Getregistrysettinginteger("icriticaltasksRed", "1")
+    icriticaltasksRed = Getregistrysettinginteger("icriticaltasksred", "1")
 
     pagedimensions = Getregistrysetting("pagedimensions", "Letter Size(11 by 8.5 in)")
     ' Honor the page size already in force; otherwise fall back to the
@@ -524,8 +524,8 @@ End Sub
     ' type into the magnified-view date pickers.
     Private Sub ShowScheduleDateRange()
         Try
-            Dim ps As Date = MPCMain.ProjectStartDate
-            Dim pf As Date = MPCMain.ProjectFinishDate
+            Dim ps As Date = BrasaFen.MPCMain.ProjectStartDate
+            Dim pf As Date = BrasaFen.MPCMain.ProjectFinishDate
             ' Unset or reversed schedule dates show "not known yet" instead of a range.
             If ps > Date.MinValue AndAlso pf > Date.MinValue _
                AndAlso ps < Date.MaxValue AndAlso pf >= ps Then
@@ -655,8 +655,8 @@ End Sub
     ' next schedule change.
     Private Sub SeedMagnifyDatesFromProject()
         Try
-            Dim ps As Date = MPCMain.ProjectStartDate
-            Dim pf As Date = MPCMain.ProjectFinishDate
+            Dim ps As Date = BrasaFen.MPCMain.ProjectStartDate
+            Dim pf As Date = BrasaFen.MPCMain.ProjectFinishDate
             ' Seeding is skipped when the schedule dates are unset or reversed.
             If ps <= Date.MinValue OrElse pf <= Date.MinValue _
                 OrElse ps >= Date.MaxValue OrElse pf < ps Then Exit Sub
@@ -772,7 +772,7 @@ End Sub
     End Sub
    
     Private Sub FormWizardLayout_CardLoad(sender As Object, e As EventArgs) Handles Me.Load
-        Call MPCCardStyle.MakeCard(Me)
+        Call MPCCardStyleD.MakeCard(Me)
     End Sub
 
 End Class

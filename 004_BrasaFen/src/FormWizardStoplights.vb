@@ -253,10 +253,10 @@ Partial Public Class FormWizardStoplights
 		End If
 
 		Call Saveregistrysetting("stoplightdatefieldA", stoplightdatefieldA)
-        Call Saveregistrysetting("stoplighttype", Stoplighttype)
-        Call Saveregistrysetting("stoplightdatefieldB", stoplightdatefieldB)
+        Call Saveregistrysetting("Stoplighttype", Stoplighttype)
+        Call Saveregistrysetting("stoplightdatefieldb", stoplightdatefieldB)
         Call Saveregistrysetting("stoplightnumberfieldA", stoplightnumberfieldA)
-		Call Saveregistrysetting("stoplightnumberfieldB", stoplightnumberfieldB)
+		Call Saveregistrysetting("stoplightnumberfieldb", stoplightnumberfieldB)
 		Call Saveregistrysetting("ganttstoplighttitle", ganttstoplighttitle)
 
 	End Sub

@@ -300,7 +300,7 @@ Partial Public Class FormWizardSwimLane
 			CodeFieldforDynamicRollup = Getregistrysetting("CodeFieldforDynamicRollup", "text1")
 			StartSymbolTextLine1 = Getregistrysetting("StartSymbolTextLine1", "name")
 			FinishSymbolTextLine1 = Getregistrysetting("FinishSymbolTextLine1", "name")
-			codedsymbolsandbarsStatusField = Getregistrysetting("codedsymbolsandbarsStatusField", "date1")
+			codedsymbolsandbarsStatusField = Getregistrysetting("codedsymbolsandbarsstatusfield", "date1")
 			codedsymbolsDropDown2 = Getregistrysetting("codedsymbolsDropDown2", "number1")
 			codedsymbolsDropDown3 = Getregistrysetting("codedsymbolsDropDown3", "number2")
 			codedsymbolsDropDown4 = Getregistrysetting("codedsymbolsDropDown4", "number3")
@@ -310,7 +310,7 @@ Partial Public Class FormWizardSwimLane
 			codedsymbolscolumnheading = Getregistrysetting("codedsymbolscolumnheading", "Projects")
 			codedsymbolsShowBar = Getregistrysettinginteger("codedsymbolsShowBar", "1")
 			codedsymbolsandbarsRowNumber = Getregistrysetting("codedsymbolsandbarsrownumber", "number1")
-			codedsymbolsandbarsSymbology = Getregistrysetting("codedsymbolsandbarsSymbology", "number2")
+			codedsymbolsandbarsSymbology = Getregistrysetting("codedsymbolsandbarssymbology", "number2")
 			codedsymbolsandbarsToolbox = Getregistrysetting("codedsymbolsandbarstoolbox", "number3")
 			FormWizardSwimLaneSettings.CBToolboxrow.Text = codedsymbolsandbarsToolbox
 			FormWizardSwimLaneSettings.CBMilestonesRow.Text = codedsymbolsandbarsRowNumber
@@ -635,7 +635,7 @@ Partial Public Class FormWizardSwimLane
 			' in step.
 			iAddCodedGanttChartSummaryBar = SetCheckBoxValue(FormWizardSwimLaneSettings.CHKShowSummary, "iAddCodedGanttChartSummaryBar")
 			UseMatchingColors = SetCheckBoxValue(FormWizardSwimLaneSettings.CHKMatchingColors, "usematchingcolors")
-			codedsymbolsandbarsStatusField = Getregistrysetting("codedsymbolsandbarsStatusField", "date1")
+			codedsymbolsandbarsStatusField = Getregistrysetting("codedsymbolsandbarsstatusfield", "date1")
 			CompareCodeLength = Getregistrysettinginteger("comparecodelength", "4")
 			FinishSymbolTextLine1 = Getregistrysetting("FinishSymbolTextLine1", "name")
 			FinishSymbolNoteField = Getregistrysetting("FinishSymbolNote", "name")
@@ -672,10 +672,10 @@ Partial Public Class FormWizardSwimLane
 			iAddCodedGanttChartSummaryBar = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKShowSummary, "iAddCodedGanttChartSummaryBar")
 			UseMatchingColors = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKMatchingColors, "UseMatchingColors")
 			MPCWizMain.iShowBaseline = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKbaseline, "ishowbaseline")
-			Saveregistrysetting("ishowbaseline", CStr(MPCWizMain.iShowBaseline))
+			Saveregistrysetting("iShowBaseline", CStr(MPCWizMain.iShowBaseline))
 			Getcheckboxvalue(FormWizardSwimLaneSettings.MinimizeRows, "MinimizeCodedGanttRows")
 			codedsymbolsandbarsStatusField = FixedUpText(FormWizardSwimLaneSettings.CBStatusDateField.Text)
-			Saveregistrysetting("codedsymbolsandbarsStatusField", FormWizardSwimLaneSettings.CBStatusDateField.Text)
+			Saveregistrysetting("codedsymbolsandbarsstatusfield", FormWizardSwimLaneSettings.CBStatusDateField.Text)
 			Saveregistrysetting("comparecodelength", CStr(CompareCodeLength))
 			' A blank code field is never saved, so it can't erase the stored one.
 			If Len(Trim(CodeFieldforDynamicRollup)) Then Saveregistrysetting("CodeFieldforDynamicRollup", CodeFieldforDynamicRollup)

@@ -1,7 +1,7 @@
 Public Class FormWizardSwimLaneSettings
 
     Private Sub FormWizardSwimLaneSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
 
         ' Escape runs the Close click, so it also returns OK.
         Me.CancelButton = BTNClose

@@ -899,7 +899,7 @@ Public Class FormWizardSymbologyOptions
         HandleNext()
     End Sub
     Private Sub FormWizardSymbologyOptions_CardLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        MPCCardStyle.MakeCard(Me)
+        MPCCardStyleD.MakeCard(Me)
     End Sub
 
 

@@ -19,7 +19,7 @@ Partial Public Module MPCCreateProjFromMiles
 
       ' Matching is case-sensitive and anchored, so keys must already be lowercase with no spaces.
       ' For example, "text10" maps to "Text10", but "Text10" maps to "".
-      Dim mIndex = Text.RegularExpressions.Regex.Match(key, "^(text|number|flag|date|cost|duration|start|finish|outlinecode)(\d+)$")
+      Dim mIndex = System.Text.RegularExpressions.Regex.Match(key, "^(text|number|flag|date|cost|duration|start|finish|outlinecode)(\d+)$")
       If mIndex.Success Then
          ' A digit run beyond the Integer range makes CInt throw rather than return "".
          Dim indexInt As Integer = CInt(mIndex.Groups(2).Value)

@@ -137,9 +137,9 @@ Partial Public Module MPCCreateProjFromMiles
         Dim nnn As Integer
         Dim foundmstask As Boolean
         Dim realname, permdono As String
-        MilestonesFileName = Getregistrysetting("exportmilestonesFileName", "")
+        MilestonesFileName = Getregistrysetting("ExportmilestonesFileName", "")
         MSProjectFileName = Getregistrysetting("ExportUpdateProjectFileName", "")
-        Saveregistrysetting("msprojectfilename", MSProjectFileName)
+        Saveregistrysetting("MSProjectFileName", MSProjectFileName)
         objmilestones = Getmilestonesobjectfile(MilestonesFileName)
         objmilestones = objmilestones
         With objmilestones

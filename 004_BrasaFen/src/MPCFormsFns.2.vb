@@ -29,7 +29,7 @@ Partial Public Module MPCFormsFns
         ' This check runs after the link check, so in refresh mode the object is always the one
         ' loaded from the file named under "RefreshmilestonesFileName".
         If LCase(ProjectInterfaceType) = "refresh" Then
-            regsetting = "RefreshmilestonesFileName"
+            regsetting = "refreshmilestonesfilename"
             MilestonesFileName = Getregistrysetting(regsetting, "")
             objmilestonestemp1 = Getmilestonesobjectfile(MilestonesFileName)
         End If
@@ -99,12 +99,12 @@ Partial Public Module MPCFormsFns
             Try
 
                 '***************************************************************
-                regsetting = "graph1type"
+                regsetting = "Graph1Type"
                 regval = "line"
                 Graph1Type = LCase(Getregistrysetting(regsetting, regval))
                 temp = "E1"
 
-                regsetting = "graph2type"
+                regsetting = "Graph2Type"
                 regval = "line"
                 Graph2Type = LCase(Getregistrysetting(regsetting, regval))
                 temp = "E2"
@@ -253,7 +253,7 @@ Partial Public Module MPCFormsFns
                 temp = "iAddProjectSummaryBars"
 
 
-                regsetting = "LinesPerPage"
+                regsetting = "linesperpage"
                 regval = "0"
                 LinesPerPage = Getregistrysettinginteger(regsetting, regval)
                 temp = "E24"
@@ -314,7 +314,7 @@ Partial Public Module MPCFormsFns
                 End If
 
                 bPowerPoint = False
-                regsetting = "powerpoint"
+                regsetting = "PowerPoint"
                 regval = "no"
                 convertstring = Getregistrysetting(regsetting, regval)
                 ' Only the exact lower-case "yes" turns PowerPoint output on, because this value
@@ -337,7 +337,7 @@ Partial Public Module MPCFormsFns
                 refreshnotes = Getregistrysettinginteger(regsetting, regval)
                 temp = "E34"
 
-                regsetting = "stoplighttype"
+                regsetting = "Stoplighttype"
                 regval = "none"
                 Stoplighttype = Getregistrysetting(regsetting, regval)
                 temp = "E42"
@@ -471,10 +471,10 @@ Partial Public Module MPCFormsFns
                     objmilestones)
 
                 '*******************************************************************
-                regsetting = "graph1type"
+                regsetting = "Graph1Type"
                 Call Saveregistrysetting(regsetting, Graph1Type)
 
-                regsetting = "graph2type"
+                regsetting = "Graph2Type"
                 Call Saveregistrysetting(regsetting, Graph2Type)
 
                 regsetting = "graphcum1"
@@ -515,7 +515,7 @@ Partial Public Module MPCFormsFns
                 regval = iShowLegend
                 Call Saveregistrysetting(regsetting, regval)
 
-                regsetting = "isdatesensitive"
+                regsetting = "isDateSensitive"
                 regval = isDateSensitive
                 Call Saveregistrysetting(regsetting, regval)
 
@@ -523,7 +523,7 @@ Partial Public Module MPCFormsFns
                 regval = iShowNotesOnSchedule
                 Call Saveregistrysetting(regsetting, regval)
 
-                regsetting = "LinesPerPage"
+                regsetting = "linesperpage"
                 regval = LinesPerPage
                 Call Saveregistrysetting(regsetting, regval)
 
@@ -598,7 +598,7 @@ Partial Public Module MPCFormsFns
                 regsetting = "stoplight5"
                 Call Saveregistrysetting(regsetting, ganttstoplight5)
 
-                regsetting = "stoplighttype"
+                regsetting = "Stoplighttype"
                 Call Saveregistrysetting(regsetting, Stoplighttype)
 
                 '**********
@@ -647,7 +647,7 @@ Partial Public Module MPCFormsFns
             shadingtype = GetSetting("cyvovex", "settings", "shadingtype", 4)
 
 
-            regsetting = "ProjectInterfaceType"
+            regsetting = "projectinterfacetype"
             data = ""
             ProjectInterfaceType = LCase(Getregistrysetting(regsetting, data))
             Logthis("ProjectInterfaceType: " & ProjectInterfaceType,
@@ -667,7 +667,7 @@ Partial Public Module MPCFormsFns
             data = ""
             invokedfrom = LCase(Getregistrysetting(regsetting, data))
 
-            regsetting = "powerpoint"
+            regsetting = "PowerPoint"
             data = ""
             convertstring = LCase(Getregistrysetting(regsetting, data))
 
@@ -685,7 +685,7 @@ Partial Public Module MPCFormsFns
             helpfilename = sysfolder & "\miles.chm"
 
             '*****************************************************
-            regsetting = "ProjectInterfaceType"
+            regsetting = "projectinterfacetype"
             data = "build"
             ' This second read, with "build" as its default, gives the final ProjectInterfaceType
             ' that later code sees.

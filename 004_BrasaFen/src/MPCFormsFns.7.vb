@@ -30,7 +30,7 @@ Partial Module MPCFormsFns
         ' When bIsFileP6XML is set, the loaded file's own heading takes priority over every entry
         ' in the table below. This path leaves the function before the Select, so ColumnFormatting
         ' is not changed here, even for bcwp, bcws or spi.
-        If MPCMain.bIsFileP6XML Then
+        If BrasaFen.MPCMain.bIsFileP6XML Then
             ' MPCP6Xml.P6Data is the loaded heading data. The local of the same name holds only
             ' the heading found for this one key.
             Dim P6Data As String = MPCP6Xml.P6HeadingForKey(MPCP6Xml.P6Data, Ginstring)

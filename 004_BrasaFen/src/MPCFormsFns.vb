@@ -53,7 +53,7 @@ Partial Public Module MPCFormsFns
 
     Private newformtoshow As Form
     Public bUsingGetObject As Boolean
-    Public objprojectx As MSProject.Project
+    Public objprojectx As Object
     Public projectserverobject As MSProject.Project
     Public automationname As String
     Public bNumFieldsInitialized As Boolean
@@ -268,7 +268,7 @@ Partial Public Module MPCFormsFns
     ''' </summary>
     Private Function ChartSourceName() As String
         Try
-            If MPCMain.bIsFileP6XML Then Return "the P6 XML data file"
+            If BrasaFen.MPCMain.bIsFileP6XML Then Return "the P6 XML data file"
         Catch ex As Exception
         End Try
         Return "Microsoft Project"

@@ -93,7 +93,7 @@ Public Module MPCFormsRefresh
             symboltypes(i) = False
         Next
         Try
-            xxx = "RefreshmilestonesFileName"
+            xxx = "refreshmilestonesfilename"
             ss = ""
             MilestonesFileName = Getregistrysetting(xxx, ss)
             xxx = "RefreshMSProjectFileName"
@@ -362,7 +362,7 @@ Public Module MPCFormsRefresh
             ' The match field is "uniqueid" when the registry holds no value.
             projectrefreshvariable = FixedUpText(Getregistrysetting(xxx, ss))
 
-            xxx = "RefreshmilestonesFileName"
+            xxx = "refreshmilestonesfilename"
             ss = ""
             Dim schedulefilename As String = Getregistrysetting(xxx, ss)
             LogRefreshStart(schedulefilename)
@@ -428,7 +428,7 @@ Public Module MPCFormsRefresh
             Dim ss As String = "uniqueid"
             projectrefreshvariable = FixedUpText(Getregistrysetting(xxx, ss))
 
-            xxx = "RefreshmilestonesFileName"
+            xxx = "refreshmilestonesfilename"
             ss = ""
             Dim schedulefilename As String = Getregistrysetting(xxx, ss)
             LogRefreshStart(schedulefilename)
@@ -574,7 +574,7 @@ Public Module MPCFormsRefresh
                     If Not recordedSymbols.Contains(L) Then
                         recordedSymbols.Add(L)
                         Try
-                            Setthecurrentpagefortask(L)
+                            Setthecurrentpagefortask(L, objmilestones)
                         Catch
                         End Try
                         If RefreshAllColumns = 1 Then
@@ -710,7 +710,7 @@ Public Module MPCFormsRefresh
             ' --- Render the report window -------------------------------------------
             Dim sbp6 As New System.Text.StringBuilder()
             sbp6.AppendLine("Refresh Results")
-            sbp6.AppendLine("Milestones file:  " & Getregistrysetting("RefreshmilestonesFileName", ""))
+            sbp6.AppendLine("Milestones file:  " & Getregistrysetting("refreshmilestonesfilename", ""))
             If bIsFileP6XML Then
                 sbp6.AppendLine("Source (P6 PMXML):  " & Getregistrysetting("P6XMLFileName", ""))
             Else

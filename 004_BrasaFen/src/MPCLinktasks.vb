@@ -83,7 +83,7 @@ Module MPCLinktasks
     End Sub
     Public Sub Linktaskrow()
         Dim tempstring, tempstring2 As String
-        tempstring = "ignoretimes"
+        tempstring = "IgnoreTimes"
         tempstring2 = "1"
         IgnoreTimes = Getregistrysettinginteger(tempstring, tempstring2)
         ' The dialog path does not read the link settings here. The direct path loads them before
@@ -240,7 +240,7 @@ Module MPCLinktasks
         End Try
 
         Try
-            If Checkforescapekey(objproject, objMilestonesLinking) Then
+            If BrasaFen.MPCWizMain.Checkforescapekey(objproject, objMilestonesLinking) Then
                 bcanceltasks = True
             End If
         Catch ex As Exception
@@ -465,7 +465,7 @@ Module MPCLinktasks
         If bTooManySymbols Then
             Exit Sub
         End If
-        tempstring = "ioutlinetasks"
+        tempstring = "iOutlineTasks"
         tempstring2 = "1"
         iOutlineTasks = Getregistrysettinginteger(tempstring, tempstring2)
 
@@ -752,7 +752,7 @@ Module MPCLinktasks
                             bTooManySymbols = True
                         End If
                         If Not bTooManySymbols Then
-                            PutOutSingleRowOfCustomSymbology(tsk, startSymbolnumber, objMilestonesLinking)
+                            PutOutSingleRowOfCustomSymbology(tsk, startSymbolnumber, objProjectLinking, objMilestonesLinking)
                             'end custom symbol processing
                         End If
                     End If

@@ -82,7 +82,7 @@ Module MPCMainA
             ' setting and the row tags depend on it.
             projectrefreshvariable = Getregistrysetting("projectrefreshvariable", "uniqueid")
             Call setcommonuniqueid(projectrefreshvariable)
-            bIsFileP6XML = IsP6InterfaceType(Getregistrysetting("Projectinterfacetype", "project"))
+            bIsFileP6XML = IsP6InterfaceType(Getregistrysetting("projectinterfacetype", "project"))
 
             If invokedfrom = "msproject" Then
                 ' The default here is a single space, not an empty string.
@@ -128,19 +128,19 @@ Module MPCMainA
         MPCMainXml.MakeMPchart(objmilestones)
 
         Select Case MPCMainXml.XmlBuildResult
-            Case MPCMainXml.XmlBuildOutcome.XMLFile
+            Case MPCMainXml.XmlBuildOutcome.Completed
                 ' The XML report and converter cleanup run before the chart is copied to a
                 ' presentation.
                 FinishXmlBuild()
                 Cleanupwithmessage()
-            Case MPCMainXml.XmlBuildOutcome.PPTfile
+            Case MPCMainXml.XmlBuildOutcome.CompletedToPowerPoint
                 FinishXmlBuild()
                 Copymilestopower()
                 CleanupAndEnd()
-            ' A postponed build skips FinishXmlBuild and goes straight to the cleanup message.
-            Case MPCMainXml.XmlBuildOutcome.Postponed
+            ' A scorecard build skips FinishXmlBuild and goes straight to the cleanup message.
+            Case MPCMainXml.XmlBuildOutcome.ScorecardCompleted
                 Cleanupwithmessage()
-            Case MPCMainXml.XmlBuildOutcome.Sorryxmlformat
+            Case MPCMainXml.XmlBuildOutcome.Unsupported
                 Call SorryXMLFormat()
             Case Else
                 CleanupAndEnd()

@@ -27,17 +27,17 @@ Public Module MPCModule1
         ' Every comparison below expects lowercase values.
         ProjectInterfaceType = LCase(ProjectInterfaceType)
         ' A plain build becomes buildppt when the PowerPoint setting is on.
-        If LCase(Getregistrysetting("powerpoint", "no")) = "yes" And ProjectInterfaceType = "build" Then
+        If LCase(Getregistrysetting("PowerPoint", "no")) = "yes" And ProjectInterfaceType = "build" Then
             ProjectInterfaceType = "buildppt"
         End If
         ' XML routes save ProjectXML=yes so the check below sets bIsFileXML. A P6 route sets both
         ' flags.
         If IsAnyXmlRouteType(ProjectInterfaceType) Then
-            Call Saveregistrysetting("ProjectXML", "yes")
+            Call Saveregistrysetting("Projectxml", "yes")
             bIsFileP6XML = IsP6InterfaceType(ProjectInterfaceType)
         End If
 
-        If LCase(Getregistrysetting("ProjectXML", "No")) = "yes" Then
+        If LCase(Getregistrysetting("Projectxml", "No")) = "yes" Then
             bIsFileXML = True
         Else
             bIsFileXML = False
@@ -83,10 +83,10 @@ buildcall:
             Case "build", "buildppt", "buildfromproject", "buildxml"
                 WhichMain = "build"
                 Dim vartemp As String
-                vartemp = Getregistrysetting("MSProjectFilename", "none")
+                vartemp = Getregistrysetting("MSProjectFileName", "none")
                 Select Case invokedfrom
                     Case "milestones"
-                        If LCase(Getregistrysetting("ProjectXML", "No")) = "yes" Then
+                        If LCase(Getregistrysetting("Projectxml", "No")) = "yes" Then
                             bIsFileXML = True
                         Else
                             bIsFileXML = False
@@ -222,7 +222,7 @@ buildcall:
         End Select
         ' Reached by the build routes, getmsprojectserverfile and any type no case matches.
         ColumnLeft(1) = "name"
-        iOverrideTitle = Getregistrysettinginteger("ioverridetitle", "0")
+        iOverrideTitle = Getregistrysettinginteger("iOverrideTitle", "0")
         useroutlinelevel = 1
         icriticaltasksRed = 0
         isDateSensitive = 1

@@ -190,7 +190,7 @@ Partial Module MPCWizFns
 
     Function FormatCurrencyxx(ByRef SymbolText As String) As String
 
-        FormatCurrencyxx = MPConvert.FormatCurrencyxx(SymbolText, mpxcurrencydigits, mpxcurrencysymbol)
+        FormatCurrencyxx = MPConvert.FormatCurrencyxx(SymbolText)
 
     End Function
     Function Gettagvalue(ByRef whichtype As String) As String

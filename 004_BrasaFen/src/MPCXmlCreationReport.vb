@@ -52,14 +52,14 @@ Public Module MPCXmlCreationReport
             End If
         End If
         report.AppendLine(New String("-"c, 60))
-        If MPCMain.bcanceltasks Then
+        If BrasaFen.MPCMain.bcanceltasks Then
             report.AppendLine("*** This import was canceled by the user. ***")
             report.AppendLine("The counts below reflect only the tasks processed before cancellation.")
             report.AppendLine("")
         End If
         ' Takes the larger of the two counters, so the report shows a count if either one recorded
         ' rows; for example, 0 and 12 give 12.
-        Dim rows As Integer = Math.Max(MPCMain.totaltasks, MPCWizMain.NTotalTasksImported)
+        Dim rows As Integer = Math.Max(BrasaFen.MPCMain.totaltasks, MPCWizMain.NTotalTasksImported)
         report.AppendLine("Rows added:  " & rows)
         If rows < 1 Then
             report.AppendLine("")

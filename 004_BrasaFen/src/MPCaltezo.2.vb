@@ -6,7 +6,7 @@ Imports BrasaFen.MPCCodedFunctions
 Imports BrasaFen.MPCFormsFns
 Imports BrasaFen.MPCWizMain
 
-Imports MS = Microsoft.Office.Interop.MSProject
+Imports MSProject = Microsoft.Office.Interop.MSProject
 Imports System.Math
 
 Partial Public Module MPCaltezo
@@ -574,7 +574,7 @@ Partial Public Module MPCaltezo
         End With
     End Sub
 
-    Sub PutOutNotes(ByRef tsk As MS.Task,
+    Sub PutOutNotes(ByRef tsk As MSProject.Task,
                     ByRef row As Integer,
                     ByRef symbol As Integer)
 

@@ -76,7 +76,7 @@ Partial Public Module MPCCreateProjFromMiles
         Dim ObjectProject As String
 
         Try
-            ObjectProject = Getregistrysetting("Milestonesfilename", "")
+            ObjectProject = Getregistrysetting("milestonesfilename", "")
             Logthis2("Creating Project Schedule from Milestones, file name: " & ObjectProject, objmilestones)
             ShowExportStatus(ObjectProject)
         Catch ex As Exception

@@ -529,7 +529,7 @@ Ok:
                 ' GetActiveObject throws when no Project is registered in the Running Object
                 ' Table. The Catch then leaves registered False, and only then are the windowless
                 ' instances killed.
-                Dim ropa As Object = Runtime.InteropServices.Marshal.GetActiveObject("MSProject.Application")
+                Dim ropa As Object = GetActiveObject("MSProject.Application")
                 registered = ropa IsNot Nothing
                 Try
                     Runtime.InteropServices.Marshal.ReleaseComObject(ropa) ' GetActiveObject added a reference
@@ -948,7 +948,7 @@ fini1:
         If bIsFileXML Then
             GoTo fini
         End If
-        MSProjectFileName = Getregistrysetting("msprojectfilename", "")
+        MSProjectFileName = Getregistrysetting("MSProjectFileName", "")
         Logthis("1", "getresources", objmilestones)
         objmilestones = objmilestonestemp
 
@@ -1186,7 +1186,7 @@ skip1:
             Dim hostapp As Object = MicrosoftProjectObject
             If hostapp Is Nothing Then
                 Try
-                    hostapp = Runtime.InteropServices.Marshal.GetActiveObject("MSProject.Application")
+                    hostapp = GetActiveObject("MSProject.Application")
                 Catch
                 End Try
             End If
@@ -1233,7 +1233,7 @@ skip1:
         ' not handed back as the running Project.
         ClearWedgedProjectAutomation()
         Try
-            rot = Runtime.InteropServices.Marshal.GetActiveObject("MSProject.Application")
+            rot = GetActiveObject("MSProject.Application")
         Catch
         End Try
         If rot IsNot Nothing Then

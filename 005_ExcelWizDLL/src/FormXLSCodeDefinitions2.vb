@@ -57,7 +57,7 @@ Public Class FormXLSCodeDefinitions2
 
     Public Sub Getgraphicsandsetcontrols()
         Getbitmapnames()
-        CurrentCodesGetSet(WizLibrary.LibraryManage.ArrayType.Getvalues)
+        CurrentCodesGetSet(1)
         NormalizeAndPack()
         LoadGridFromArrays()
         PopulateCodeSetsCombo()
@@ -109,7 +109,7 @@ Public Class FormXLSCodeDefinitions2
             Exit Sub
         End If
         mLastCodeSetIndex = CBCodeSets.SelectedIndex
-        FilterGetSetGet(xLibrary.Getvalues, libname)
+        FilterGetSetGet(1, libname)
         NormalizeAndPack()
         LoadGridFromArrays()
     End Sub
@@ -690,7 +690,7 @@ Public Class FormXLSCodeDefinitions2
         GetValuesFromForm()
         ' Only OK stores the arrays through CurrentCodesGetSet. Cancel returns to the wizard
         ' without that call.
-        CurrentCodesGetSet(WizLibrary.LibraryManage.ArrayType.Setvalues)
+        CurrentCodesGetSet(2)
         ShowNextXLSForm(FormXLSWizardSwimLanex, Me)
     End Sub
 

@@ -401,7 +401,7 @@ Partial Public Module XLSCommonFunctions
         Return False
     End Function
 
-    Public Function Getregistrysetting(ByRef keyname As String, ByRef defaultvalue As String) As String
+    Public Function Getregistrysetting(ByRef keyname As String, Optional ByRef defaultvalue As String = "") As String
         fnname = "getregistrysetting"
         Getregistrysetting = GetSetting("milestones", "cyvovex", keyname, defaultvalue)
     End Function

@@ -13,7 +13,7 @@ Partial Public Module MPCAltezo
         Try
             Dim scheduleSymbolType As Integer
 
-            iShowNotesOnSchedule = Getregistrysettinginteger("ishownotesonschedule", 0)
+            iShowNotesOnSchedule = Getregistrysettinginteger("iShowNotesOnSchedule", 0)
             Dim staggerSetting As Integer = Getregistrysettinginteger("iStaggerSymbolNotes", "0")
             Dim connectorSetting As Integer = Getregistrysettinginteger("SymbolNoteConnector", "-1")
 

@@ -467,7 +467,7 @@ Partial Public Module MPCAltezo
     End Function
 
     Public Sub SetTheStartAndEndDatesAfterMakingSchedule(ByVal ObjProject As Microsoft.Office.Interop.MSProject.Project, ByVal ObjMilestones As Object)
-        ResetDates = Getregistrysettinginteger("Resetdates", 0)
+        ResetDates = Getregistrysettinginteger("ResetDates", 0)
 
         'following is Greek to me, but used to work, so I'll not mess with it
         'no longer sure the ResetDates is needed here

@@ -175,7 +175,7 @@ Partial Public Module MPCMain
                 bIsFileXML = False
             End If
 
-            regname = "ioverridetitle"
+            regname = "iOverrideTitle"
             temp = "1"
             MPCWizMain.iOverrideTitle = Getregistrysettinginteger(regname, temp)
 
@@ -387,7 +387,7 @@ Partial Public Module MPCMain
             temp = "none"
             Graph2Type = Getregistrysetting(regname, temp)
 
-            regname = "ishowbaseline"
+            regname = "iShowBaseline"
             temp = 0
             iShowBaseline = Getregistrysettinginteger(regname, temp)
 

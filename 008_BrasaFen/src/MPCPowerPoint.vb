@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports System.IO
 Imports System.Threading
 
-Public Module MPCPowerPoint
+Module MPCPowerPoint
 
     Public objPowerPointApplication As Microsoft.Office.Interop.PowerPoint.Application
 

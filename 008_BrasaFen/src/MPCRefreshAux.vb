@@ -21,7 +21,7 @@ Module MPCRefreshAux
             foundrefreshData As String
 
         Call Getcustomconstructsettings()
-        MPCRefreshMain.AppendFlag = Getregistrysetting("appendflag", "none")
+        MPCRefreshMain.AppendFlag = Getregistrysetting("AppendFlag", "none")
         MPCRefreshMain.IAppendMergeMode = GetregistrysettingInteger("iAppendMergeMode", 0)
         MPCRefreshMain.AppendSymbologyRowNumberfield = FixedUpText(Getregistrysetting("AppendSymbologyRowNumberfield", "number1") & "")
         'note Append Symbology Row Number field must NOT be imported fields or Action control links in auto-added rows will be messed up

@@ -93,12 +93,12 @@ Partial Public Module MPCRefreshMain
 		nTextOtherSymbols = 0
 		iReportInactiveTasks = Getregistrysettinginteger("iReportInactiveTasks", CStr(0))
 		iLeaveSchedulesOpen = Getregistrysettinginteger("iLeaveSchedulesOpen", CStr(0))
-		MPCMain.ProjectInterfaceType = Getregistrysetting("ProjectInterfaceType", "build")
-		refreshsymbolnotes = CInt(Getregistrysetting("refreshnotes", "none"))
+		MPCMain.ProjectInterfaceType = Getregistrysetting("projectinterfacetype", "build")
+		refreshsymbolnotes = CInt(Getregistrysetting("refreshnotes", CStr(0)))
 		iRefreshSymbolText = CInt(Getregistrysetting("iRefreshSymbolText", CStr(0)))
 		ResetDates = CInt(Getregistrysetting("ResetDates", CStr(0)))
 		RefreshAllColumns = CInt(Getregistrysetting("RefreshAllColumns", CStr(0)))
-		AppendNewTasks = CInt(Getregistrysetting("iAppendtasks", CStr(0)))
+		AppendNewTasks = CInt(Getregistrysetting("iAppendTasks", CStr(0)))
 		MPCWizMain.icriticaltasksRed = CInt(Getregistrysetting("icriticaltasksred", CStr(0)))
 		MPCWizMain.icriticaltasksRed = 0
 		iReportTasksNotTagged = CInt(Getregistrysetting("IReportTasksNotTagged", CStr(0)))
@@ -124,7 +124,7 @@ Partial Public Module MPCRefreshMain
 		iReportProjectTasksNotMatched = CInt(Getregistrysetting("iReportProjectTasksNotMatched", CStr(0)))
 		iRefreshOnlyVisibleTasks = CInt(Getregistrysetting("IRefreshOnlyVisibleTasks", CStr(0)))
 		RefreshAllColumns = CInt(Getregistrysetting("RefreshAllColumns", CStr(0)))
-		iRefreshSymbolText = CInt(Getregistrysetting("IRefreshSymbolText", CStr(0)))
+		iRefreshSymbolText = CInt(Getregistrysetting("iRefreshSymbolText", CStr(0)))
 		iReportExceptions = CInt(Getregistrysetting("IReportExceptions", CStr(0)))
 		MPCWizMain.highlightchangeddates = CInt(Getregistrysetting("highlightchangeddates", CStr(0)))
 		If CDbl(Getregistrysetting("handleslips", CStr(1))) = 0 Then
@@ -136,7 +136,7 @@ Partial Public Module MPCRefreshMain
 		MPCWizMain.FinishSymbolTextLine2 = Getregistrysetting("FinishSymbolTextLine2", "none")
 		MPCWizMain.FinishSymbolTextLine3 = Getregistrysetting("FinishSymbolTextLine3", "none")
 		MPCWizMain.StartSymbolTextLine1 = Getregistrysetting("StartSymbolTextLine1", "none")
-		MPCWizMain.StartSymbolTextLine2 = Getregistrysetting("StartsymbolTextLine2", "none")
+		MPCWizMain.StartSymbolTextLine2 = Getregistrysetting("StartSymbolTextLine2", "none")
 		MPCWizMain.StartSymbolTextLine3 = Getregistrysetting("StartSymbolTextLine3", "none")
 		MPCWizMain.StartSymbolNoteField = Getregistrysetting("StartSymbolNoteField", "none")
 		MPCWizMain.FinishSymbolNoteField = Getregistrysetting("FinishSymbolNoteField", "none")

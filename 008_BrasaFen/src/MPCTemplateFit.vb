@@ -239,7 +239,7 @@ Public Module MPCTemplateFit
             If bIsFileXML Then
                 ' This signature depends only on the stored file settings, so reloading the same
                 ' files reuses the cached profile.
-                Return "xml|" & Getregistrysetting("P6XMLFileName", "") & "|" & Getregistrysetting("ProjectXML", "")
+                Return "xml|" & Getregistrysetting("P6XMLFileName", "") & "|" & Getregistrysetting("Projectxml", "")
             End If
             If ObjProject Is Nothing Then Return "live|none"
             Return "live|" & ObjProject.FullName & "|" & CStr(ObjProject.Tasks.Count)

@@ -381,7 +381,7 @@ Public Module MPCWizFns
 
     Public Sub RecomputeDateRanges(ByVal ObjMilestones As Object)
         ' The setting defaults to 0, so refreshes keep the existing range unless it is set to 1.
-        ResetDates = Getregistrysettinginteger("resetdates", "0")
+        ResetDates = Getregistrysettinginteger("ResetDates", "0")
 
         ' If this is an update then the date range is kept unless the registry setting says otherwise
         If InStr(LCase(ProjectInterfaceType), "refresh") > 0 AndAlso ResetDates <> 1 Then Exit Sub

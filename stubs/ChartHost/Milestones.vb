@@ -449,14 +449,19 @@ Namespace ChartHost
             Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         End Function
 
-        ' Project files the chart was built from get nicknames A, B, C... in the order first used.
+        ' A project file the chart is built from joins its refresh list under the nickname the build
+        ' tags symbols with (setting nicknameforbuild, as the tags hold it: lower case, no spaces), else p1, p2...
         Public Function SetLastUsedMPPFile(p As Object) As Integer
             Dim f As String = CStr(p)
             Dim fromSetting As String = Interaction.GetSetting("milestones", "cyvovex", f, "")
             If fromSetting <> "" Then f = fromSetting
             Misc("LastUsedMPPFile", f)
             Dim list As Bag = Scope("projectrefreshlist")
-            If f <> "" AndAlso Not list.ContainsKey(f) Then list(f) = ChrW(AscW("A"c) + list.Count)
+            If f <> "" AndAlso Not list.ContainsKey(f) Then
+                Dim nick As String = LCase(Interaction.GetSetting("milestones", "cyvovex", "nicknameforbuild", "")).Replace(" ", "")
+                If nick = "" OrElse nick = "none" Then nick = "p" & (list.Count + 1)
+                list(f) = nick
+            End If
             Return 1
         End Function
         Public Function GetProjectRefreshList() As String

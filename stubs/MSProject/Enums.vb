@@ -361,3 +361,30 @@ Public Enum PjStatusType
     pjFutureTask = 3
     pjNoData = 4
 End Enum
+
+Public Enum PjProjectType
+    pjProjectTypeNonEnterprise = 0
+    pjProjectTypeEnterpriseCheckedOut = 1
+    pjProjectTypeEnterpriseReadOnly = 2
+End Enum
+
+Public Enum PjCalculation
+    pjManual = 0
+    pjAutomatic = -1
+End Enum
+
+Public Enum PjBarEndShape
+    pjNone = 0
+    pjDiamond = 1
+End Enum
+
+Public Enum PjBarType
+    pjSolid = 0
+    pjFramed = 1
+    pjDashed = 2
+End Enum
+
+Public Enum PjColor
+    pjBlack = 0
+    pjRed = 1
+End Enum

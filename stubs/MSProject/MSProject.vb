@@ -205,6 +205,10 @@ Public Class Cell
     Public Property Task As Task
 End Class
 
+Public Class Window
+    Public Property Visible As Boolean = True
+End Class
+
 ''' <summary>Shapes in a project's report (declared by the code, not used).</summary>
 Public Class ShapeRange
 End Class
@@ -292,9 +296,10 @@ Public Class Application
 
     Public Sub New()
         MSProjectApp.Current = Me
+        Windows.Items.Add(New Window)
         Try
             ' Helper A's running-object table, so that GetObject(, "MSProject.Application") finds this one.
-            Dim rot As Type = Type.GetType("RunningObjects, ChartHost")
+            Dim rot As Type = Type.GetType("ChartHost.RunningObjects, ChartHost")
             If rot IsNot Nothing Then rot.InvokeMember("Register", BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.Static, Nothing, Nothing, New Object() {"MSProject.Application", Me})
         Catch
         End Try
@@ -358,7 +363,10 @@ Public Class Application
         Return True
     End Function
 
-    Public Function FileOpen(Optional Name As Object = Nothing, Optional [ReadOnly] As Object = Nothing) As Boolean
+    Public Function FileOpen(Optional Name As Object = Nothing, Optional [ReadOnly] As Object = Nothing, Optional Merge As Object = Nothing,
+                             Optional TaskInformation As Object = Nothing, Optional Table As Object = Nothing, Optional Sheet As Object = Nothing,
+                             Optional NoAuto As Object = Nothing, Optional UserID As Object = Nothing, Optional DatabasePassWord As Object = Nothing,
+                             Optional FormatID As Object = Nothing, Optional Map As Object = Nothing, Optional openPool As Object = Nothing) As Boolean
         Return FileOpenEx(Name, [ReadOnly])
     End Function
 
@@ -459,6 +467,86 @@ Public Class Application
     Public Sub OutlineShowAllTasks()
     End Sub
 
+    Public Sub OutlineShowSubTasks()
+    End Sub
+
+    Public Property Calculation As Object = PjCalculation.pjAutomatic
+    Public ReadOnly Property Windows As New ItemList(Of Window)
+
+    ''' <summary>Finds the first task of the front project after the active one (from the top when Next is
+    ''' False) whose field equals Value ("", "=", "equals") or contains it ("contains"), and makes it the active
+    ''' cell. False when none does.</summary>
+    Public Function Find(Field As Object, Test As Object, Value As Object, Optional [Next] As Object = Nothing, Optional MatchCase As Object = Nothing,
+                         Optional FieldOperation As Object = Nothing, Optional Test2 As Object = Nothing, Optional Value2 As Object = Nothing) As Boolean
+        If Front Is Nothing Then Return False
+        Dim start As Integer = 0
+        If [Next] IsNot Nothing AndAlso CBool([Next]) AndAlso Front.Picked IsNot Nothing AndAlso Front.Picked.Count = 1 Then start = Front.AllTasks.IndexOf(Front.Picked(0)) + 1
+        Dim cmp As StringComparison = If(MatchCase IsNot Nothing AndAlso CBool(MatchCase), StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
+        For i As Integer = start To Front.AllTasks.Count - 1
+            Dim v As String = Convert.ToString(Front.AllTasks(i).ValueOf(CStr(Field)))
+            Dim hit As Boolean = If(LCase(CStr(Test)) = "contains", v.IndexOf(CStr(Value), cmp) >= 0, String.Equals(v, CStr(Value), cmp))
+            If hit Then
+                Front.Picked = New List(Of Task) From {Front.AllTasks(i)}
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    ''' <summary>Recalculates the front project: its summary tasks span their children again.</summary>
+    Public Sub CalculateProject()
+        If Front IsNot Nothing Then MspdiFile.RollUp(Front)
+    End Sub
+
+    Public Sub AppMaximize()
+    End Sub
+
+    ''' <summary>The view commands below change only how Project draws the project, which the stand-in does not.</summary>
+    Public Function TableEdit(Name As Object, TaskTable As Object, Optional Create As Object = Nothing, Optional OverwriteExisting As Object = Nothing,
+                              Optional NewName As Object = Nothing, Optional FieldName As Object = Nothing, Optional NewFieldName As Object = Nothing,
+                              Optional Title As Object = Nothing, Optional Width As Object = Nothing, Optional Align As Object = Nothing,
+                              Optional ShowInMenu As Object = Nothing, Optional LockFirstColumn As Object = Nothing, Optional DateFormat As Object = Nothing,
+                              Optional RowHeight As Object = Nothing, Optional ColumnPosition As Object = Nothing, Optional AlignTitle As Object = Nothing) As Boolean
+        Return True
+    End Function
+
+    Public Function TableApply(Name As Object) As Boolean
+        Return True
+    End Function
+
+    Public Function TimescaleEdit(Optional a1 As Object = Nothing, Optional a2 As Object = Nothing, Optional a3 As Object = Nothing, Optional a4 As Object = Nothing,
+                                  Optional a5 As Object = Nothing, Optional a6 As Object = Nothing, Optional a7 As Object = Nothing, Optional a8 As Object = Nothing,
+                                  Optional a9 As Object = Nothing, Optional a10 As Object = Nothing, Optional a11 As Object = Nothing, Optional a12 As Object = Nothing,
+                                  Optional a13 As Object = Nothing, Optional a14 As Object = Nothing, Optional a15 As Object = Nothing, Optional a16 As Object = Nothing,
+                                  Optional a17 As Object = Nothing, Optional a18 As Object = Nothing, Optional a19 As Object = Nothing, Optional a20 As Object = Nothing,
+                                  Optional a21 As Object = Nothing) As Boolean
+        Return True
+    End Function
+
+    Public Function GanttBarFormat(Optional TaskID As Object = Nothing, Optional GanttStyle As Object = Nothing, Optional StartShape As Object = Nothing,
+                                   Optional StartType As Object = Nothing, Optional StartColor As Object = Nothing, Optional MiddleShape As Object = Nothing,
+                                   Optional MiddlePattern As Object = Nothing, Optional MiddleColor As Object = Nothing, Optional EndShape As Object = Nothing,
+                                   Optional EndType As Object = Nothing, Optional EndColor As Object = Nothing, Optional LeftText As Object = Nothing,
+                                   Optional RightText As Object = Nothing, Optional TopText As Object = Nothing, Optional BottomText As Object = Nothing,
+                                   Optional InsideText As Object = Nothing, Optional Reset As Object = Nothing, Optional ProjectName As Object = Nothing) As Boolean
+        Return True
+    End Function
+
+    Public Function GanttBarStyleEdit(Optional Item As Object = Nothing, Optional Create As Object = Nothing, Optional Name As Object = Nothing,
+                                      Optional StartShape As Object = Nothing, Optional StartType As Object = Nothing, Optional StartColor As Object = Nothing,
+                                      Optional MiddleShape As Object = Nothing, Optional MiddleColor As Object = Nothing, Optional MiddlePattern As Object = Nothing,
+                                      Optional EndShape As Object = Nothing, Optional EndType As Object = Nothing, Optional EndColor As Object = Nothing,
+                                      Optional ShowFor As Object = Nothing, Optional Row As Object = Nothing, Optional From As Object = Nothing,
+                                      Optional [To] As Object = Nothing, Optional BottomText As Object = Nothing, Optional TopText As Object = Nothing,
+                                      Optional LeftText As Object = Nothing, Optional RightText As Object = Nothing, Optional InsideText As Object = Nothing) As Boolean
+        Return True
+    End Function
+
+    Public Function ZoomTimescale(Optional Duration As Object = Nothing, Optional Entire As Object = Nothing, Optional Selection As Object = Nothing,
+                                  Optional Reset As Object = Nothing) As Boolean
+        Return True
+    End Function
+
     Public Function ViewApply(Optional Name As Object = Nothing, Optional SinglePane As Object = Nothing, Optional Toggle As Object = Nothing) As Boolean
         If Front IsNot Nothing AndAlso Name IsNot Nothing Then Front.CurrentView = CStr(Name)
         Return True
@@ -503,6 +591,11 @@ Public Class Project
     Public Property CurrentGroup As Object = "No Group"
     Public Property ResourcePoolName As Object = ""
     Public Property ProjectSummaryTask As Task
+    Public Property Type As Object = PjProjectType.pjProjectTypeNonEnterprise
+    Public Property AutoCalcCosts As Object = True
+    Public Property AutoSplitTasks As Object = True
+    Public ReadOnly Property Version As String = "16.0"
+    Public ReadOnly Property Windows As New ItemList(Of Window)
     Public ReadOnly Property OutlineCodes As New OutlineCodes
     Public ReadOnly Property Subprojects As New Subprojects
     Public ReadOnly Property Calendar As New Calendar({2, 3, 4, 5, 6})
@@ -514,6 +607,26 @@ Public Class Project
             Return MSProjectApp.Current
         End Get
     End Property
+
+    Public Sub New()
+        Windows.Items.Add(New Window)
+    End Sub
+
+    Public ReadOnly Property Parent As Application
+        Get
+            Return Application
+        End Get
+    End Property
+
+    Public ReadOnly Property ActiveSelection As Selection
+        Get
+            Return Application.ActiveSelection
+        End Get
+    End Property
+
+    Public Sub Activate()
+        Application.Front = Me
+    End Sub
 
     Public ReadOnly Property Path As String
         Get

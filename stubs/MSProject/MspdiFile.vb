@@ -121,6 +121,17 @@ Friend Module MspdiFile
         Next
     End Sub
 
+''' <summary>Summary tasks span their subtasks again, from the deepest outline level up.</summary>
+    Friend Sub RollUp(p As Project)
+        For Each t As Task In p.AllTasks.OrderByDescending(Function(x) CInt(x.OutlineLevel))
+            Dim kids = p.AllTasks.Where(Function(x) x.ParentTask Is t AndAlso IsDate(x.Start) AndAlso IsDate(x.Finish)).ToList()
+            If kids.Count = 0 Then Continue For
+            t.Summary = True
+            t.Start = kids.Min(Function(x) CDate(x.Start))
+            t.Finish = kids.Max(Function(x) CDate(x.Finish))
+        Next
+    End Sub
+
     Private Sub Fill(h As FieldHolder, x As XElement, fieldNames As Dictionary(Of String, String))
         Dim ns As XNamespace = x.Name.Namespace
         For Each c As XElement In x.Elements()

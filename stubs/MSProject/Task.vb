@@ -296,6 +296,8 @@ Public Class Task
     Public Property Work As Object = 0
     Public Property WorkVariance As Object = 0
     Public Property Active As Object = True
+    Public Property StatusIndicator As Object = 0
+    Public Property TaskCalendar As Object = "None"
 End Class
 
 ''' <summary>An assignment of a resource to a task (an interface, as the code converts a Task variable to it).</summary>

@@ -271,10 +271,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public Function AddPicture(FileName As String, LinkToFile As Microsoft.Office.Core.MsoTriState, SaveWithDocument As Microsoft.Office.Core.MsoTriState,
                                    Left As Single, Top As Single, Optional Width As Single = -1, Optional Height As Single = -1) As Shape
-            Dim sh As New Shape With {.FileName = FileName, .Left = Left, .Top = Top, .Pres = Pres}
+            Dim sh As New Shape With {.FileName = FileName.Replace("\"c, Path.DirectorySeparatorChar), .Left = Left, .Top = Top, .Pres = Pres}
             If Width < 0 OrElse Height < 0 Then
                 ' The picture's own size, in points at 96 pixels an inch.
-                Using img As Image = Image.FromFile(FileName)
+                ' A Windows path (backslashes) is read as the same path with slashes.
+                Using img As Image = Image.FromFile(FileName.Replace("\"c, Path.DirectorySeparatorChar))
                     Width = img.Width * 0.75F : Height = img.Height * 0.75F
                 End Using
             End If

@@ -1,7 +1,6 @@
 Imports Microsoft.Office.Interop
 Imports BrasaFen.MPCMain
 
-Namespace BrasaFen
 Partial Public Module MPCWizFns
     ''' <summary>
     ''' Fills the registry-chosen column (1 to 20) of the milestone chart from the active schedule.
@@ -280,4 +279,3 @@ Partial Public Module MPCWizFns
 
     End Function
 End Module
-End Namespace

@@ -2,10 +2,7 @@ Imports BrasaFen
 Imports MSProject = Microsoft.Office.Interop.MSProject
 Imports System.IO
 
-Namespace BrasaFen
 Partial Public Module MPCWizFns
-    Public Const NoteConnectorCount As Integer = 16
-    Private mConnectorImages As List(Of Image)
     Public Sub ToolboxConnectorLoadImages(ByVal height As Integer, ByVal ObjMilestones As Object)
         Dim imgs As New List(Of Image)()
         Dim img As Image
@@ -274,4 +271,3 @@ Partial Public Module MPCWizFns
         End Try
     End Sub
 End Module
-End Namespace

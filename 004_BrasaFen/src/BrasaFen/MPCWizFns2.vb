@@ -16,7 +16,6 @@ Imports BrasaFen.MPCFormsA
 Imports Microsoft.Win32
 Imports System.Windows.Forms
 
-Namespace BrasaFen
 
 Module MPCWizFns2
 
@@ -159,4 +158,3 @@ Module MPCWizFns2
     End Function
 
 End Module
-End Namespace

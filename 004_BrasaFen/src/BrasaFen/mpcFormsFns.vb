@@ -1,38 +1,7 @@
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Interop.MSProject
 
-Namespace BrasaFen
 Partial Public Module MPCFormsFns
-    Public enterprisefieldsonlist As Boolean
-    Public bMainFieldList As Boolean
-    Public bAllFieldsSet As Boolean
-    ''' <summary>
-    ''' Holds the highest used index into enterprisefields, not a count. -1 means no enterprise
-    ''' fields, and 0 means exactly one.
-    ''' </summary>
-    Public enterprisefieldcount As Integer
-    Public nEnterpriseCostFields As Integer
-    Public nEnterpriseDateFields As Integer
-    Public nEnterpriseDurationFields As Integer
-    Public nEnterpriseFlagFields As Integer
-    Public nEnterpriseNumberFields As Integer
-    Public nEnterpriseTextFields As Integer
-    Public objproject As MSProject.Project
-    Public fieldnamelist(), fieldlist(), fieldlistlc(), enterprisefields() As String
-    Public enterprisecontants() As Long
-    Public enterprisefieldtype() As String
-    Public EnterpriseCostFieldConstants() As Long
-    Public EnterpriseDateFieldConstants() As Long
-    Public EnterpriseDurationFieldConstants() As Long
-    Public EnterpriseFlagFieldConstants() As Long
-    Public EnterpriseNumberFieldConstants() As Long
-    Public EnterpriseTextFieldConstants() As Long
-    Public EnterpriseCostFieldNames() As String
-    Public EnterpriseDateFieldNames() As String
-    Public EnterpriseDurationFieldNames() As String
-    Public EnterpriseFlagFieldNames() As String
-    Public EnterpriseNumberFieldNames() As String
-    Public EnterpriseTextFieldNames() As String
     ''' <summary>
     ''' Returns False for fields kept out of the pick list. Matching is case-insensitive: first by
     ''' substring anywhere in the name, then by exact whole name in the Select below.
@@ -510,4 +479,3 @@ Partial Public Module MPCFormsFns
 
 
 End Module
-End Namespace

@@ -3,7 +3,6 @@ Imports System.Drawing
 Imports Microsoft.Office.Interop.MSProject
 Imports BrasaFen
 
-Namespace MilesProjMPC
 
 Partial Public Module MPCFormsFns
 
@@ -397,4 +396,3 @@ Partial Public Module MPCFormsFns
 
 End Module
 
-End Namespace
