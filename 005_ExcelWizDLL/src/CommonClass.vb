@@ -56,6 +56,11 @@ Public Class CommonClass
         TakeExcel(xlApp)
         bRefreshMode = False
         EnsureMainWindow()
+        ' The start's "Preparing the wizard..." box goes once the main window is up.
+        AddHandler FormXLSMainWindowx.Shown, Sub()
+                                                 If mStartupBox IsNot Nothing AndAlso Not mStartupBox.IsDisposed Then mStartupBox.Close()
+                                                 mStartupBox = Nothing
+                                             End Sub
     End Sub
 
 End Class
