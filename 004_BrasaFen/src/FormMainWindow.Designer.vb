@@ -37,6 +37,7 @@ Partial Class FormMainWindow
         Me.FlagLabel = New System.Windows.Forms.Label()
         Me.CBFlagged = New System.Windows.Forms.ComboBox()
         Me.WIZBUTTONRELOAD = New System.Windows.Forms.Button()
+        Me.BTNP6Filter = New System.Windows.Forms.Button()
         Me.Panel2 = New System.Windows.Forms.Panel()
         Me.WIZCANCELBUTTON = New System.Windows.Forms.Button()
         Me.GroupBox4.SuspendLayout()
@@ -171,6 +172,16 @@ Partial Class FormMainWindow
         Me.WIZBUTTONRELOAD.UseVisualStyleBackColor = True
         Me.WIZBUTTONRELOAD.Visible = False
         '
+        'BTNP6Filter
+        '
+        Me.BTNP6Filter.Location = New System.Drawing.Point(440, 43)
+        Me.BTNP6Filter.Name = "BTNP6Filter"
+        Me.BTNP6Filter.Size = New System.Drawing.Size(200, 26)
+        Me.BTNP6Filter.TabIndex = 5
+        Me.BTNP6Filter.Text = "Filter P6 activities"
+        Me.BTNP6Filter.UseVisualStyleBackColor = True
+        Me.BTNP6Filter.Visible = False
+        '
         'GroupBox1
         '
         Me.GroupBox1.Controls.Add(Me.TagWithLabel)
@@ -178,6 +189,7 @@ Partial Class FormMainWindow
         Me.GroupBox1.Controls.Add(Me.FlagLabel)
         Me.GroupBox1.Controls.Add(Me.CBFlagged)
         Me.GroupBox1.Controls.Add(Me.WIZBUTTONRELOAD)
+        Me.GroupBox1.Controls.Add(Me.BTNP6Filter)
         Me.GroupBox1.Location = New System.Drawing.Point(12, 12)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Size = New System.Drawing.Size(657, 80)
@@ -243,6 +255,7 @@ Partial Class FormMainWindow
     Friend WithEvents FlagLabel As System.Windows.Forms.Label
     Friend WithEvents CBFlagged As System.Windows.Forms.ComboBox
     Friend WithEvents WIZBUTTONRELOAD As System.Windows.Forms.Button
+    Friend WithEvents BTNP6Filter As System.Windows.Forms.Button
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents WIZCANCELBUTTON As System.Windows.Forms.Button
 End Class

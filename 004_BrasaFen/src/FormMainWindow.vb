@@ -18,6 +18,7 @@ Partial Public Class FormMainWindow
             Addenterprisefieldstolist()
             CBTagWith.Text = GetFullUpperCaseText(Getregistrysetting("projectrefreshvariable", "uniqueid"), "UniqueID")
             Addenterprisefieldstoflaglist()
+            BTNP6Filter.Visible = bIsFileP6XML
             ' XML sources open on the built-in chart types page (InitializeMainDialogBox).
             If bIsFileXML Then
                 WhichMain = "builtin"
@@ -90,6 +91,13 @@ Partial Public Class FormMainWindow
         If mLoading Then Exit Sub
         SelectionFlag = CBFlagged.Text
         Saveregistrysetting("SelectionFlag", SelectionFlag)
+    End Sub
+
+    ''' <summary>
+    ''' The P6 activity filter (FormP6Filter) for the P6 builds.
+    ''' </summary>
+    Private Sub BTNP6Filter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNP6Filter.Click
+        FormP6Filter.Show()
     End Sub
 
     Private Sub WIZBUTTONRELOAD_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles WIZBUTTONRELOAD.Click

@@ -54,7 +54,6 @@ Public Module MPCFormsRefresh
     Public RefreshDependentSymbols As Integer
     Public RefreshAllColumns As Integer
     Public ResetDates As Integer
-    Public refreshfilename As String
     Public iReportExceptions As Integer
     Public AppendNewTasks As Integer
 

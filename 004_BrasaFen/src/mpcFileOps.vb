@@ -1136,9 +1136,9 @@ fini:
                 ' An application object already held is reused; a new one is made only when none
                 ' is held.
                 If MicrosoftProjectObject Is Nothing Then
-                    ' create the Project application from its CLSID; if that yields nothing,
+                    ' create the Project application from its class (ProgID); if that yields nothing,
                     ' fall back to the resilient CreateObject path
-                    MicrosoftProjectObject = CType(Activator.CreateInstance(Runtime.InteropServices.Marshal.GetTypeFromCLSID(New Guid("36D27C48-A1E8-11D3-BA55-00C04F72F325"))), MSProject.Application)
+                    MicrosoftProjectObject = CType(Activator.CreateInstance(GetTypeFromProgID("MSProject.Application")), MSProject.Application)
                     Waitloop(6)
                     If MicrosoftProjectObject Is Nothing Then
                         Try

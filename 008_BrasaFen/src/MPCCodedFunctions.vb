@@ -587,7 +587,7 @@ bypass:
                 Case 1         ' restores  the last codes input values and associated group settings 
 
                     ' get the codes
-                    pastr = Getregistrysetting("currentcodedcodes", " ") ' this is the name of what is being saved
+                    pastr = Getregistrysetting("currentcodedcodes", "0") ' this is the name of what is being saved
                     Pae = Split(pastr, ",")
                     ' Each of the six "currentcoded..." keys carries its own count at index 0, and
                     ' each block fills only as many slots as its own count says.

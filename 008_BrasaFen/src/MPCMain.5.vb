@@ -197,7 +197,7 @@ Partial Public Module MPCMain
                 End If
             Catch ex As Exception
 
-                Logthis2("E3", "SetDateHeadingNew")
+                Logerrormessage("E3", "SetDateHeadingNew")
 
             End Try
         End If

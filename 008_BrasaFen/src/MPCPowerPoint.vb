@@ -488,7 +488,7 @@ leavepptloop:
         Try
             ' An already running PowerPoint is reused first, so the presentation the user has open
             ' is the one slides can be inserted into.
-            pptApplication = Marshal.GetActiveObject("PowerPoint.Application")
+            pptApplication = GetActiveObject("PowerPoint.Application")
         Catch ex As Exception
             pptApplication = Nothing
 

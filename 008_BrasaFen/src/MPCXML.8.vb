@@ -294,7 +294,7 @@ CleanupAndEnd:
         Try
             Dim lastTask As Integer
             ' For other files, an unreadable count gives 0 and nothing is plotted.
-            If bIsFileP6XML Then lastTask = XMLnumberoftasks Else lastTask = SmartStringToInt(ObjMilestones.milesXMLGetNumberOfTasks, 0)
+            If bIsFileP6XML Then lastTask = XMLnumberoftasks Else lastTask = SmartStringToInt(ObjMilestones.milesXMLGetNumberOfTasks, 0) - 1
             For i As Integer = 1 To lastTask
                 Dim nTaskName As String = ""
                 Dim nOutline As Integer = 1
@@ -309,9 +309,10 @@ CleanupAndEnd:
                     ' below get no marker.
                     notSummary = xmlISsummary(i)
                 Else
-                    nTaskName = CStr(ObjMilestones.milesxmlgetname(i)) & ""
-                    nOutline = SmartStringToInt(ObjMilestones.milesxmlgetoutlinelevel(i), 1)
-                    sFinish = ObjMilestones.milesxmlgetfinish(i)
+                    ' The host's task i + 1 fills row i of the arrays that GetTaskValuexml reads (XMLGetFields).
+                    nTaskName = CStr(ObjMilestones.milesxmlgetname(i + 1)) & ""
+                    nOutline = SmartStringToInt(ObjMilestones.milesxmlgetoutlinelevel(i + 1), 1)
+                    sFinish = ObjMilestones.milesxmlgetfinish(i + 1)
                     notSummary = (GetTaskValuexml(i, "issummary", ObjMilestones) = "True")
                 End If
                 If Len(nTaskName) >= 1 AndAlso nOutline <= useroutlinelevel Then

@@ -122,16 +122,17 @@ Partial Public Module MPCXml
                 ' With no tasks, nothing is written and currentrow stays unchanged.
                 If numtasks < 1 Then Exit Sub
 
-                For xmltaskno = 1 To numtasks
+                ' The host's task xmltaskno + 1 fills row xmltaskno of the arrays that GetTaskValuexml reads (XMLGetFields).
+                For xmltaskno = 1 To numtasks - 1
 
-                    taskoutlinelevel = SmartStringToInt(.milesxmlgetoutlinelevel(xmltaskno), 1)
-                    tasklink = CStr(.milesxmlgetname(xmltaskno))
+                    taskoutlinelevel = SmartStringToInt(.milesxmlgetoutlinelevel(xmltaskno + 1), 1)
+                    tasklink = CStr(.milesxmlgetname(xmltaskno + 1))
                     If Len(tasklink) < 1 Then GoTo altpointnextin
                     ' tasksstart receives the finish date and tasksfinish the start date; every
                     ' finish symbol below is placed at tasksstart, and the summary bar starts at
                     ' tasksfinish.
-                    tasksstart = CStr(.milesxmlgetfinish(xmltaskno))
-                    tasksfinish = CStr(.milesxmlgetstart(xmltaskno))
+                    tasksstart = CStr(.milesxmlgetfinish(xmltaskno + 1))
+                    tasksfinish = CStr(.milesxmlgetstart(xmltaskno + 1))
                     fixoutline = "0"
 
                     ' The chosen outline level is held at 1 or more, so top-level tasks always

@@ -26,7 +26,7 @@ Partial Public Module MPCXml
                 If bIsFileP6XML Then
                     numberOfTasks = XMLnumberoftasks
                 Else
-                    numberOfTasks = SmartStringToInt(.milesXMLGetNumberOfTasks, 0)
+                    numberOfTasks = SmartStringToInt(.milesXMLGetNumberOfTasks, 0) - 1
                 End If
 
 
@@ -42,9 +42,10 @@ Partial Public Module MPCXml
                         curoutlinelevel = xmlOutlineLevel(i)
                         finish = CStr(xmlFinishDate(i))
                     Else
-                        TaskName = (.milesxmlgetname(i)) & ""
-                        curoutlinelevel = SmartStringToInt(.milesxmlgetoutlinelevel(i), 1)
-                        finish = (.milesxmlgetfinish(i))
+                        ' The host's task i + 1 fills row i of the arrays that GetTaskValuexml reads (XMLGetFields).
+                        TaskName = (.milesxmlgetname(i + 1)) & ""
+                        curoutlinelevel = SmartStringToInt(.milesxmlgetoutlinelevel(i + 1), 1)
+                        finish = (.milesxmlgetfinish(i + 1))
                     End If
 
                     ' Tasks without a name take no row, so currentrow counts only the tasks shown,

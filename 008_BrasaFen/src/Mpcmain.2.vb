@@ -1894,9 +1894,9 @@ getoutofselectcase:
                         End If
                     Next
 
-                    Logthis2("calling setdateheadings", "MakeMPChart")
+                    Logthis("calling setdateheadings", "MakeMPChart", tmpObject)
 
-                    Logthis2("after setdateheadings", "MakeMPChart")
+                    Logthis("after setdateheadings", "MakeMPChart", tmpObject)
                 End If
 
                 ' Restores the logarithmic view saved before the build. This line is reached only

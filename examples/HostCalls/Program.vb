@@ -38,8 +38,7 @@ Module Program
         host.Makeschedule(project.ActiveProject, chart)
         Show(chart, "after Makeschedule")
 
-        ' The user names the file p1 in the chart's refresh list, moves a finish in Project and saves.
-        If CStr(chart.GetProjectRefreshList()).StartsWith("<A>") Then chart.Scopes("projectrefreshlist")(projectFile) = "p1"
+        ' The chart's refresh list names the file by the nickname of the build; the user moves a finish in Project and saves.
         project.ActiveProject.Tasks("Installation").Finish = #4/17/2026 5:00:00 PM#
         project.FileSave()
         host.Refreshmulti(project, project.ActiveProject, chart)

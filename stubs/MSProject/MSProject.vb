@@ -85,9 +85,27 @@ End Class
 
 Public Class Tasks
     Inherits ItemList(Of Task)
+    Friend Owner As Project
+
     Friend Sub New(list As IEnumerable(Of Task))
         Items.AddRange(list)
     End Sub
+
+    ''' <summary>A new task of the project, at the end or before the task with ID Before; the tasks are numbered
+    ''' again.</summary>
+    Public Function Add(Optional Name As Object = Nothing, Optional Before As Object = Nothing) As Task
+        Dim uid As Integer = If(Owner.AllTasks.Count = 0, 0, Owner.AllTasks.Max(Function(t) CInt(t.UniqueID))) + 1
+        Dim task As New Task With {.Owner = Owner, .Name = If(Name, ""), .UniqueID = uid, .OutlineLevel = 1,
+                                   .Start = Owner.ProjectStart, .Finish = Owner.ProjectStart, .Created = Date.Now}
+        Dim at As Integer = If(Before Is Nothing, Owner.AllTasks.Count, Math.Min(Math.Max(CInt(Before) - 1, 0), Owner.AllTasks.Count))
+        Owner.AllTasks.Insert(at, task)
+        For i As Integer = 0 To Owner.AllTasks.Count - 1
+            Owner.AllTasks(i).ID = i + 1
+        Next
+        Items.Clear()
+        Items.AddRange(Owner.AllTasks)
+        Return task
+    End Function
 
     Public ReadOnly Property Application As Application
         Get
@@ -270,6 +288,7 @@ Public Class Projects
 
     Public Function Add(Optional DisplayProjectInfo As Object = Nothing, Optional Template As Object = Nothing, Optional FileNewDialog As Object = Nothing) As Project
         Dim p As New Project With {.Name = "Project" & (Items.Count + 1)}
+        p.ProjectSummaryTask = New Task With {.Owner = p, .Name = p.Name, .Summary = True, .OutlineLevel = 0}
         Items.Add(p)
         MSProjectApp.Current.Front = p
         Return p
@@ -297,6 +316,15 @@ Public Class Application
     Public Sub New()
         MSProjectApp.Current = Me
         Windows.Items.Add(New Window)
+        AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf WriteOpenProjects
+        ' The user's Project has the schedule open that the chart host names in the setting MSProjectFileName.
+        Dim running As String = LocalPath(Interaction.GetSetting("milestones", "cyvovex", "MSProjectFileName", ""))
+        If running <> "" AndAlso IO.File.Exists(running) Then
+            Try
+                FileOpenEx(running)
+            Catch
+            End Try
+        End If
         Try
             ' Helper A's running-object table, so that GetObject(, "MSProject.Application") finds this one.
             Dim rot As Type = Type.GetType("ChartHost.RunningObjects, ChartHost")
@@ -310,6 +338,32 @@ Public Class Application
             Return Me
         End Get
     End Property
+
+    Public Property UserControl As Boolean = False
+
+    ''' <summary>A Windows path (backslashes) read as the same path with slashes.</summary>
+    Friend Shared Function LocalPath(p As String) As String
+        Return If(p, "").Replace("\"c, IO.Path.DirectorySeparatorChar)
+    End Function
+
+    ''' <summary>What the user would find in Project when the program has ended: each project still open is written
+    ''' as MSPDI, one made with Projects.Add to (temp folder)/MSProject/(Name).xml, one opened from a file to
+    ''' (that file without its extension).open.xml beside it. The file itself changes only with FileSave or FileSaveAs.</summary>
+    Private Sub WriteOpenProjects(sender As Object, e As EventArgs)
+        For Each p As Project In Open.Items
+            Try
+                Dim target As String
+                If p.FullName = "" Then
+                    target = IO.Path.Combine(IO.Path.GetTempPath(), "MSProject", p.Name & ".xml")
+                    IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
+                Else
+                    target = IO.Path.ChangeExtension(p.FullName, Nothing) & ".open.xml"
+                End If
+                MspdiFile.Write(p, target)
+            Catch
+            End Try
+        Next
+    End Sub
 
     Public ReadOnly Property Projects As Projects
         Get
@@ -352,11 +406,18 @@ Public Class Application
                                Optional XMLName As Object = Nothing, Optional Table As Object = Nothing, Optional UserID As Object = Nothing,
                                Optional DatabasePassWord As Object = Nothing, Optional FormName As Object = Nothing, Optional IgnoreReadOnlyRecommended As Object = Nothing,
                                Optional Scope As Object = Nothing, Optional DoNotLoad As Object = Nothing) As Boolean
-        Dim path As String = CStr(Name)
+        ' With no name Project asks the user for the file: the pick is the setting openfile (app milestones, section msproject).
+        Dim path As String = LocalPath(If(Name Is Nothing, Interaction.GetSetting("milestones", "msproject", "openfile", ""), CStr(Name)))
+        If path = "" Then Return False
         Dim found As Project = Open.Items.FirstOrDefault(Function(p) String.Compare(p.FullName, IO.Path.GetFullPath(path), True) = 0)
         If found Is Nothing Then
             If Not IO.File.Exists(path) Then Return False
-            found = MspdiFile.Read(path)
+            Try
+                found = MspdiFile.Read(path)
+            Catch ex As Xml.XmlException
+                ' Only MS Project XML files can be read here.
+                Return False
+            End Try
             Open.Items.Add(found)
         End If
         Front = found
@@ -510,6 +571,10 @@ Public Class Application
         Return True
     End Function
 
+    Public Function SetRowHeight(Optional Unit As Object = Nothing, Optional Rows As Object = Nothing, Optional UseUniqueID As Object = Nothing) As Boolean
+        Return True
+    End Function
+
     Public Function TableApply(Name As Object) As Boolean
         Return True
     End Function
@@ -592,6 +657,8 @@ Public Class Project
     Public Property ResourcePoolName As Object = ""
     Public Property ProjectSummaryTask As Task
     Public Property Type As Object = PjProjectType.pjProjectTypeNonEnterprise
+    Public Property DefaultTaskType As Object = 0
+    Public Property Comments As Object = ""
     Public Property AutoCalcCosts As Object = True
     Public Property AutoSplitTasks As Object = True
     Public ReadOnly Property Version As String = "16.0"
@@ -654,7 +721,7 @@ Public Class Project
 
     Public ReadOnly Property Tasks As Tasks
         Get
-            Return New Tasks(AllTasks)
+            Return New Tasks(AllTasks) With {.Owner = Me}
         End Get
     End Property
 

@@ -8,7 +8,7 @@ Imports System.Xml
 
 Friend Module MspdiFile
     Private ReadOnly Derived As String() = {"Predecessors", "Successors", "UniqueIDPredecessors", "UniqueIDSuccessors",
-        "WBSPredecessors", "WBSSuccessors", "ResourceNames", "Project", "ResourceName", "TaskName", "TaskID"}
+        "WBSPredecessors", "WBSSuccessors", "ResourceNames", "Project", "ResourceName", "TaskName", "TaskID", "Status"}
     Private ReadOnly Blanks As New Dictionary(Of Type, Object)
 
     Friend Function Read(path As String) As Project
@@ -75,16 +75,6 @@ Friend Module MspdiFile
             If CInt(a.ResourceUniqueID) >= 0 Then p.AllAssignments.Add(a)
         Next
 
-        ' Outline parents follow from the outline levels in task order.
-        Dim stack As New List(Of Task)
-        For Each t As Task In p.AllTasks
-            Dim lvl As Integer = CInt(t.OutlineLevel)
-            While stack.Count >= lvl AndAlso stack.Count > 0
-                stack.RemoveAt(stack.Count - 1)
-            End While
-            t.ParentTask = stack.LastOrDefault()
-            stack.Add(t)
-        Next
         For Each pair In links
             Dim uid As String = If(pair.Item2.Element(ns + "PredecessorUID")?.Value, "")
             Dim pred As Task = p.AllTasks.FirstOrDefault(Function(t) CStr(t.UniqueID) = uid)
@@ -111,6 +101,7 @@ Friend Module MspdiFile
             t.WBSPredecessors = String.Join(",", preds.Select(Function(l) CStr(l.From.WBS)))
             t.WBSSuccessors = String.Join(",", succs.Select(Function(l) CStr(l.To.WBS)))
             t.Project = IO.Path.GetFileNameWithoutExtension(p.Name)
+            t.Status = StatusOf(t, If(IsDate(p.StatusDate), CDate(p.StatusDate), CDate(p.CurrentDate)))
             t.ResourceNames = String.Join(",", t.Assignments.Items.Select(Function(a) CStr(p.AllResources.FirstOrDefault(Function(r) CInt(r.UniqueID) = CInt(CType(a, AssignmentItem).ResourceUniqueID))?.Name)))
         Next
         For Each a As AssignmentItem In p.AllAssignments
@@ -131,6 +122,17 @@ Friend Module MspdiFile
             t.Finish = kids.Max(Function(x) CDate(x.Finish))
         Next
     End Sub
+
+''' <summary>Complete at 100%; a future task when it starts after the status date; late when less of it is
+    ''' done than of its duration has passed by then; else on schedule.</summary>
+    Private Function StatusOf(t As Task, statusDate As Date) As Integer
+        If Val(t.PercentComplete) >= 100 Then Return PjStatusType.pjComplete
+        If Not IsDate(t.Start) OrElse Not IsDate(t.Finish) Then Return PjStatusType.pjNoData
+        Dim s As Date = CDate(t.Start), f As Date = CDate(t.Finish)
+        If s > statusDate Then Return PjStatusType.pjFutureTask
+        Dim due As Double = If(f <= s OrElse statusDate >= f, 100, 100 * (statusDate - s).TotalMinutes / (f - s).TotalMinutes)
+        Return If(Val(t.PercentComplete) < due, PjStatusType.pjLate, PjStatusType.pjOnSchedule)
+    End Function
 
     Private Sub Fill(h As FieldHolder, x As XElement, fieldNames As Dictionary(Of String, String))
         Dim ns As XNamespace = x.Name.Namespace
@@ -225,7 +227,7 @@ Friend Module MspdiFile
             ElseIf TypeOf v Is Boolean Then
                 text = If(CBool(v), "1", "0")
             ElseIf prop.Name Like "*Duration*" OrElse prop.Name Like "*Work" OrElse prop.Name = "LevelingDelay" Then
-                text = XmlConvert.ToString(TimeSpan.FromMinutes(CDbl(v)))
+                text = "PT" & Math.Floor(CDbl(v) / 60) & "H" & (CDbl(v) Mod 60) & "M0S"
             Else
                 text = Convert.ToString(v, CultureInfo.InvariantCulture)
             End If

@@ -1,7 +1,16 @@
 ' Stand-in (see MSProject.vb): the Task members that Project works out from other tasks and from the
 ' assignments: outline parent and children, links, assignments and values over time.
 Partial Public Class Task
-    Friend ParentTask As Task
+''' <summary>The nearest task above this one with a lower outline level.</summary>
+    Friend ReadOnly Property ParentTask As Task
+        Get
+            If Owner Is Nothing Then Return Nothing
+            For j As Integer = Owner.AllTasks.IndexOf(Me) - 1 To 0 Step -1
+                If CInt(Owner.AllTasks(j).OutlineLevel) < CInt(OutlineLevel) Then Return Owner.AllTasks(j)
+            Next
+            Return Nothing
+        End Get
+    End Property
 
     ''' <summary>The project the task belongs to.</summary>
     Public ReadOnly Property Parent As Object

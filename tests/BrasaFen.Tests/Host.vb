@@ -12,12 +12,26 @@ Module Host
     Public ReadOnly WorkFolder As String = Path.Combine(Path.GetTempPath(), "brasafen-tests")
     Private Closer As Timer
 
+    Private Started As Boolean
+
+    ''' <summary>Settings left by earlier runs of other programs would change the builds: the run starts from none.</summary>
+    Private Sub Start()
+        If Started Then Return
+        Started = True
+        Try
+            DeleteSetting("milestones", "cyvovex")
+        Catch
+        End Try
+    End Sub
+
     Public Sub Setting(key As String, value As String)
+        Start()
         SaveSetting("milestones", "cyvovex", key, value)
     End Sub
 
     ''' <summary>A new chart from the chart host stand-in, saved under WorkFolder.</summary>
     Public Function NewChart() As Object
+        Start()
         Directory.CreateDirectory(WorkFolder)
         SaveSetting("milestones", "charthost", "chartfolder", WorkFolder)
         If Closer Is Nothing Then

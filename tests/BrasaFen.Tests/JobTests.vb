@@ -60,10 +60,11 @@ Public Class JobTests
     <Fact>
     Public Sub J4_EacProjectionConeFromP6()
         Dim chart As Object = BuildP6("eacprojectioncone(timephased)")
-        Dim eac As MPCEacProjection.EacProjection = MPCEacProjection.RunEacProjectionP6(MPCP6Xml.P6Data, chart)
-        Assert.Equal(48000.0, eac.BAC)
-        Assert.Equal(2, eac.PeriodCount)
-        Assert.NotEqual(MPCMainXml.XmlBuildOutcome.Aborted, MPCMainXml.XmlBuildResult)
+        ' The cumulative earned value and actual cost of the two financial periods, as the cone draws them.
+        Assert.Equal(8000.0, CDbl(chart.GetGlobalValueSetValue("EV", "01/31/2026")))
+        Assert.Equal(22000.0, CDbl(chart.GetGlobalValueSetValue("EV", "02/28/2026")))
+        Assert.Equal(25500.0, CDbl(chart.GetGlobalValueSetValue("AC", "02/28/2026")))
+        Assert.Equal(26000.0, CDbl(chart.GetGlobalValueSetValue("PV", "02/28/2026")))
     End Sub
 
     <Fact>
@@ -110,7 +111,6 @@ Public Class JobTests
         Assert.Equal({"Design", "Specification", "Design review", "Build", "Fabrication", "Installation", "Handover"}, LineNames(chart))
         Assert.Contains("04/10/2026", SymbolDates(chart, 6))
 
-        If CStr(chart.GetProjectRefreshList()).StartsWith("<A>") Then chart.Scopes("projectrefreshlist")(file) = "p1"
         app.ActiveProject.Tasks("Installation").Finish = #4/17/2026 5:00:00 PM#
         app.FileSave()
         host.Refreshmulti(app, app.ActiveProject, chart)

@@ -80,6 +80,24 @@ Public Class RuleTests
         End Try
     End Sub
 
+    ''' <summary>The host numbers the MSPDI tasks from the project summary; the library's rows start after it.</summary>
+    <Fact>
+    Public Sub XmlFinishDateChartTagsEachFinishWithItsOwnTask()
+        XmlBuildSettings("buildxml")
+        Setting("whichmain", "builtin")
+        Setting("ptemplatename", "finishvsbaseline")
+        Setting("XMLFilename", Path.Combine(DataFolder, "demo_project.xml"))
+        Dim chart As Object = NewChart()
+        Route(True, False)
+        MPCWizMain.Getsetregistrysettings(1)
+        MPCMainXml.MakeMPchart(chart)
+        ' Line 2 is Specification (UID 2): finish and baseline finish 16 January.
+        For s As Integer = 1 To CInt(chart.getnumberofsymbolsinline(2))
+            Assert.StartsWith("2,", CStr(chart.getsymbolproperty(2, s, "SymbolTag")))
+            Assert.Equal("01/16/2026", CStr(chart.getsymbolproperty(2, s, "Date")))
+        Next
+    End Sub
+
     <Fact>
     Public Sub DcmaCountsLogicConstraintAndResourceFaultsOverIncompleteActivities()
         Setting("P6SelectedProjectObjectIds", "")

@@ -11,6 +11,24 @@ Public Class JobTests
         Return New SavedChart(Path.Combine(h.ChartFolder, name))
     End Function
 
+    ''' <summary>J1: a Project file (opened by the MS Project stand-in) through the wizard's first window and
+    ''' its built-in chart types page: one row per top-level task, each finish tagged with its UniqueID.</summary>
+    <Fact>
+    Public Sub J1_BuildFromProjectThroughTheWizardWindows()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "build"
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            Using run As New ProgramRun(h)
+                run.Click("Built-in template")
+                run.Click("make chart")
+                run.WaitForEnd()
+            End Using
+            Dim c = Chart(h)
+            Assert.Equal({"Survey", "Repair"}, c.Cells.Values.Select(Function(r) r(1)).ToArray())
+            Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", c.TaggedDates())
+        End Using
+    End Sub
+
     ''' <summary>J2: an MS Project XML file through the built-in chart types page (Finish Dates
     ''' Scattered): one lane per top-level task, each finish tagged with its task's UniqueID.</summary>
     <Fact>
@@ -24,8 +42,201 @@ Public Class JobTests
                 run.WaitForEnd()
             End Using
             Dim c = Chart(h)
-            Assert.Equal({"Bridge Repair", "Survey", "Repair"}, c.Cells.Values.Select(Function(r) r(1)).ToArray())
-            Assert.Equal({"2", "3", "5", "6", "7"}, c.SymbolTags().Select(Function(t) t.Split(","c)(0)).Where(Function(u) u <> "0").OrderBy(Function(u) u).ToArray())
+            Assert.Equal({"Survey", "Repair"}, c.Cells.Values.Select(Function(r) r(1)).ToArray())
+            Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", c.TaggedDates())
+        End Using
+    End Sub
+
+    ''' <summary>J3: a P6 file with two projects: the picker keeps the first one ticked, and only its
+    ''' activities come onto the chart, tagged with their ObjectIds; the choice is kept in the settings.</summary>
+    <Fact>
+    Public Sub J3_BuildP6XmlBuildsThePickedProject()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "buildp6xml"
+            h.Settings("P6XMLFileName") = h.Data("p6.xml")
+            Using run As New ProgramRun(h)
+                run.Click("OK")
+                run.Click("make chart")
+                run.Click("Close")
+                run.WaitForEnd()
+            End Using
+            Assert.Equal("1000:2/27 1010:4/3", Chart(h).TaggedDates())
+            Assert.Equal("1", h.Setting("P6SelectedProjectObjectIds"))
+        End Using
+    End Sub
+
+    ''' <summary>J5: copytopowerpointfrommilestones puts each page of the named chart on a slide of a new
+    ''' presentation (the PowerPoint stand-in's listing in the temp folder).</summary>
+    <Fact>
+    Public Sub J5_CopyToPowerPointMakesASlidePerPage()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "copytopowerpointfrommilestones"
+            h.Settings("milestonesfilename") = h.Data("bridge.mlr")
+            Using run As New ProgramRun(h)
+                run.Click("copy")
+                run.WaitForEnd()
+            End Using
+            Dim slides = File.ReadAllLines(Path.Combine(h.Home, "tmp", "PowerPoint", "Presentation1.txt"))
+            Assert.Single(slides)
+            Assert.StartsWith("slide 1 | section  | picture ", slides(0))
+        End Using
+    End Sub
+
+    ''' <summary>J6: refresh opens the chart's Project file in MS Project (its stand-in reads the MS Project
+    ''' XML file) and moves each tagged symbol to its task's finish; the report is kept in a file.</summary>
+    <Fact>
+    Public Sub J6_RefreshMovesTaggedSymbolsToTheProjectDates()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "refresh"
+            h.Settings("refreshmilestonesfilename") = h.Data("bridge.mlr")
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            h.Settings("RefreshMSProjectFileName") = h.Data("plan.xml")
+            Using run As New ProgramRun(h)
+                run.Click("refresh")
+                run.WaitFor("Refresh Report")
+                run.Click("close")
+                run.WaitForEnd()
+            End Using
+            Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", New SavedChart(h.Data("bridge.mlr")).TaggedDates())
+        End Using
+    End Sub
+
+    ''' <summary>J7: refreshmulti refreshes the chart from each Project file of its refresh list, the symbols
+    ''' of a file being those whose tag carries its nickname.</summary>
+    <Fact>
+    Public Sub J7_RefreshMultiRefreshesFromTheChartsList()
+        Using h As New TestHome()
+            Dim chartfile = Path.Combine(h.Home, "multi.mlr")
+            File.WriteAllLines(chartfile, File.ReadAllLines(h.Data("bridge.mlr")).Select(Function(l) If(l.EndsWith(",finish,,,,,"), l & "p1", l)).
+                Concat({"scope" & vbTab & "projectrefreshlist" & vbTab & h.Data("plan.xml") & vbTab & "p1"}))
+            h.Settings("projectinterfacetype") = "refreshmulti"
+            h.Settings("refreshmilestonesfilename") = chartfile
+            Using run As New ProgramRun(h)
+                run.Click("refresh")
+                run.WaitFor("Refresh Report")
+                run.Click("close")
+                run.WaitForEnd()
+            End Using
+            Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", New SavedChart(chartfile).TaggedDates())
+        End Using
+    End Sub
+
+    ''' <summary>J8: refreshxml moves each tagged symbol of a chart to the finish of its task in the XML file
+    ''' (refresh screen, then the refresh report).</summary>
+    <Fact>
+    Public Sub J8_RefreshXmlMovesTaggedSymbolsToTheFileDates()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "refreshxml"
+            h.Settings("XMLFilename") = h.Data("plan.xml")
+            h.Settings("refreshmilestonesfilename") = h.Data("bridge.mlr")
+            Using run As New ProgramRun(h)
+                run.Click("refresh")
+                run.WaitFor("Refresh Report")
+                run.Click("close")
+                run.WaitForEnd()
+            End Using
+            Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", New SavedChart(h.Data("bridge.mlr")).TaggedDates())
+        End Using
+    End Sub
+
+    ''' <summary>J9: linksymbol tags the chart's selected symbol (milestonesrow, milestonessymbol) with the
+    ''' active task of the Project schedule the user has open, and gives it that task's finish.</summary>
+    <Fact>
+    Public Sub J9_LinkSymbolTagsTheSymbolWithTheActiveTask()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "linksymbol"
+            h.Settings("refreshmilestonesfilename") = h.Data("link.mlr")
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            h.Settings("milestonesrow") = "1"
+            h.Settings("milestonessymbol") = "1"
+            Using run As New ProgramRun(h)
+                run.WaitForEnd(60)
+            End Using
+            Assert.Equal("1:2/27", New SavedChart(h.Data("link.mlr")).TaggedDates())
+        End Using
+    End Sub
+
+    ''' <summary>J10: linktaskrow puts the selected Project tasks on new rows at the top of the chart, each
+    ''' row tagged with its task and outlined as in Project; the chart's own row follows.</summary>
+    <Fact>
+    Public Sub J10_LinkTaskRowAddsTaggedRowsForTheTasks()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "linktaskrow"
+            h.Settings("refreshmilestonesfilename") = h.Data("link.mlr")
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            h.Settings("milestonesrow") = "1"
+            Using run As New ProgramRun(h)
+                run.Click("OK")
+                run.WaitForEnd(60)
+            End Using
+            Dim c = New SavedChart(h.Data("link.mlr"))
+            Assert.Equal("1:1 2:2 3:2 4:1 5:2 6:2 7:2", String.Join(" ", Enumerable.Range(1, 7).Select(Function(n) c.LineProps(n)("RowTag") & ":" & c.LineProps(n)("OutlineLevel"))))
+            Assert.Equal("Bearings", c.Cells(8)(1))
+        End Using
+    End Sub
+
+    ''' <summary>Each task of an MS Project XML file the MS Project stand-in wrote, as "name:M/d" (its finish).</summary>
+    Private Shared Function ProjectTasks(ByVal file As String) As String
+        Dim ns As Xml.Linq.XNamespace = "http://schemas.microsoft.com/project"
+        Return String.Join(" ", Xml.Linq.XDocument.Load(file).Root.Element(ns + "Tasks").Elements(ns + "Task").
+            Where(Function(t) t.Element(ns + "Name") IsNot Nothing AndAlso t.Element(ns + "Finish") IsNot Nothing).
+            Select(Function(t) t.Element(ns + "Name").Value & ":" & CDate(t.Element(ns + "Finish").Value).ToString("M/d", Globalization.CultureInfo.InvariantCulture)))
+    End Function
+
+    ''' <summary>J11: export makes a new Project schedule from the chart, a task per row ending at the row's
+    ''' last symbol; the stand-in writes the project left open to the temp folder when the program ends.</summary>
+    <Fact>
+    Public Sub J11_ExportMakesAProjectFromTheChartRows()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "export"
+            h.Settings("ExportmilestonesFileName") = h.Data("bridge.mlr")
+            Using run As New ProgramRun(h)
+                run.Click("create schedule")
+                run.WaitForEnd()
+            End Using
+            Dim tasks = ProjectTasks(Path.Combine(h.Home, "tmp", "MSProject", "Project1.xml"))
+            Assert.Contains("Survey:2/20", tasks)
+            Assert.Contains("Repair:5/15", tasks)
+        End Using
+    End Sub
+
+    ''' <summary>J12: updateprojectfrommilestones sets each tagged task of the Project file to its symbol's
+    ''' date on the chart (the stand-in writes the open project beside the file as .open.xml).</summary>
+    <Fact>
+    Public Sub J12_UpdateProjectTakesTheChartDates()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "updateprojectfrommilestones"
+            h.Settings("ExportmilestonesFileName") = h.Data("bridge.mlr")
+            h.Settings("ExportUpdateProjectFileName") = h.Data("plan.xml")
+            Using run As New ProgramRun(h)
+                run.Click("update")
+                run.Click("OK")
+                run.WaitFor("Refresh Report")
+                run.Click("close")
+                run.WaitForEnd()
+            End Using
+            Dim tasks = ProjectTasks(h.Data("plan.open.xml"))
+            Assert.Contains("Inspect piers:2/20", tasks)
+            Assert.Contains("Replace bearings:4/10", tasks)
+            Assert.Contains("Bridge reopened:5/15", tasks)
+        End Using
+    End Sub
+
+    ''' <summary>J13: populatecolumn fills the chosen column of each row tagged with a task from that task's
+    ''' field (the column's tag names it), in the Project schedule the user has open.</summary>
+    <Fact>
+    Public Sub J13_PopulateColumnFillsTheColumnFromTheTasks()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "populatecolumn"
+            h.Settings("refreshmilestonesfilename") = h.Data("rows.mlr")
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            h.Settings("populatecolumnnumber") = "2"
+            Using run As New ProgramRun(h)
+                run.Click("finish")
+                run.WaitForEnd()
+            End Using
+            Dim c = New SavedChart(h.Data("rows.mlr"))
+            Assert.Equal({"Steel", "Paving"}, {c.Cells(1)(2), c.Cells(2)(2)})
         End Using
     End Sub
 
@@ -39,6 +250,22 @@ Public Class JobTests
                 run.WaitForEnd(60)
             End Using
             Assert.Equal("true", h.Setting("projectexists"))
+        End Using
+    End Sub
+
+    ''' <summary>J14: getmsprojectserverfile has the user pick a schedule in Project's Open dialog (the MS
+    ''' Project stand-in takes its setting openfile as the pick) and records its name for the chart host.</summary>
+    <Fact>
+    Public Sub J14_GetProjectServerFileRecordsThePickedSchedule()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "getmsprojectserverfile"
+            h.Settings("currentmilestonesfilename") = h.Data("bridge.mlr")
+            h.WriteSetting("msproject", "openfile", h.Data("plan.xml"))
+            Using run As New ProgramRun(h)
+                run.WaitForEnd(120)
+            End Using
+            Assert.Equal("plan.xml", h.Setting("projectserverfilename"))
+            Assert.Equal("1", h.Setting("projectserverfilenameselectok"))
         End Using
     End Sub
 

@@ -16,6 +16,7 @@ Friend Class TestHome
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(Home, "sys", "msp"))
+        Directory.CreateDirectory(Path.Combine(Home, "tmp"))
         Dim data = Path.Combine(Home, "data")
         Directory.CreateDirectory(data)
         For Each f In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data"))
@@ -48,6 +49,13 @@ Friend Class TestHome
         x.Save(SettingsFile)
     End Sub
 
+    ''' <summary>A setting of another section of app "milestones" (the stand-ins' own settings).</summary>
+    Public Sub WriteSetting(ByVal section As String, ByVal name As String, ByVal value As String)
+        Dim file = Path.Combine(Home, ".mono", "registry", "CurrentUser", "software", "vb and vba program settings", "milestones", section, "values.xml")
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        Call New XElement("values", New XElement("value", New XAttribute("name", name), New XAttribute("type", "string"), value)).Save(file)
+    End Sub
+
     ''' <summary>A setting as the program left it, or Nothing.</summary>
     Public Function Setting(ByVal name As String) As String
         If Not File.Exists(SettingsFile) Then Return Nothing
@@ -77,6 +85,7 @@ Friend Class ProgramRun
             .UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True}
         psi.EnvironmentVariables("HOME") = home.Home
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        psi.EnvironmentVariables("TMPDIR") = Path.Combine(home.Home, "tmp")
         _process = Process.Start(psi)
         AddHandler _process.OutputDataReceived, AddressOf Collect
         AddHandler _process.ErrorDataReceived, AddressOf Collect
@@ -102,7 +111,7 @@ Friend Class ProgramRun
     Public Sub Click(ByVal name As String, Optional ByVal keys As String = "", Optional ByVal seconds As Integer = 240)
         Dim id = WaitFor(name, seconds)
         Threading.Thread.Sleep(500)
-        Xdotool("mousemove --window " & id & " 5 5 click 1" & If(keys = "", "", " sleep 0.5 key " & keys))
+        Xdotool("mousemove --window " & id & " 8 8 sleep 0.5 click 1" & If(keys = "", "", " sleep 0.5 key " & keys))
         Threading.Thread.Sleep(500)
     End Sub
 
@@ -163,8 +172,10 @@ Friend Class SavedChart
         Next
     End Sub
 
-    ''' <summary>The tags of every symbol of the chart, in line order.</summary>
-    Public Function SymbolTags() As List(Of String)
-        Return Symbols.Keys.OrderBy(Function(n) n).SelectMany(Function(n) Symbols(n).Select(Function(s) If(s.ContainsKey("SymbolTag"), s("SymbolTag"), ""))).ToList()
+    ''' <summary>Each tagged symbol as "uid:M/d" (the task's id from its tag, and its date), in id order.</summary>
+    Public Function TaggedDates() As String
+        Dim pairs = Symbols.Values.SelectMany(Function(l) l).Where(Function(s) s.ContainsKey("SymbolTag") AndAlso s("SymbolTag").Split(","c)(0) <> "0").
+            Select(Function(s) s("SymbolTag").Split(","c)(0) & ":" & Date.ParseExact(s("Date"), "MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture).ToString("M/d", Globalization.CultureInfo.InvariantCulture))
+        Return String.Join(" ", pairs.OrderBy(Function(p) CInt(p.Split(":"c)(0))).ThenBy(Function(p) p))
     End Function
 End Class
