@@ -38,7 +38,7 @@ Public Class JobTests
             h.Settings("XMLFilename") = h.Data("plan.xml")
             Using run As New ProgramRun(h)
                 run.Click("make chart")
-                run.Click("Close")
+                run.Click("Close", closes:=True)
                 run.WaitForEnd()
             End Using
             Dim c = Chart(h)
@@ -55,9 +55,9 @@ Public Class JobTests
             h.Settings("projectinterfacetype") = "buildp6xml"
             h.Settings("P6XMLFileName") = h.Data("p6.xml")
             Using run As New ProgramRun(h)
-                run.Click("OK")
+                run.Click("OK", closes:=True)
                 run.Click("make chart")
-                run.Click("Close")
+                run.Click("Close", closes:=True)
                 run.WaitForEnd()
             End Using
             Assert.Equal("1000:2/27 1010:4/3", Chart(h).TaggedDates())
@@ -73,7 +73,7 @@ Public Class JobTests
             h.Settings("projectinterfacetype") = "copytopowerpointfrommilestones"
             h.Settings("milestonesfilename") = h.Data("bridge.mlr")
             Using run As New ProgramRun(h)
-                run.Click("copy")
+                run.Click("copy", closes:=True)
                 run.WaitForEnd()
             End Using
             Dim slides = File.ReadAllLines(Path.Combine(h.Home, "tmp", "PowerPoint", "Presentation1.txt"))
@@ -94,7 +94,7 @@ Public Class JobTests
             Using run As New ProgramRun(h)
                 run.Click("refresh")
                 run.WaitFor("Refresh Report")
-                run.Click("close")
+                run.Click("close", closes:=True)
                 run.WaitForEnd()
             End Using
             Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", New SavedChart(h.Data("bridge.mlr")).TaggedDates())
@@ -114,7 +114,7 @@ Public Class JobTests
             Using run As New ProgramRun(h)
                 run.Click("refresh")
                 run.WaitFor("Refresh Report")
-                run.Click("close")
+                run.Click("close", closes:=True)
                 run.WaitForEnd()
             End Using
             Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", New SavedChart(chartfile).TaggedDates())
@@ -132,7 +132,7 @@ Public Class JobTests
             Using run As New ProgramRun(h)
                 run.Click("refresh")
                 run.WaitFor("Refresh Report")
-                run.Click("close")
+                run.Click("close", closes:=True)
                 run.WaitForEnd()
             End Using
             Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", New SavedChart(h.Data("bridge.mlr")).TaggedDates())
@@ -166,7 +166,7 @@ Public Class JobTests
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
             h.Settings("milestonesrow") = "1"
             Using run As New ProgramRun(h)
-                run.Click("OK")
+                run.Click("OK", closes:=True)
                 run.WaitForEnd(60)
             End Using
             Dim c = New SavedChart(h.Data("link.mlr"))
@@ -191,7 +191,7 @@ Public Class JobTests
             h.Settings("projectinterfacetype") = "export"
             h.Settings("ExportmilestonesFileName") = h.Data("bridge.mlr")
             Using run As New ProgramRun(h)
-                run.Click("create schedule")
+                run.Click("create schedule", closes:=True)
                 run.WaitForEnd()
             End Using
             Dim tasks = ProjectTasks(Path.Combine(h.Home, "tmp", "MSProject", "Project1.xml"))
@@ -209,10 +209,10 @@ Public Class JobTests
             h.Settings("ExportmilestonesFileName") = h.Data("bridge.mlr")
             h.Settings("ExportUpdateProjectFileName") = h.Data("plan.xml")
             Using run As New ProgramRun(h)
-                run.Click("update")
-                run.Click("OK")
+                run.Click("update", closes:=True)
+                run.Click("OK", closes:=True)
                 run.WaitFor("Refresh Report")
-                run.Click("close")
+                run.Click("close", closes:=True)
                 run.WaitForEnd()
             End Using
             Dim tasks = ProjectTasks(h.Data("plan.open.xml"))
@@ -232,7 +232,7 @@ Public Class JobTests
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
             h.Settings("populatecolumnnumber") = "2"
             Using run As New ProgramRun(h)
-                run.Click("finish")
+                run.Click("finish", closes:=True)
                 run.WaitForEnd()
             End Using
             Dim c = New SavedChart(h.Data("rows.mlr"))

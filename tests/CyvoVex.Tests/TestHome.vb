@@ -85,6 +85,8 @@ Friend Class ProgramRun
             .UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True}
         psi.EnvironmentVariables("HOME") = home.Home
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' A crash of the runtime itself ends the process instead of waiting for a debugger.
+        psi.EnvironmentVariables("MONO_DEBUG") = "no-gdb-backtrace"
         psi.EnvironmentVariables("TMPDIR") = Path.Combine(home.Home, "tmp")
         _process = Process.Start(psi)
         AddHandler _process.OutputDataReceived, AddressOf Collect
@@ -96,7 +98,7 @@ Friend Class ProgramRun
     ''' <summary>Waits until a visible window (a form or one of its controls) of the program has the text
     ''' name, and answers its id. The wizard pages wait for their previews first, which takes long under
     ''' Mono (its clipboard gives no picture back).</summary>
-    Public Function WaitFor(ByVal name As String, Optional ByVal seconds As Integer = 240) As String
+    Public Function WaitFor(ByVal name As String, Optional ByVal seconds As Integer = 480) As String
         Dim waited = Stopwatch.StartNew()
         Do
             Assert.False(_process.HasExited, "CyvoVex ended before " & name & " was shown: " & Output)
@@ -107,12 +109,17 @@ Friend Class ProgramRun
         Loop
     End Function
 
-    ''' <summary>Clicks the window, then presses the keys (xdotool key names) there.</summary>
-    Public Sub Click(ByVal name As String, Optional ByVal keys As String = "", Optional ByVal seconds As Integer = 240)
+    ''' <summary>Clicks the window, then presses the keys (xdotool key names) there. A button that closes its
+    ''' window (closes) is clicked again while the window stays: Mono sometimes drops a click on a window
+    ''' that has just appeared.</summary>
+    Public Sub Click(ByVal name As String, Optional ByVal keys As String = "", Optional ByVal seconds As Integer = 480, Optional ByVal closes As Boolean = False)
         Dim id = WaitFor(name, seconds)
-        Threading.Thread.Sleep(500)
-        Xdotool("mousemove --window " & id & " 8 8 sleep 0.5 click 1" & If(keys = "", "", " sleep 0.5 key " & keys))
-        Threading.Thread.Sleep(500)
+        For attempt As Integer = 1 To If(closes, 3, 1)
+            Threading.Thread.Sleep(500)
+            Xdotool("mousemove --window " & id & " 8 8 sleep 0.5 click 1" & If(keys = "", "", " sleep 0.5 key " & keys))
+            Threading.Thread.Sleep(If(closes, 5000, 500))
+            If Not closes OrElse _process.HasExited OrElse Xdotool("search --onlyvisible --pid " & _process.Id & " --name "".""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).All(Function(w) w <> id) Then Exit For
+        Next
     End Sub
 
     Private Sub Collect(ByVal sender As Object, ByVal e As DataReceivedEventArgs)
@@ -130,7 +137,7 @@ Friend Class ProgramRun
     End Function
 
     ''' <summary>The jobs end the process with Environment.Exit.</summary>
-    Public Sub WaitForEnd(Optional ByVal seconds As Integer = 240)
+    Public Sub WaitForEnd(Optional ByVal seconds As Integer = 480)
         Assert.True(_process.WaitForExit(seconds * 1000), "CyvoVex did not end: " & Output)
     End Sub
 
