@@ -744,7 +744,7 @@ Module MPCLinktasks
                             bTooManySymbols = True
                         End If
                         If Not bTooManySymbols Then
-                            PutOutSingleRowUsingNumberedSymbologyforLinkTaskRow(Toolbox_Row, iuid, symbologytypeindex, startSymbolnumber, objMilestonesLinking, tsk)
+                            PutOutSingleRowUsingNumberedSymbologyforCodedSymbolsAndBars(Toolbox_Row, iuid, symbologytypeindex, startSymbolnumber, tsk, objProjectLinking, objMilestonesLinking, statusdatefield)
                         End If
                     Else
                         'MPCLINK2010

@@ -6,9 +6,13 @@ Partial Public Module MPCCodedSummary
     ''' Project twin of PutOutSingleRowUsingNumberedSymbologyforCodedSymbolsAndBarsXML: draws one MS
     ''' Project task on chart row absoluterow with the numbered symbology symbologytype (1 to 12), in
     ''' the column pair of toolbox row Toolbox_Row (baselines go on the next pair). tagwith names the
-    ''' task field whose value tags the symbols. The row is sorted and refreshed afterwards.
+    ''' task field whose value tags the symbols; StatusField is the status field (the coded symbols and
+    ''' bars one, or the link dialog's statusdatefield for Link Task Row). The row is sorted and
+    ''' refreshed afterwards.
     ''' </summary>
-    Public Sub PutOutSingleRowUsingNumberedSymbologyforCodedSymbolsAndBars(ByVal Toolbox_Row As Integer, ByVal tagwith As String, ByVal symbologytype As Integer, ByVal absoluterow As Integer, ByVal tsk As MSProject.Task, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object)
+    Public Sub PutOutSingleRowUsingNumberedSymbologyforCodedSymbolsAndBars(ByVal Toolbox_Row As Integer, ByVal tagwith As String, ByVal symbologytype As Integer, ByVal absoluterow As Integer, ByVal tsk As MSProject.Task, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object, Optional ByVal StatusField As String = Nothing)
+
+        If StatusField Is Nothing Then StatusField = codedsymbolsandbarsStatusField
 
         Dim nmilesonrow As Integer
 
@@ -121,7 +125,7 @@ Partial Public Module MPCCodedSummary
                 Taskbaselinefinishmark = GetSymbolTagString(tasksstatusvalue, "baselinefinish", FinishSymbolTextLine1, FinishSymbolTextLine2, FinishSymbolTextLine3, FinishSymbolNoteField)
                 Taskbaselinestartmark = GetSymbolTagString(tasksstatusvalue, "baselinestart", StartSymbolTextLine1, StartSymbolTextLine2, StartSymbolTextLine3, StartSymbolNoteField)
 
-                NoteColumn = GetSymbolTagString(tasksstatusvalue, codedsymbolsandbarsStatusField, "none", "none", "none", "none")
+                NoteColumn = GetSymbolTagString(tasksstatusvalue, StatusField, "none", "none", "none", "none")
 
                 Dim baselinefinishpercent As String
                 baselinefinishpercent = GetSymbolTagString(tasksstatusvalue, "baselinefinish", "none", "none", "none", "none")
@@ -139,10 +143,10 @@ Partial Public Module MPCCodedSummary
 
                 exceldatevalue = " "
 
-                If Isstatusdatefield(codedsymbolsandbarsStatusField) = True Then
-                    exceldatevalue = GetTaskValue(tsk, codedsymbolsandbarsStatusField, ObjProject, ObjMilestones)
+                If Isstatusdatefield(StatusField) = True Then
+                    exceldatevalue = GetTaskValue(tsk, StatusField, ObjProject, ObjMilestones)
                     If StatusDatePlausible(exceldatevalue, tsk.Start, tsk.Finish) = False Then
-                        Logthis("status date " & Trim(exceldatevalue & "") & " in " & codedsymbolsandbarsStatusField & " is more than a year outside task " & tsk.UniqueID _
+                        Logthis("status date " & Trim(exceldatevalue & "") & " in " & StatusField & " is more than a year outside task " & tsk.UniqueID _
                         & " -- ignored", "PutOutSingleRowUsingNumberedSymbologyforCodedSymbolsAndBars", ObjMilestones)
                         exceldatevalue = " "
                         mCSBStatusIgnored = mCSBStatusIgnored + 1
@@ -150,7 +154,7 @@ Partial Public Module MPCCodedSummary
 
                     startpercent = Getpercentcompletevalue("%complete", tsk, ObjProject, ObjMilestones)
                 Else
-                    startpercent = Getpercentcompletevalue(codedsymbolsandbarsStatusField, tsk, ObjProject, ObjMilestones)
+                    startpercent = Getpercentcompletevalue(StatusField, tsk, ObjProject, ObjMilestones)
                 End If
 
                 Select Case symbologytype
@@ -273,7 +277,7 @@ Partial Public Module MPCCodedSummary
 
                     Case Is = 9
 
-                        If Isstatusdatefield(codedsymbolsandbarsStatusField) = True Then
+                        If Isstatusdatefield(StatusField) = True Then
 
                             If SmarterIsDate(tsk.ActualStart) And SmarterIsDate(exceldatevalue) Then
 
@@ -319,7 +323,7 @@ Partial Public Module MPCCodedSummary
 
                             AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, StartSymbolNoteString)
 
-                            If LCase(codedsymbolsandbarsStatusField) <> "none" Then
+                            If LCase(StatusField) <> "none" Then
                                 If startpercent >= 0 And startpercent <= 100 Then
                                     .setsymbolproperty(absoluterow, nmilesonrow + 1, "Percent1Override", startpercent)
                                 End If
@@ -401,7 +405,7 @@ Partial Public Module MPCCodedSummary
 
                     Case Is = 12
 
-                        If Isstatusdatefield(codedsymbolsandbarsStatusField) = True Then
+                        If Isstatusdatefield(StatusField) = True Then
 
                             If SmarterIsDate(tsk.ActualStart) And SmarterIsDate(exceldatevalue) Then
 
@@ -448,7 +452,7 @@ Partial Public Module MPCCodedSummary
 
                             AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, StartSymbolNoteString)
 
-                            If LCase(codedsymbolsandbarsStatusField) <> "none" Then
+                            If LCase(StatusField) <> "none" Then
                                 If startpercent >= 0 And startpercent <= 100 Then
                                     .setsymbolproperty(absoluterow, nmilesonrow + 1, "Percent1Override", startpercent)
                                 End If

@@ -65,6 +65,26 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>J5 buildppt: a build with the PowerPoint setting on copies the finished chart to a slide
+    ''' (the PowerPoint options window, then the PowerPoint stand-in's listing).</summary>
+    <Fact>
+    Public Sub J5_BuildWithPowerPointCopiesTheChartToASlide()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "build"
+            h.Settings("PowerPoint") = "yes"
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            Using run As New ProgramRun(h)
+                run.Click("Built-in template")
+                run.Click("make chart")
+                run.Click("copy", closes:=True)
+                run.WaitForEnd()
+            End Using
+            Dim slides = File.ReadAllLines(Path.Combine(h.Home, "tmp", "PowerPoint", "Presentation1.txt"))
+            Assert.Single(slides)
+            Assert.StartsWith("slide 1 | section  | picture ", slides(0))
+        End Using
+    End Sub
+
     ''' <summary>J5: copytopowerpointfrommilestones puts each page of the named chart on a slide of a new
     ''' presentation (the PowerPoint stand-in's listing in the temp folder).</summary>
     <Fact>
@@ -92,7 +112,7 @@ Public Class JobTests
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
             h.Settings("RefreshMSProjectFileName") = h.Data("plan.xml")
             Using run As New ProgramRun(h)
-                run.Click("refresh")
+                run.Click("refresh", closes:=True)
                 run.WaitFor("Refresh Report")
                 run.Click("close", closes:=True)
                 run.WaitForEnd()
@@ -112,7 +132,7 @@ Public Class JobTests
             h.Settings("projectinterfacetype") = "refreshmulti"
             h.Settings("refreshmilestonesfilename") = chartfile
             Using run As New ProgramRun(h)
-                run.Click("refresh")
+                run.Click("refresh", closes:=True)
                 run.WaitFor("Refresh Report")
                 run.Click("close", closes:=True)
                 run.WaitForEnd()
@@ -130,7 +150,7 @@ Public Class JobTests
             h.Settings("XMLFilename") = h.Data("plan.xml")
             h.Settings("refreshmilestonesfilename") = h.Data("bridge.mlr")
             Using run As New ProgramRun(h)
-                run.Click("refresh")
+                run.Click("refresh", closes:=True)
                 run.WaitFor("Refresh Report")
                 run.Click("close", closes:=True)
                 run.WaitForEnd()
@@ -157,7 +177,8 @@ Public Class JobTests
     End Sub
 
     ''' <summary>J10: linktaskrow puts the selected Project tasks on new rows at the top of the chart, each
-    ''' row tagged with its task and outlined as in Project; the chart's own row follows.</summary>
+    ''' row tagged with its task, outlined as in Project and given its task's symbols; the chart's own row
+    ''' follows.</summary>
     <Fact>
     Public Sub J10_LinkTaskRowAddsTaggedRowsForTheTasks()
         Using h As New TestHome()
@@ -165,12 +186,14 @@ Public Class JobTests
             h.Settings("refreshmilestonesfilename") = h.Data("link.mlr")
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
             h.Settings("milestonesrow") = "1"
+            h.Settings("iAddSymbology") = "1"
             Using run As New ProgramRun(h)
                 run.Click("OK", closes:=True)
                 run.WaitForEnd(60)
             End Using
             Dim c = New SavedChart(h.Data("link.mlr"))
             Assert.Equal("1:1 2:2 3:2 4:1 5:2 6:2 7:2", String.Join(" ", Enumerable.Range(1, 7).Select(Function(n) c.LineProps(n)("RowTag") & ":" & c.LineProps(n)("OutlineLevel"))))
+            Assert.Equal({"start", "baselinestart", "baselinefinish", "finish"}, c.Symbols(1).Select(Function(s) s("SymbolTag").Split(","c)(1)).ToArray())
             Assert.Equal("Bearings", c.Cells(8)(1))
         End Using
     End Sub

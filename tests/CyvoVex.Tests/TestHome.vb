@@ -70,29 +70,13 @@ Friend Class TestHome
     End Sub
 End Class
 
-''' <summary>Runs CyvoVex.exe from its start as a process (mono, the Xvfb display in $DISPLAY,
-''' MONO_IOMAP=all) with HOME set to a TestHome, and works its windows with xdotool.</summary>
-Friend Class ProgramRun
-    Implements IDisposable
-
-    Private ReadOnly _process As Process
-    Private ReadOnly _output As New System.Text.StringBuilder()
-
+''' <summary>Runs CyvoVex.exe from its start with HOME set to a TestHome (and TMPDIR in it), and works
+''' its windows with xdotool.</summary>
+Partial Friend Class ProgramRun
     Public Sub New(ByVal home As TestHome)
-        Assert.False(String.IsNullOrEmpty(Environment.GetEnvironmentVariable("DISPLAY")), "The job tests need an X display (Xvfb) in DISPLAY.")
         home.WriteSettings()
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CyvoVex.exe") & """") With {
-            .UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True}
-        psi.EnvironmentVariables("HOME") = home.Home
-        psi.EnvironmentVariables("MONO_IOMAP") = "all"
         ' A crash of the runtime itself ends the process instead of waiting for a debugger.
-        psi.EnvironmentVariables("MONO_DEBUG") = "no-gdb-backtrace"
-        psi.EnvironmentVariables("TMPDIR") = Path.Combine(home.Home, "tmp")
-        _process = Process.Start(psi)
-        AddHandler _process.OutputDataReceived, AddressOf Collect
-        AddHandler _process.ErrorDataReceived, AddressOf Collect
-        _process.BeginOutputReadLine()
-        _process.BeginErrorReadLine()
+        Start("CyvoVex", home.Home, New Dictionary(Of String, String) From {{"MONO_DEBUG", "no-gdb-backtrace"}, {"TMPDIR", Path.Combine(home.Home, "tmp")}})
     End Sub
 
     ''' <summary>Waits until a visible window (a form or one of its controls) of the program has the text
@@ -101,8 +85,7 @@ Friend Class ProgramRun
     Public Function WaitFor(ByVal name As String, Optional ByVal seconds As Integer = 480) As String
         Dim waited = Stopwatch.StartNew()
         Do
-            Assert.False(_process.HasExited, "CyvoVex ended before " & name & " was shown: " & Output)
-            Dim ids = Xdotool("search --pid " & _process.Id & " --onlyvisible --name ""^" & System.Text.RegularExpressions.Regex.Replace(name, "[.\[\](){}*+?|^$\\]", "\$0") & "$""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim ids = Windows(name)
             If ids.Length >= 1 Then Return ids(ids.Length - 1)
             Assert.True(waited.Elapsed.TotalSeconds < seconds, name & " was not shown: " & Output)
             Threading.Thread.Sleep(500)
@@ -115,74 +98,11 @@ Friend Class ProgramRun
     Public Sub Click(ByVal name As String, Optional ByVal keys As String = "", Optional ByVal seconds As Integer = 480, Optional ByVal closes As Boolean = False)
         Dim id = WaitFor(name, seconds)
         For attempt As Integer = 1 To If(closes, 3, 1)
-            Threading.Thread.Sleep(500)
+            ' A window that has just appeared may still be moved by its Shown handler (MoveTheForm).
+            Threading.Thread.Sleep(If(attempt = 1, 2000, 500))
             Xdotool("mousemove --window " & id & " 8 8 sleep 0.5 click 1" & If(keys = "", "", " sleep 0.5 key " & keys))
             Threading.Thread.Sleep(If(closes, 5000, 500))
             If Not closes OrElse _process.HasExited OrElse Xdotool("search --onlyvisible --pid " & _process.Id & " --name "".""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).All(Function(w) w <> id) Then Exit For
         Next
     End Sub
-
-    Private Sub Collect(ByVal sender As Object, ByVal e As DataReceivedEventArgs)
-        SyncLock _output
-            _output.AppendLine(e.Data)
-        End SyncLock
-    End Sub
-
-    Private Shared Function Xdotool(ByVal args As String) As String
-        Using p = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim output = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return output
-        End Using
-    End Function
-
-    ''' <summary>The jobs end the process with Environment.Exit.</summary>
-    Public Sub WaitForEnd(Optional ByVal seconds As Integer = 480)
-        Assert.True(_process.WaitForExit(seconds * 1000), "CyvoVex did not end: " & Output)
-    End Sub
-
-    ''' <summary>What the program and the stand-ins wrote to stdout and stderr.</summary>
-    Public ReadOnly Property Output As String
-        Get
-            SyncLock _output
-                Return _output.ToString()
-            End SyncLock
-        End Get
-    End Property
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Not _process.HasExited Then _process.Kill()
-        _process.Dispose()
-    End Sub
-End Class
-
-''' <summary>A chart the chart host stand-in saved: per line its cells, line properties and symbol
-''' properties.</summary>
-Friend Class SavedChart
-    Public ReadOnly Cells As New Dictionary(Of Integer, Dictionary(Of Integer, String))
-    Public ReadOnly LineProps As New Dictionary(Of Integer, Dictionary(Of String, String))
-    Public ReadOnly Symbols As New Dictionary(Of Integer, List(Of Dictionary(Of String, String)))
-
-    Public Sub New(ByVal file As String)
-        For Each row In IO.File.ReadAllLines(file).Select(Function(l) l.Split(vbTab(0)))
-            Select Case row(0)
-                Case "line"
-                    Dim n = CInt(row(1))
-                    Cells(n) = New Dictionary(Of Integer, String)
-                    LineProps(n) = New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
-                    Symbols(n) = New List(Of Dictionary(Of String, String))
-                Case "cell" : Cells(CInt(row(1)))(CInt(row(2))) = row(3)
-                Case "lineprop" : LineProps(CInt(row(1)))(row(2)) = row(3)
-                Case "symbol" : Symbols(CInt(row(1))).Add(New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase))
-                Case "symbolprop" : Symbols(CInt(row(1)))(CInt(row(2)) - 1)(row(3)) = row(4)
-            End Select
-        Next
-    End Sub
-
-    ''' <summary>Each tagged symbol as "uid:M/d" (the task's id from its tag, and its date), in id order.</summary>
-    Public Function TaggedDates() As String
-        Dim pairs = Symbols.Values.SelectMany(Function(l) l).Where(Function(s) s.ContainsKey("SymbolTag") AndAlso s("SymbolTag").Split(","c)(0) <> "0").
-            Select(Function(s) s("SymbolTag").Split(","c)(0) & ":" & Date.ParseExact(s("Date"), "MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture).ToString("M/d", Globalization.CultureInfo.InvariantCulture))
-        Return String.Join(" ", pairs.OrderBy(Function(p) CInt(p.Split(":"c)(0))).ThenBy(Function(p) p))
-    End Function
 End Class

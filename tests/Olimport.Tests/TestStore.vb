@@ -56,27 +56,12 @@ Friend Class TestHome
     End Sub
 End Class
 
-''' <summary>Runs olimport.exe from its start as a process (mono, the Xvfb display in $DISPLAY,
-''' MONO_IOMAP=all) with HOME set to a TestHome, and works its windows with xdotool.</summary>
-Friend Class ProgramRun
-    Implements IDisposable
-
-    Private ReadOnly _process As Process
-    Private ReadOnly _output As New Text.StringBuilder()
-
+''' <summary>Runs olimport.exe from its start with HOME set to a TestHome, and works its windows with
+''' xdotool.</summary>
+Partial Friend Class ProgramRun
     Public Sub New(ByVal home As TestHome)
-        Assert.False(String.IsNullOrEmpty(Environment.GetEnvironmentVariable("DISPLAY")), "The job tests need an X display (Xvfb) in DISPLAY.")
         home.WriteSettings()
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "olimport.exe") & """") With {
-            .UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True}
-        psi.EnvironmentVariables("HOME") = home.Home
-        psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        psi.EnvironmentVariables.Remove("OUTLOOK_STORE")
-        _process = Process.Start(psi)
-        AddHandler _process.OutputDataReceived, AddressOf Collect
-        AddHandler _process.ErrorDataReceived, AddressOf Collect
-        _process.BeginOutputReadLine()
-        _process.BeginErrorReadLine()
+        Start("olimport", home.Home, New Dictionary(Of String, String) From {{"OUTLOOK_STORE", Nothing}})
     End Sub
 
     ''' <summary>Waits until exactly one visible window (a form or one of its controls) has the text name,
@@ -84,8 +69,7 @@ Friend Class ProgramRun
     Public Function WaitFor(ByVal name As String) As String
         Dim waited = Stopwatch.StartNew()
         Do
-            Assert.False(_process.HasExited, "olimport ended before " & name & " was shown: " & Output)
-            Dim ids = Xdotool("search --pid " & _process.Id & " --onlyvisible --name ""^" & Text.RegularExpressions.Regex.Replace(name, "[.\[\](){}*+?|^$\\]", "\$0") & "$""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim ids = Windows(name)
             If ids.Length = 1 Then Return ids(0)
             Assert.True(waited.Elapsed.TotalSeconds < 60, name & " was not shown: " & Output)
             Threading.Thread.Sleep(300)
@@ -99,71 +83,4 @@ Friend Class ProgramRun
         Xdotool("mousemove --window " & id & " 5 5 click 1" & If(keys = "", "", " sleep 0.5 key " & keys))
         Threading.Thread.Sleep(500)
     End Sub
-
-    Private Sub Collect(ByVal sender As Object, ByVal e As DataReceivedEventArgs)
-        SyncLock _output
-            _output.AppendLine(e.Data)
-        End SyncLock
-    End Sub
-
-    Private Shared Function Xdotool(ByVal args As String) As String
-        Using p = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim output = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return output
-        End Using
-    End Function
-
-    ''' <summary>The jobs end the process with End.</summary>
-    Public Sub WaitForEnd()
-        Assert.True(_process.WaitForExit(60000), "olimport did not end: " & Output)
-    End Sub
-
-    ''' <summary>What the program and the chart host stand-in wrote to stdout and stderr.</summary>
-    Public ReadOnly Property Output As String
-        Get
-            SyncLock _output
-                Return _output.ToString()
-            End SyncLock
-        End Get
-    End Property
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Not _process.HasExited Then _process.Kill()
-        _process.Dispose()
-    End Sub
-End Class
-
-''' <summary>A chart the chart host stand-in saved (home/milestones-charts/chartN.mlr, or the file it was
-''' opened from): per line its cells, line properties and symbol properties.</summary>
-Friend Class SavedChart
-    Public ReadOnly Cells As New Dictionary(Of Integer, Dictionary(Of Integer, String))
-    Public ReadOnly LineProps As New Dictionary(Of Integer, Dictionary(Of String, String))
-    Public ReadOnly Symbols As New Dictionary(Of Integer, List(Of Dictionary(Of String, String)))
-
-    Public Sub New(ByVal file As String)
-        For Each row In IO.File.ReadAllLines(file).Select(Function(l) l.Split(vbTab(0)))
-            Select Case row(0)
-                Case "line"
-                    Dim n = CInt(row(1))
-                    Cells(n) = New Dictionary(Of Integer, String)
-                    LineProps(n) = New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
-                    Symbols(n) = New List(Of Dictionary(Of String, String))
-                Case "cell" : Cells(CInt(row(1)))(CInt(row(2))) = row(3)
-                Case "lineprop" : LineProps(CInt(row(1)))(row(2)) = row(3)
-                Case "symbol" : Symbols(CInt(row(1))).Add(New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase))
-                Case "symbolprop" : Symbols(CInt(row(1)))(CInt(row(2)) - 1)(row(3)) = row(4)
-            End Select
-        Next
-    End Sub
-
-    ''' <summary>Each line as "cell 1 text:outline level".</summary>
-    Public Function Outline() As String
-        Return String.Join("|", Cells.Keys.Select(Function(n) Cells(n)(1) & ":" & LineProps(n)("OutlineLevel")))
-    End Function
-
-    ''' <summary>Each line as "cell 1 text:symbol dates".</summary>
-    Public Function SymbolDates() As String
-        Return String.Join("|", Cells.Keys.Select(Function(n) Cells(n)(1) & ":" & String.Join(",", Symbols(n).Select(Function(s) CDate(s("Date")).ToString("M/d")))))
-    End Function
 End Class
