@@ -29,6 +29,48 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>J1 swim lane: the coded chart type kept in the settings (Coded Finish Dates), the code field
+    ''' Text1 and its defined codes: one lane per code, with its task's baseline finish and finish.</summary>
+    <Fact>
+    Public Sub J1_SwimLaneMakesALanePerCode()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "build"
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            h.Settings("minortypestring") = "codedfinishdates"
+            h.Settings("currentcodedcodes") = "3,Divers,Paving,Steel"
+            Using run As New ProgramRun(h)
+                run.Click("Swimlane ")
+                run.WaitGone("Swimlane ")
+                run.Click("make chart")
+                run.Click("Close", closes:=True)
+                run.WaitForEnd()
+            End Using
+            Dim c = Chart(h)
+            Assert.Equal({"Divers", "Paving", "Steel"}, c.Cells.Values.Select(Function(r) r(1)).ToArray())
+            Assert.Equal("2:2/20 2:2/26 5:4/10 5:4/24 6:5/15 6:5/22", c.TaggedDates())
+        End Using
+    End Sub
+
+    ''' <summary>J1 wizard: the whole wizard from its symbology page (Gantt bars - current): a row per task
+    ''' under its outline level, a start and a finish symbol per bar, one symbol per milestone.</summary>
+    <Fact>
+    Public Sub J1_WizardMakesGanttBarsFromTheChosenSymbology()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "build"
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            Using run As New ProgramRun(h)
+                run.Click("Wizard")
+                run.WaitGone("Wizard")
+                run.Click("make chart")
+                run.Click("Close", closes:=True)
+                run.WaitForEnd()
+            End Using
+            Dim c = Chart(h)
+            Assert.Equal("Survey:2|Inspect piers:3|Survey signed off:3|Repair:2|Replace bearings:3|Resurface deck:3|Bridge reopened:3", c.Outline())
+            Assert.Equal("1:2/2 1:2/27 2:2/2 2:2/26 3:2/27 4:3/2 4:5/29 5:3/2 5:4/24 6:4/27 6:5/22 7:5/29", c.TaggedDates())
+        End Using
+    End Sub
+
     ''' <summary>J2: an MS Project XML file through the built-in chart types page (Finish Dates
     ''' Scattered): one lane per top-level task, each finish tagged with its task's UniqueID.</summary>
     <Fact>

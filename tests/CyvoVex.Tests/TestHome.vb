@@ -92,6 +92,16 @@ Partial Friend Class ProgramRun
         Loop
     End Function
 
+    ''' <summary>Waits until no visible window of the program has the text name: a wizard page hides the
+    ''' window before it when it has loaded, and its buttons take clicks from then on.</summary>
+    Public Sub WaitGone(ByVal name As String, Optional ByVal seconds As Integer = 480)
+        Dim waited = Stopwatch.StartNew()
+        Do While Windows(name).Length > 0
+            Assert.True(waited.Elapsed.TotalSeconds < seconds, name & " stayed: " & Output)
+            Threading.Thread.Sleep(500)
+        Loop
+    End Sub
+
     ''' <summary>Clicks the window, then presses the keys (xdotool key names) there. A button that closes its
     ''' window (closes) is clicked again while the window stays: Mono sometimes drops a click on a window
     ''' that has just appeared.</summary>
