@@ -29,25 +29,29 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J1 swim lane: the coded chart type kept in the settings (Coded Finish Dates), the code field
-    ''' Text1 and its defined codes: one lane per code, with its task's baseline finish and finish.</summary>
+    ''' <summary>J1 swim lane: the coded chart type kept in the settings (Coded Finish Dates), its lanes set up
+    ''' from the codes of the file's code field (Text1): one lane per code, in task order, with its task's
+    ''' baseline finish and finish.</summary>
     <Fact>
     Public Sub J1_SwimLaneMakesALanePerCode()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "build"
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
             h.Settings("minortypestring") = "codedfinishdates"
-            h.Settings("currentcodedcodes") = "3,Divers,Paving,Steel"
             Using run As New ProgramRun(h)
                 run.Click("Swimlane ")
                 run.WaitGone("Swimlane ")
+                run.Click("Set up swimlanes")
+                run.Click("get codes from file")
+                run.Click("ok", closes:=True)
                 run.Click("make chart")
                 run.Click("Close", closes:=True)
                 run.WaitForEnd()
             End Using
             Dim c = Chart(h)
-            Assert.Equal({"Divers", "Paving", "Steel"}, c.Cells.Values.Select(Function(r) r(1)).ToArray())
+            Assert.Equal({"Divers", "Steel", "Paving"}, c.Cells.Values.Select(Function(r) r(1)).ToArray())
             Assert.Equal("2:2/20 2:2/26 5:4/10 5:4/24 6:5/15 6:5/22", c.TaggedDates())
+            Assert.Equal("3,divers,steel,paving,", h.Setting("currentcodedcodes"))
         End Using
     End Sub
 

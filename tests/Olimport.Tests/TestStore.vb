@@ -76,10 +76,11 @@ Partial Friend Class ProgramRun
         Loop
     End Function
 
-    ''' <summary>Clicks the window, then presses the keys (xdotool key names) there.</summary>
+    ''' <summary>Clicks the window, then presses the keys (xdotool key names) there. A window that has just
+    ''' appeared is given time to settle first: Mono may drop the click or the keys on it.</summary>
     Public Sub Click(ByVal name As String, Optional ByVal keys As String = "")
         Dim id = WaitFor(name)
-        Threading.Thread.Sleep(300)
+        Threading.Thread.Sleep(1500)
         Xdotool("mousemove --window " & id & " 5 5 click 1" & If(keys = "", "", " sleep 0.5 key " & keys))
         Threading.Thread.Sleep(500)
     End Sub
