@@ -11,6 +11,11 @@ Public Class JobTests
         Return New SavedChart(Path.Combine(h.ChartFolder, name))
     End Function
 
+    ''' <summary>The slides of the new presentation, as the PowerPoint stand-in lists them in the temp folder.</summary>
+    Private Shared Function Slides(ByVal h As TestHome) As String()
+        Return File.ReadAllLines(Path.Combine(h.Home, "tmp", "PowerPoint", "Presentation1.txt"))
+    End Function
+
     ''' <summary>J1: a Project file (opened by the MS Project stand-in) through the wizard's first window and
     ''' its built-in chart types page: one row per top-level task, each finish tagged with its UniqueID.</summary>
     <Fact>
@@ -125,9 +130,9 @@ Public Class JobTests
                 run.Click("copy", closes:=True)
                 run.WaitForEnd()
             End Using
-            Dim slides = File.ReadAllLines(Path.Combine(h.Home, "tmp", "PowerPoint", "Presentation1.txt"))
-            Assert.Single(slides)
-            Assert.StartsWith("slide 1 | section  | picture ", slides(0))
+            Dim listing = Slides(h)
+            Assert.Single(listing)
+            Assert.StartsWith("slide 1 | section  | picture ", listing(0))
         End Using
     End Sub
 
@@ -142,9 +147,9 @@ Public Class JobTests
                 run.Click("copy", closes:=True)
                 run.WaitForEnd()
             End Using
-            Dim slides = File.ReadAllLines(Path.Combine(h.Home, "tmp", "PowerPoint", "Presentation1.txt"))
-            Assert.Single(slides)
-            Assert.StartsWith("slide 1 | section  | picture ", slides(0))
+            Dim listing = Slides(h)
+            Assert.Single(listing)
+            Assert.StartsWith("slide 1 | section  | picture ", listing(0))
         End Using
     End Sub
 
