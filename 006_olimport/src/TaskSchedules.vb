@@ -845,10 +845,11 @@ Module TaskSchedules
 
                 End Select
 
-                ' A row is kept only if at least one symbol was placed. Otherwise the row number
-                ' is handed back, so the next task writes over this row, and a task with no date
-                ' inside the schedule range leaves no line on the chart.
+                ' A row is kept only if at least one symbol was placed. Otherwise the row is
+                ' deleted and its number handed back, so a task with no date inside the schedule
+                ' range leaves no line on the chart.
                 If SymbolCount = 0 Then
+                    milestonesobject.deletetaskline(MilestonesRowNumber)
                     MilestonesRowNumber -= 1
                 End If
 

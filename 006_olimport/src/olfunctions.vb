@@ -441,7 +441,7 @@ Module olfunctions
         ncalendarfields += 1
         calendarfields(ncalendarfields) = "Organizer"
         ncalendarfields += 1
-        calendarfields(ncalendarfields) = "Recurrence"
+        calendarfields(ncalendarfields) = "Recurring"
         ncalendarfields += 1
         calendarfields(ncalendarfields) = "Required attendees"
         ncalendarfields += 1

@@ -21,33 +21,37 @@ Public Class JobTests
     Public Sub O1_CalendarItemsBecomeAMilestoneChart()
         Using h As New TestHome()
             h.Folder("Calendar",
-                     TestHome.Appt("Kickoff", "20150112T090000", "20150112T100000", "LOCATION:Room 1" & vbCrLf),
+                     TestHome.Appt("Kickoff", "20150112T090000", "20150112T100000", "LOCATION:Room 1" & vbCrLf & "RRULE:FREQ=WEEKLY;COUNT=2" & vbCrLf),
                      TestHome.Appt("Last year", "20141201T090000", "20141201T100000"),
                      TestHome.Appt("Workshop", "20150203", "20150206"))
             ImportSettings(h)
             ' Column 2 as frmChooseColumns shows it; it saves it again for the import to read.
             h.Settings("olCalendarColumn2") = "Location"
+            h.Settings("olCalendarColumn3") = "Organizer"
             Using run As New ProgramRun(h)
                 run.Click("To Do List", "Up Up") ' the chart type: Milestone Chart
                 run.Click("Next >")
                 run.WaitFor("Outlook to Milestones wizard - choose fields for columns")
+                run.Click("Organizer", "Down", 2) ' column 3: the list's next field, Recurring
                 run.Click("Next >")
                 run.WaitFor("Outlook to Milestones wizard - choose text and notes")
                 run.Click("Finish")
                 run.WaitForEnd()
             End Using
             Dim c = Chart(h)
-            Assert.Equal("Kickoff:1/12|Workshop:2/3,2/6", c.SymbolDates())
-            Assert.Equal("Room 1", c.Cells(1)(2))
+            Assert.Equal("Kickoff:1/12|Kickoff:1/19|Workshop:2/3,2/6", c.SymbolDates())
+            Assert.Equal("Room 1|True|False", c.Cells(1)(2) & "|" & c.Cells(1)(3) & "|" & c.Cells(3)(3))
         End Using
     End Sub
 
     <Fact>
     Public Sub O2_TasksBecomeAGanttChartWithFolderOutline()
         Using h As New TestHome()
-            h.Folder("Tasks", TestHome.Todo("Write plan", "20150105", "20150120", 100))
-            h.Folder("Tasks/Project A", TestHome.Todo("Build", "20150201", "20150228", 20))
+            ' A task out of the date range is dropped: the last before a subfolder and the last of all.
+            h.Folder("Tasks", TestHome.Todo("Write plan", "20150105", "20150120", 100), TestHome.Todo("Old", "20140105", "20140120", 40))
+            h.Folder("Tasks/Project A", TestHome.Todo("Build", "20150201", "20150228", 20), TestHome.Todo("Older", "20140201", "20140228", 30))
             ImportSettings(h)
+            h.Settings("olTaskColumn2") = "Due Date"
             Using run As New ProgramRun(h)
                 run.Click("To Do List", "Up Up Up Up") ' the chart type: Basic Gantt Chart
                 run.Click("Next >")
@@ -60,6 +64,7 @@ Public Class JobTests
             Dim c = Chart(h)
             Assert.Equal("Tasks:1|Write plan:2|Project A:2|Build:3", c.Outline())
             Assert.Equal("Tasks:|Write plan:1/5,1/20|Project A:|Build:2/1,2/28", c.SymbolDates())
+            Assert.Equal("Project A", String.Concat(c.Cells(3).Values))
         End Using
     End Sub
 

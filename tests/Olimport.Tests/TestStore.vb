@@ -64,13 +64,13 @@ Partial Friend Class ProgramRun
         Start("olimport", home.Home, New Dictionary(Of String, String) From {{"OUTLOOK_STORE", Nothing}})
     End Sub
 
-    ''' <summary>Waits until exactly one visible window (a form or one of its controls) has the text name,
-    ''' and answers its id.</summary>
-    Public Function WaitFor(ByVal name As String) As String
+    ''' <summary>Waits until exactly count visible windows (a form or its controls; an editable combo box
+    ''' shows as two, the box and its text) have the text name, and answers the first one's id.</summary>
+    Public Function WaitFor(ByVal name As String, Optional ByVal count As Integer = 1) As String
         Dim waited = Stopwatch.StartNew()
         Do
             Dim ids = Windows(name)
-            If ids.Length = 1 Then Return ids(0)
+            If ids.Length = count Then Return ids(0)
             Assert.True(waited.Elapsed.TotalSeconds < 60, name & " was not shown: " & Output)
             Threading.Thread.Sleep(300)
         Loop
@@ -78,8 +78,8 @@ Partial Friend Class ProgramRun
 
     ''' <summary>Clicks the window, then presses the keys (xdotool key names) there. A window that has just
     ''' appeared is given time to settle first: Mono may drop the click or the keys on it.</summary>
-    Public Sub Click(ByVal name As String, Optional ByVal keys As String = "")
-        Dim id = WaitFor(name)
+    Public Sub Click(ByVal name As String, Optional ByVal keys As String = "", Optional ByVal count As Integer = 1)
+        Dim id = WaitFor(name, count)
         Threading.Thread.Sleep(1500)
         Xdotool("mousemove --window " & id & " 5 5 click 1" & If(keys = "", "", " sleep 0.5 key " & keys))
         Threading.Thread.Sleep(500)
