@@ -17,6 +17,7 @@ Partial Public Module XLSCommonFunctions
         Dim progress As FormXLSBuildProgress = Nothing
         mBuildCancelled = False
         mStdDrawn = 0 : mStdSkipped = 0 : mStdBlankRows = 0 : mStdRowsPlaced = 0 : mRagUnmatchedStatus = 0 : mCodedRowsUsed = 0
+        mStdAnyValueSets = False : mStdStopCol = 0
         PageTrackingReset()
         ptemplatename = Trim(Getregistrysetting("ptemplatename", "finishdatesscattered") & "")
         Dim tkey As String = FixedUpText(ptemplatename)
@@ -65,6 +66,7 @@ Partial Public Module XLSCommonFunctions
                 Finally
                     mScatterAuto = False
                 End Try
+                mStdDrawn = InterfaceTasksDrawn()
             Else
                 mStdSymbologyKey = ForcedSymbologyFor(tkey)
                 mStdForcedSymbology = Len(mStdSymbologyKey) > 0
@@ -81,6 +83,17 @@ Partial Public Module XLSCommonFunctions
                 If mStdSymbologyKey = "summary-presentationtimeline" Then
                     PutOutPresentationTimeline(objms, BuildColumnSourceMap(), New List(Of Integer), progress)
                 Else
+                    ' The data graph pages' fields go to chart columns 6-8 and 16-18; the stoplight
+                    ' shows in column 10 and compares hidden columns 19 and 20.
+                    For v As Integer = 1 To 6
+                        mStdVSSheetCol(v) = FindSpreadsheetColumn(Getregistrysetting("xlsvs" & v, "none"))
+                        mStdVSChartCol(v) = If(mStdVSSheetCol(v) > 0, DataGraphColumnFor(v), 0)
+                        If mStdVSSheetCol(v) > 0 Then mStdAnyValueSets = True
+                    Next
+                    mStdStopType = FixedUpText(Getregistrysetting("xlsstoplighttype", "none"))
+                    mStdStopSheetA = FindSpreadsheetColumn(Getregistrysetting("xlsstoplightcolA", "none"))
+                    mStdStopSheetB = FindSpreadsheetColumn(Getregistrysetting("xlsstoplightcolB", "none"))
+                    If mStdStopType <> "none" AndAlso mStdStopSheetA > 0 Then mStdStopCol = 10 : mStdStopColA = 19 : mStdStopColB = 20
                     SetUpStoplightColumnXLS(objms)
                     PutOutStandardRows(objms, progress)
                 End If
@@ -149,6 +162,13 @@ Partial Public Module XLSCommonFunctions
                     objms.putcell(chartrow, mEVColName, TaskNameV)
                     If mEVBacCol > 0 Then objms.putcell(chartrow, mEVColBac, ColumnCellText(mEVBacCol, r))
                     If mEVActualCostCol > 0 Then objms.putcell(chartrow, mEVColActualCost, ColumnCellText(mEVActualCostCol, r))
+                End If
+                For v As Integer = 1 To 6
+                    If mStdVSChartCol(v) > 0 Then objms.putcell(chartrow, mStdVSChartCol(v), ColumnCellText(mStdVSSheetCol(v), r))
+                Next
+                If mStdStopCol > 0 Then
+                    objms.putcell(chartrow, mStdStopColA, ColumnCellText(mStdStopSheetA, r))
+                    If mStdStopSheetB > 0 Then objms.putcell(chartrow, mStdStopColB, ColumnCellText(mStdStopSheetB, r))
                 End If
             End If
             Dim level As Integer = OutlineLevelAt(r)

@@ -152,11 +152,11 @@ Partial Public Module XLSCommonFunctions
             ' At least one date column is required. A column below 1 is skipped in the loop.
             If iStartDate < 1 AndAlso iFinishDate < 1 Then Return False
             Dim ur As Object = CurrentWS.UsedRange
-            ' The first row of the used range is never read for dates.
-            Dim firstRow As Integer = ur.Row + 1
-            Dim lastRow As Integer = ur.Row + ur.Rows.Count - 1
-            ' At most 5001 rows are read. For example, firstRow 2 gives a lastRow no higher than
-            ' 5002.
+            ' The first row of the used range is never read for dates: task rows count from 1,
+            ' and GetTaskValue reads the row below.
+            Dim firstRow As Integer = 1
+            Dim lastRow As Integer = ur.Rows.Count - 1
+            ' At most 5001 rows are read, so lastRow is no higher than 5001.
             If lastRow - firstRow > 5000 Then lastRow = firstRow + 5000
             For r As Integer = firstRow To lastRow
                 For Each col As Integer In {iStartDate, iFinishDate}

@@ -20,7 +20,7 @@ Friend Module Host
     Public Function MakeWorkbook(folder As String, Optional finishShift As Integer = 0) As String
         Dim rows As Object()() = {
             New Object() {1, "Project Alpha", #1/5/2026#, #6/30/2026#, 1, 40, #6/15/2026#, "On Schedule", "Design", 1000, 450},
-            New Object() {2, "Requirements", #1/5/2026#, #2/13/2026#, 2, 100, #2/10/2026#, "Complete", "Design", 200, 210},
+            New Object() {2, "Requirements", #1/6/2026#, #2/13/2026#, 2, 100, #2/10/2026#, "Complete", "Design", 200, 210},
             New Object() {3, "Design review", #2/20/2026#, #2/20/2026#, 2, 100, #2/20/2026#, "Complete", "Design", 0, 0},
             New Object() {4, "Build", #2/23/2026#, #5/29/2026#, 2, 30, #5/15/2026#, "Behind", "Build", 500, 180},
             New Object() {5, "Test", #6/1/2026#, #6/26/2026#, 2, 0, #6/12/2026#, "Future", "Test", 250, 0},

@@ -26,6 +26,11 @@ Public Class JobTests
     Public Sub E1_WizardBuildDrawsAGanttChartOfTheSheet()
         Dim folder As String = NewRun()
         Dim app = OpenExcel(MakeWorkbook(folder))
+        ' As the data graph and stoplight pages save them: graph 1 = BAC, finish vs baseline finish.
+        SetSetting("xlsvs1", "BAC")
+        SetSetting("xlsstoplighttype", "comparetwodatecolumns")
+        SetSetting("xlsstoplightcolA", "Finish")
+        SetSetting("xlsstoplightcolB", "Baseline Finish")
         Call New CommonClass().ShowTheWizard(app)
         FormXLSMainWindowx.HandleWizard()
         Using New Answerer("Yes", "close")
@@ -33,6 +38,16 @@ Public Class JobTests
         End Using
         Dim chart As String = SavedCharts(folder).Last()
         Assert.Equal(6, Records(chart, "line").Count)
+        ' Value set 1 is BAC, read from chart column 6; the stoplight (column 10) compares 19 with 20.
+        Assert.Equal("BAC", Records(chart, "scope", "valueset 1", "Name")(0)(3))
+        Assert.Equal("6", Records(chart, "scope", "valueset 1", "Type3Column")(0)(3))
+        Assert.Equal("500", Records(chart, "cell", "4", "6")(0)(3))
+        Assert.Equal({"19", "20"}, {Records(chart, "scope", "calculationcolumn 10", "Factor1")(0)(3), Records(chart, "scope", "calculationcolumn 10", "Factor2")(0)(3)})
+        Assert.Equal({"5/29/2026", "5/15/2026"}, {Records(chart, "cell", "4", "19")(0)(3), Records(chart, "cell", "4", "20")(0)(3)})
+        ' The layout page's date range starts at the first task.
+        Dim first, last As Date
+        Assert.True(XLSSheetDateSpan(first, last))
+        Assert.Equal(#1/5/2026#, first)
         Assert.Equal("Build", Records(chart, "cell", "4", "1")(0)(3))
         Assert.Equal("4,start,none,none,none,none", SymbolProp(chart, 4, 1, "SymbolTag"))
         Assert.Equal("05/29/2026", SymbolProp(chart, 4, 2, "Date"))
@@ -104,6 +119,7 @@ Public Class JobTests
         Dim chart As String = SavedCharts(folder).Last()
         Assert.Equal("Project Alpha", Records(chart, "cell", "1", "1")(0)(3))
         Assert.Equal(5, Records(chart, "symbol", "1").Count)
+        Assert.Contains("Tasks added:    5", File.ReadAllText(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "milesexcelcreation.txt")))
         Using New Answerer("Yes")
             Click(FormXLSMainWindowx, "BTN_DeleteSettings_Click")
         End Using
