@@ -84,7 +84,7 @@ Partial Public Module XLSCommonFunctions
                     PutOutPresentationTimeline(objms, BuildColumnSourceMap(), New List(Of Integer), progress)
                 Else
                     ' The data graph pages' fields go to chart columns 6-8 and 16-18; the stoplight
-                    ' shows in column 10 and compares hidden columns 19 and 20.
+                    ' takes the first free right column and compares the two hidden columns after it.
                     For v As Integer = 1 To 6
                         mStdVSSheetCol(v) = FindSpreadsheetColumn(Getregistrysetting("xlsvs" & v, "none"))
                         mStdVSChartCol(v) = If(mStdVSSheetCol(v) > 0, DataGraphColumnFor(v), 0)
@@ -93,7 +93,7 @@ Partial Public Module XLSCommonFunctions
                     mStdStopType = FixedUpText(Getregistrysetting("xlsstoplighttype", "none"))
                     mStdStopSheetA = FindSpreadsheetColumn(Getregistrysetting("xlsstoplightcolA", "none"))
                     mStdStopSheetB = FindSpreadsheetColumn(Getregistrysetting("xlsstoplightcolB", "none"))
-                    If mStdStopType <> "none" AndAlso mStdStopSheetA > 0 Then mStdStopCol = 10 : mStdStopColA = 19 : mStdStopColB = 20
+                    If mStdStopType <> "none" AndAlso mStdStopSheetA > 0 Then mStdStopCol = If(nextrightcolumn > 0, nextrightcolumn, 11) : mStdStopColA = mStdStopCol + 1 : mStdStopColB = mStdStopCol + 2
                     SetUpStoplightColumnXLS(objms)
                     PutOutStandardRows(objms, progress)
                 End If

@@ -32,18 +32,20 @@ Public Class JobTests
         SetSetting("xlsstoplightcolA", "Finish")
         SetSetting("xlsstoplightcolB", "Baseline Finish")
         Call New CommonClass().ShowTheWizard(app)
+        FormXLSMainWindowx.Show() ' as the start shows it: its Load maps the sheet's fields
         FormXLSMainWindowx.HandleWizard()
         Using New Answerer("Yes", "close")
             Click(FormXLSWizardChooseSymbologyx, "BTN_MakeChart_Click")
         End Using
         Dim chart As String = SavedCharts(folder).Last()
         Assert.Equal(6, Records(chart, "line").Count)
-        ' Value set 1 is BAC, read from chart column 6; the stoplight (column 10) compares 19 with 20.
+        ' Value set 1 is BAC, read from chart column 6; the stoplight takes the first free right
+        ' column (11) and compares the two after it.
         Assert.Equal("BAC", Records(chart, "scope", "valueset 1", "Name")(0)(3))
         Assert.Equal("6", Records(chart, "scope", "valueset 1", "Type3Column")(0)(3))
         Assert.Equal("500", Records(chart, "cell", "4", "6")(0)(3))
-        Assert.Equal({"19", "20"}, {Records(chart, "scope", "calculationcolumn 10", "Factor1")(0)(3), Records(chart, "scope", "calculationcolumn 10", "Factor2")(0)(3)})
-        Assert.Equal({"5/29/2026", "5/15/2026"}, {Records(chart, "cell", "4", "19")(0)(3), Records(chart, "cell", "4", "20")(0)(3)})
+        Assert.Equal({"12", "13"}, {Records(chart, "scope", "calculationcolumn 11", "Factor1")(0)(3), Records(chart, "scope", "calculationcolumn 11", "Factor2")(0)(3)})
+        Assert.Equal({"5/29/2026", "5/15/2026"}, {Records(chart, "cell", "4", "12")(0)(3), Records(chart, "cell", "4", "13")(0)(3)})
         ' The layout page's date range starts at the first task.
         Dim first, last As Date
         Assert.True(XLSSheetDateSpan(first, last))
