@@ -26,7 +26,7 @@ Public Class FormLinkToProjectListedSymbology
         ' 22 makes SelectedIndex throw. Setting it raises SelectedIndexChanged, which rebuilds the
         ' status list and the text controls.
         CBsymbology.SelectedIndex = Getregistrysettinginteger("symbologytypeindex", "1") - 1
-        TagSymbolTextAndNotes = SetCheckBoxValue(CHKTagSymbolTextAndNotes, "tagSymbolTextandnotes")
+        TagSymbolTextAndNotes = SetCheckBoxValue(CHKTagSymbolTextAndNotes, "TagSymbolTextAndNotes")
         'set up the symbology radio buttons
         If (iOptimizeSymbology = 1) Then
             RBoptimizesymbology2.Checked = True

@@ -173,7 +173,7 @@ Public Class FormRefreshTextOptions
             ' The note mode goes to the global and the settings. The text mode goes only to the
             ' settings.
             refreshsymbolnotetype = If(RBUpdatesymbolnotesusingfieldsspecified.Checked, 2, 1)
-            strmode = "refreshsymbolnotetype"
+            strmode = "refreshSymbolnotetype"
             Saveregistrysetting(strmode, CStr(refreshsymbolnotetype))
 
             Call PackLines(CBStartSymbolTextLine1.Text, CBStartSymbolTextLine2.Text, CBStartSymbolTextLine3.Text, start1, start2, start3)

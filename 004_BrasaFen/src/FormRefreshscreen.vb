@@ -134,7 +134,7 @@ Partial Public Class FormRefreshscreen
         SetCheckBoxValue(CHKReportInactive, "iReportInactiveTasks")
 
         DefaultStr = "1"
-        SubKeyStr = "IReportExceptions"
+        SubKeyStr = "iReportExceptions"
         iReportExceptions = Getregistrysettinginteger(SubKeyStr, DefaultStr)
         SubKeyStr = "PercentCompleteField"
         DefaultStr = "%complete"
@@ -241,12 +241,12 @@ Partial Public Class FormRefreshscreen
         End If
 
         SetCheckBoxValue(CHKReportExceptions, "iReportExceptions")
-        ' Ignore times is always ticked on open; the saved Ignoretimes value is not read back.
+        ' Ignore times is always ticked on open; the saved IgnoreTimes value is read by the refresh, not here.
         CHKIgnoreTimes.CheckState = System.Windows.Forms.CheckState.Checked
         SetCheckBoxValue(CHKRefreshAllColumns, "RefreshAllColumns")
 
         CHKRefreshPC.Enabled = True
-        RefreshPC = SetCheckBoxValue(CHKRefreshPC, "refreshpc")
+        RefreshPC = SetCheckBoxValue(CHKRefreshPC, "RefreshPC")
 
         ' The individual percent-complete setting is read from the registry only when percent
         ' complete refresh is on.
@@ -274,7 +274,7 @@ Partial Public Class FormRefreshscreen
         EnableDialogButtons()
 
 
-        ResetDates = SetCheckBoxValue(CHKResetDates, "resetdates")
+        ResetDates = SetCheckBoxValue(CHKResetDates, "ResetDates")
 
         RefreshAllColumns = SetCheckBoxValue(CHKRefreshAllColumns, "RefreshAllColumns")
 
@@ -316,7 +316,7 @@ Partial Public Class FormRefreshscreen
 
     Private Sub RefreshTextAndNotes_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CHKRefreshTextAndNotes.CheckedChanged
         refreshSymbolTexttype = SymbolTextTypeForRefresh()
-        refreshnotes = Getcheckboxvalue(CHKRefreshTextAndNotes, "RefreshNotes")
+        refreshnotes = Getcheckboxvalue(CHKRefreshTextAndNotes, "refreshnotes")
         EnableDialogButtons()
     End Sub
 
@@ -451,9 +451,9 @@ Partial Public Class FormRefreshscreen
 
         Saveregistrysetting("obsoletenewsymbol", CStr(ToolboxSymbolChosen(CBNewSymbol)))
 
-        RefreshPC = Getcheckboxvalue(CHKRefreshPC, "refreshPC")
+        RefreshPC = Getcheckboxvalue(CHKRefreshPC, "RefreshPC")
 
-        IgnoreTimes = Getcheckboxvalue(CHKIgnoreTimes, "Ignoretimes")
+        IgnoreTimes = Getcheckboxvalue(CHKIgnoreTimes, "IgnoreTimes")
 
         iReportProjectTasksNotMatched = Getcheckboxvalue(CHKReportMissingProjectTasks, "iReportProjectTasksNotMatched")
 

@@ -84,7 +84,7 @@ Partial Public Class FormWizardChartTypesBaselineoptions
         ' each run would add onto the last total.
         MPCFormsFns.iNumberofMultBaselines = 0
 
-        MPCFormsFns.iMultipleBaseline = MPCWizFns.Getcheckboxvalue(CHKBaseline, "iMultBase")
+        MPCFormsFns.iMultipleBaseline = MPCWizFns.Getcheckboxvalue(CHKBaseline, "iMultbase")
         If MPCFormsFns.iMultipleBaseline = 1 Then
             MPCFormsFns.iNumberofMultBaselines = MPCFormsFns.iNumberofMultBaselines + 1
         End If

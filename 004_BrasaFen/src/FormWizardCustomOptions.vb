@@ -37,7 +37,7 @@ Public Class FormWizardCustomOptions
 
             MoveTheForm(Me)
 
-            sKeyName = "iCustomTitleOption"
+            sKeyName = "icustomtitleoption"
             sKeyDefault = "0"
             ' With no saved choice, 0 selects the template's own title. A value outside 0 to 2
             ' leaves no radio button checked and the template title untouched.

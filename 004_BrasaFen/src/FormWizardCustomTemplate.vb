@@ -686,7 +686,7 @@ LoadDone:
 
         ' Keeps the registry slots and the summary bar choice in step with the box on every
         ' change.
-        MPCWizMain.icriticaltasksRed = Getcheckboxvalue(CHKColorCriticalTasksRed, "icriticaltasksRed")
+        MPCWizMain.icriticaltasksRed = Getcheckboxvalue(CHKColorCriticalTasksRed, "icriticaltasksred")
         SaveCriticalChoice()
         EnforceProjectBarsForCritical()
         SaveSummaryBarsChoice()

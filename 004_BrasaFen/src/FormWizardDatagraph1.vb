@@ -11,16 +11,16 @@ Partial Public Class FormWizardDatagraph1
         Dim value As String
         MPCWizMain.FNname = "getdatagraphsettingsfromregistry"
         Try
-            value = "DG1Overlay"
+            value = "dg1overlay"
             Dg1overlay = Getregistrysettinginteger(value, "0")
 
-            value = "graph1type"
+            value = "Graph1Type"
             MPCWizMain.Graph1Type = Getregistrysetting(value, "line")
 
-            value = "DG1Overlay"
+            value = "dg1overlay"
             Dg1overlay = Getregistrysettinginteger(value, "0")
 
-            value = "graph2type"
+            value = "Graph2Type"
             MPCWizMain.Graph2Type = Getregistrysetting(value, "line")
 
             MPCWizMain.numberofvaluesetsonDataGraph1 = 0
@@ -174,7 +174,7 @@ Partial Public Class FormWizardDatagraph1
                 RBGraph1bar.Checked = True
             End If
 
-            resultstring = "Dg1overlay"
+            resultstring = "dg1overlay"
             Dg1overlay = Getregistrysettinginteger(resultstring, "0")
             If Dg1overlay = 1 Then
                 CHKDg1overlay.CheckState = System.Windows.Forms.CheckState.Checked
@@ -399,7 +399,7 @@ Partial Public Class FormWizardDatagraph1
             If RBgraph1line.Checked Then
                 Dim value As String
                 MPCWizMain.Graph1Type = "line"
-                value = "graph1type"
+                value = "Graph1Type"
 
                 Saveregistrysetting(value, MPCWizMain.Graph1Type)
 
@@ -415,7 +415,7 @@ Partial Public Class FormWizardDatagraph1
             If RBGraph1bar.Checked Then
                 Dim value As String
                 MPCWizMain.Graph1Type = "bar"
-                value = "graph1type"
+                value = "Graph1Type"
 
                 Saveregistrysetting(value, MPCWizMain.Graph1Type)
 

@@ -119,13 +119,13 @@ Partial Public Class FormWizardStoplights
             Picture1.Visible = True
             PICStatusfield.Visible = False
             'get the current stoplight information from the settings
-            temp = "stoplightdatefielda" : temp2 = "none"
+            temp = "stoplightdatefieldA" : temp2 = "none"
             stoplightdatefieldA = Getregistrysetting(temp, temp2)
-            temp2 = "stoplightdatefieldB" : temp = "none"
+            temp2 = "stoplightdatefieldb" : temp = "none"
             stoplightdatefieldB = Getregistrysetting(temp2, temp)
             temp = "stoplightnumberfieldA" : temp2 = "none"
             stoplightnumberfieldA = Getregistrysetting(temp, temp2)
-            temp2 = "stoplightnumberfieldB" : temp = "none"
+            temp2 = "stoplightnumberfieldb" : temp = "none"
             stoplightnumberfieldB = Getregistrysetting(temp2, temp)
             temp = "ganttstoplighttitle" : temp2 = "Stoplight"
             ganttstoplighttitle = Getregistrysetting(temp, temp2)

@@ -630,11 +630,11 @@ Partial Public Class FormWizardSwimLane
 
 		MPCWizMain.FNname = "setdrsettings"
 		Try
-			MPCWizMain.iShowBaseline = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKbaseline, "ishowbaseline")
+			MPCWizMain.iShowBaseline = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKbaseline, "iShowBaseline")
 			' SetCheckBoxValue returns the value it applied, so the global and the checkbox stay
 			' in step.
 			iAddCodedGanttChartSummaryBar = SetCheckBoxValue(FormWizardSwimLaneSettings.CHKShowSummary, "iAddCodedGanttChartSummaryBar")
-			UseMatchingColors = SetCheckBoxValue(FormWizardSwimLaneSettings.CHKMatchingColors, "usematchingcolors")
+			UseMatchingColors = SetCheckBoxValue(FormWizardSwimLaneSettings.CHKMatchingColors, "UseMatchingColors")
 			codedsymbolsandbarsStatusField = Getregistrysetting("codedsymbolsandbarsstatusfield", "date1")
 			CompareCodeLength = Getregistrysettinginteger("comparecodelength", "4")
 			FinishSymbolTextLine1 = Getregistrysetting("FinishSymbolTextLine1", "name")
@@ -671,7 +671,7 @@ Partial Public Class FormWizardSwimLane
 			codedsymbolsandbarsToolbox = FixedUpText(FormWizardSwimLaneSettings.CBToolboxrow.Text)
 			iAddCodedGanttChartSummaryBar = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKShowSummary, "iAddCodedGanttChartSummaryBar")
 			UseMatchingColors = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKMatchingColors, "UseMatchingColors")
-			MPCWizMain.iShowBaseline = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKbaseline, "ishowbaseline")
+			MPCWizMain.iShowBaseline = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKbaseline, "iShowBaseline")
 			Saveregistrysetting("iShowBaseline", CStr(MPCWizMain.iShowBaseline))
 			Getcheckboxvalue(FormWizardSwimLaneSettings.MinimizeRows, "MinimizeCodedGanttRows")
 			codedsymbolsandbarsStatusField = FixedUpText(FormWizardSwimLaneSettings.CBStatusDateField.Text)

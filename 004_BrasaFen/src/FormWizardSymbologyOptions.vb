@@ -176,7 +176,7 @@ Public Class FormWizardSymbologyOptions
         If Me.Visible = False Then
             Exit Sub
         End If
-        icriticaltasksRed = Getcheckboxvalue(CHKcriticaltasksRed, "icriticaltasksRed")
+        icriticaltasksRed = Getcheckboxvalue(CHKcriticaltasksRed, "icriticaltasksred")
         Setcriticalred()
         ' When the change comes from the coupling itself, the coupling is not re-entered. A change
         ' made by the user re-applies the Project summary bar rule.
@@ -277,7 +277,7 @@ Public Class FormWizardSymbologyOptions
             Exit Sub
         End If
         ganttshowdependencies = Getcheckboxvalue(CHKganttshowdependencies, "ganttshowdependencies")
-        icriticaltasksRed = Getcheckboxvalue(CHKcriticaltasksRed, "icriticaltasksRed")
+        icriticaltasksRed = Getcheckboxvalue(CHKcriticaltasksRed, "icriticaltasksred")
 
         Getcheckboxvalue(CHKcriticallinks, "showcriticalpath")
         Dim sKey, sValue As String
@@ -369,7 +369,7 @@ Public Class FormWizardSymbologyOptions
             Saveregistrysetting(sKey, sValue)
 
             sValue = "0"
-            sKey = "icriticaltasksRed"
+            sKey = "icriticaltasksred"
             Saveregistrysetting(sKey, sValue)
 
             sKey = "showcriticalpath"
@@ -413,7 +413,7 @@ Public Class FormWizardSymbologyOptions
             Saveregistrysetting(sKey, sValue)
 
             sValue = "1"
-            sKey = "icriticaltasksRed"
+            sKey = "icriticaltasksred"
             Saveregistrysetting(sKey, sValue)
 
             sKey = "showcriticalpath"
@@ -472,7 +472,7 @@ Public Class FormWizardSymbologyOptions
                 CHKcriticaltasksRed.Checked = False
                 CHKcriticallinks.Checked = False
                 icriticaltasksRed = 0
-                sKey = "icriticaltasksRed"
+                sKey = "icriticaltasksred"
                 sValue = "0"
                 Saveregistrysetting(sKey, sValue)
                 sKey = "showcriticalpath"
@@ -507,7 +507,7 @@ Public Class FormWizardSymbologyOptions
                 ' skipped while the flag is set.
                 If Not RBProjectSummaryDates.Checked Then RBProjectSummaryDates.Checked = True
                 iAddProjectSummaryBars = 1
-                sKey = "iaddprojectsummarybars"
+                sKey = "iAddProjectSummaryBars"
                 sValue = "1"
                 Saveregistrysetting(sKey, sValue)
                 ' Milestones stays locked for as long as either critical option is checked. The
@@ -554,7 +554,7 @@ Public Class FormWizardSymbologyOptions
             bSymbologyOptionsInitialized = False
 
             'if showbaseline isnt set then set it to 1
-            sKey = "ishowbaseline"
+            sKey = "iShowBaseline"
             sValue = "1"
             iShowBaseline = Getregistrysettinginteger(sKey, sValue)
 
@@ -591,7 +591,7 @@ Public Class FormWizardSymbologyOptions
             isDateSensitive = SetCheckBoxValue(CHKShadeSymbolsAndBars, "isDateSensitive")
 
             ganttshowdependencies = SetCheckBoxValue(CHKganttshowdependencies, "ganttshowdependencies")
-            icriticaltasksRed = SetCheckBoxValue(CHKcriticaltasksRed, "icriticaltasksRed")
+            icriticaltasksRed = SetCheckBoxValue(CHKcriticaltasksRed, "icriticaltasksred")
             SetCheckBoxValue(CHKcriticallinks, "showcriticalpath")
             ' The template rules run after the saved values are loaded, so that they override
             ' them. The summary-bar coupling runs last, so the summary bars follow the final state
@@ -704,7 +704,7 @@ Public Class FormWizardSymbologyOptions
         Else
             iAddProjectSummaryBars = 0
         End If
-        sKey = "iaddprojectsummarybars"
+        sKey = "iAddProjectSummaryBars"
         sValue = CStr(iAddProjectSummaryBars)
         Saveregistrysetting(sKey, sValue)
 
@@ -732,7 +732,7 @@ Public Class FormWizardSymbologyOptions
         Else
             iAddProjectSummaryBars = 0
         End If
-        sKey = "iaddprojectsummarybars"
+        sKey = "iAddProjectSummaryBars"
         sValue = CStr(iAddProjectSummaryBars)
         Saveregistrysetting(sKey, sValue)
         ' True tells the coupling that Milestones was actively picked, which clears and locks the
@@ -840,7 +840,7 @@ Public Class FormWizardSymbologyOptions
             Me.Hide()
 
             isDateSensitive = Getcheckboxvalue(CHKShadeSymbolsAndBars, "isDateSensitive")
-            iAddProjectSummaryBars = Getradiobuttonvalue(RBProjectSummaryDates, "iaddprojectsummarybars")
+            iAddProjectSummaryBars = Getradiobuttonvalue(RBProjectSummaryDates, "iAddProjectSummaryBars")
             Putschedulebackaftersymbology()
             'set the default symbology if none is set
             If WhichSymbologyToolbox < 1 Or WhichSymbologyToolbox > maxsymbologychoices Then
@@ -886,7 +886,7 @@ Public Class FormWizardSymbologyOptions
         ' stay idle while the chart is built.
         Me.Hide()
         isDateSensitive = Getcheckboxvalue(CHKShadeSymbolsAndBars, "isDateSensitive")
-        iAddProjectSummaryBars = Getradiobuttonvalue(RBProjectSummaryDates, "iaddprojectsummarybars")
+        iAddProjectSummaryBars = Getradiobuttonvalue(RBProjectSummaryDates, "iAddProjectSummaryBars")
         Putschedulebackaftersymbology()
         'set the default symbology if none is set
         If WhichSymbologyToolbox < 1 Or WhichSymbologyToolbox > maxsymbologychoices Then

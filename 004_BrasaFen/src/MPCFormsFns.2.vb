@@ -27,7 +27,7 @@ Partial Public Module MPCFormsFns
         Dim regsetting As String
 
         ' This check runs after the link check, so in refresh mode the object is always the one
-        ' loaded from the file named under "RefreshmilestonesFileName".
+        ' loaded from the file named under "refreshmilestonesfilename".
         If LCase(ProjectInterfaceType) = "refresh" Then
             regsetting = "refreshmilestonesfilename"
             MilestonesFileName = Getregistrysetting(regsetting, "")

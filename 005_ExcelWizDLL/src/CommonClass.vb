@@ -12,7 +12,7 @@ Public Class CommonClass
 
     ''' <summary>
     ''' The refresh options page first: its choices become the refresh settings, then the main
-    ''' window refreshes the chart (dates when RefreshmilestonesFileName names one, else rebuild).
+    ''' window refreshes the chart (dates when refreshmilestonesfilename names one, else rebuild).
     ''' Cancel on the options page refreshes nothing.
     ''' </summary>
     Public Sub StartRefresh(ByVal xlApp As Microsoft.Office.Interop.Excel.Application)

@@ -21,7 +21,7 @@ Partial Public Class FormXLSMainWindow
         Dim theProfileName As String = ""
         Dim mode As String
         Dim storedMilestonesFile As String
-        Dim b As String = "RefreshmilestonesFileName"
+        Dim b As String = "refreshmilestonesfilename"
         Dim refreshMapProfile As String = ""
         storedMilestonesFile = Getregistrysetting(b, refreshMapProfile)
 

@@ -156,7 +156,7 @@ Partial Public Class FormXLSRefreshSlipMarking
             ' The live refresh chart is preferred. Otherwise GetObject opens the remembered file,
             ' but only if it passes the chart-path check. Any failure gives Nothing.
             If XLSCommonFunctions.objMilestonesTemp IsNot Nothing Then Return XLSCommonFunctions.objMilestonesTemp
-            Dim chartFileName As String = Trim(XLSCommonFunctions.Getregistrysetting("RefreshmilestonesFileName", ""))
+            Dim chartFileName As String = Trim(XLSCommonFunctions.Getregistrysetting("refreshmilestonesfilename", ""))
             If Len(chartFileName) > 0 AndAlso XLSCommonFunctions.IsMilestonesChartPath(chartFileName) Then Return GetObject(chartFileName)
         Catch
         End Try

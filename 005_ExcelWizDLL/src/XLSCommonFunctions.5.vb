@@ -280,10 +280,8 @@ Partial Public Module XLSCommonFunctions
         text2list = Getregistrysetting("CCSymText2StringX", "0,0,0,0,0,0,0")
         text3list = Getregistrysetting("CCSymText3StringX", "0,0,0,0,0,0,0")
         textnotelist = Getregistrysetting("CCSymNoteSTringX", "0,0,0,0,0,0,0")
-        ' Registry value names are case-insensitive, so this reads the value saved as
-        ' "CCBarTypeStringX". The default has only six entries, so index 7 keeps whatever it held
-        ' before.
-        barlist = Getregistrysetting("CCBartypestringX", "1,0,3,0,5,0")
+        ' The default has only six entries, so index 7 keeps whatever it held before.
+        barlist = Getregistrysetting("CCBarTypeStringX", "1,0,3,0,5,0")
 
         'now extract the values for arrays.
         'sets the returned value to a string array.

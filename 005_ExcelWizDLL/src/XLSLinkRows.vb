@@ -30,7 +30,7 @@ Public Module XLSLinkRows
     ''' =========================================================================================
     ''' The entry point from the command line. Opens a link form.
     ''' Expects LinkMilestonesRow and LinkMilestonesSymbol in the settings
-    ''' Expects RefreshmilestonesFileName to point to a chart
+    ''' Expects refreshmilestonesfilename to point to a chart
     ''' Expects the Excel rows to be linked to be selected
     Public Sub RunLink(ByVal kind As String)
 
@@ -54,9 +54,9 @@ Public Module XLSLinkRows
            MsgBoxStyle.Exclamation, "Link to Excel rows") : Exit Sub
 
         ' Which chart the row symbols link into
-        Dim strLinkToFile As String = Trim(Getregistrysetting("RefreshmilestonesFileName", "") & "")
+        Dim strLinkToFile As String = Trim(Getregistrysetting("refreshmilestonesfilename", "") & "")
         If Len(strLinkToFile) < 1 _
-          Then MsgBox("Milestones did not say which chart to link into (RefreshmilestonesFileName is empty).",
+          Then MsgBox("Milestones did not say which chart to link into (refreshmilestonesfilename is empty).",
            MsgBoxStyle.Exclamation, "Link to Excel rows") : Exit Sub
 
         If Not IsMilestonesChartPath(strLinkToFile) Then

@@ -108,7 +108,7 @@ Partial Public Module MPCRefreshMain
 
         ' MilestonesFileName is reloaded here, so the log lines above show the value it held on
         ' entry.
-        s3 = "RefreshMilestonesFileName"
+        s3 = "refreshmilestonesfilename"
         localvariable = " "
         MilestonesFileName = Getregistrysetting(s3, localvariable)
 

@@ -101,14 +101,14 @@ Partial Public Module MPCRefreshMain
 		AppendNewTasks = CInt(Getregistrysetting("iAppendTasks", CStr(0)))
 		MPCWizMain.icriticaltasksRed = CInt(Getregistrysetting("icriticaltasksred", CStr(0)))
 		MPCWizMain.icriticaltasksRed = 0
-		iReportTasksNotTagged = CInt(Getregistrysetting("IReportTasksNotTagged", CStr(0)))
+		iReportTasksNotTagged = CInt(Getregistrysetting("iReportRasksNotTagged", CStr(0)))
 		SetIndividualPercentComplete = CInt(Getregistrysetting("SetIndividualPercentComplete", CStr(0)))
 		MPCWizMain.highlightchangeddates = CInt(Getregistrysetting("highlightchangeddates", CStr(0)))
 		' "handleslips" defaults to 1. Only an explicit 0 turns off highlighting of changed dates.
 		If CDbl(Getregistrysetting("handleslips", CStr(1))) = 0 Then
 			MPCWizMain.highlightchangeddates = 0
 		End If
-		HighlightObsoleteMilestones = CInt(Getregistrysetting("HighlightObsoleteMilestones", CStr(0)))
+		HighlightObsoleteMilestones = CInt(Getregistrysetting("highlightobsoletemilestones", CStr(0)))
 		ObsoleteNewSymbol = CInt(Getregistrysetting("obsoletenewsymbol", CStr(0)))
 		' Only symbol numbers 1 to 64 are kept. Any other stored value becomes 0.
 		If ObsoleteNewSymbol < 1 OrElse ObsoleteNewSymbol > 64 Then
@@ -122,10 +122,10 @@ Partial Public Module MPCRefreshMain
 			AppendNewTasks = 0
 		End If
 		iReportProjectTasksNotMatched = CInt(Getregistrysetting("iReportProjectTasksNotMatched", CStr(0)))
-		iRefreshOnlyVisibleTasks = CInt(Getregistrysetting("IRefreshOnlyVisibleTasks", CStr(0)))
+		iRefreshOnlyVisibleTasks = CInt(Getregistrysetting("iRefreshOnlyVisibleTasks", CStr(0)))
 		RefreshAllColumns = CInt(Getregistrysetting("RefreshAllColumns", CStr(0)))
 		iRefreshSymbolText = CInt(Getregistrysetting("iRefreshSymbolText", CStr(0)))
-		iReportExceptions = CInt(Getregistrysetting("IReportExceptions", CStr(0)))
+		iReportExceptions = CInt(Getregistrysetting("iReportExceptions", CStr(0)))
 		MPCWizMain.highlightchangeddates = CInt(Getregistrysetting("highlightchangeddates", CStr(0)))
 		If CDbl(Getregistrysetting("handleslips", CStr(1))) = 0 Then
 			MPCWizMain.highlightchangeddates = 0

@@ -16,11 +16,11 @@ Partial Public Module MPCWizMain
             GetTitles() 'these are in case they are changed
 
             Try
-                tempvalue = "graph1type" : temp1 = "line"
+                tempvalue = "Graph1Type" : temp1 = "line"
                 ' Graph types and majortypestring are lowercased on load, so they are also saved
                 ' back in lowercase.
                 Graph1Type = LCase(Getregistrysetting(tempvalue, temp1))
-                temp1 = "graph2type" : tempvalue = "line"
+                temp1 = "Graph2Type" : tempvalue = "line"
                 Graph2Type = LCase(Getregistrysetting(temp1, tempvalue))
                 tempvalue = "stoplight1" : temp1 = "none"
                 ganttstoplight1 = Getregistrysetting(tempvalue, temp1)
@@ -79,7 +79,7 @@ Partial Public Module MPCWizMain
                 ' Added 4.4.0.1 AddProjectSummaryTask
                 temp1 = "iAddProjectSummaryBars" : tempvalue = "1"
                 iAddProjectSummaryBars = Getregistrysettinginteger(temp1, tempvalue)
-                tempvalue = "LinesPerPage"
+                tempvalue = "linesperpage"
                 temp1 = "0"
                 LinesPerPage = Getregistrysettinginteger(tempvalue, temp1)
                 temp1 = "Milesxpos" : tempvalue = "0"
@@ -120,7 +120,7 @@ Partial Public Module MPCWizMain
                 ' Reset first so a True from an earlier load does not survive when the stored
                 ' value is not "yes".
                 bPowerPoint = False
-                tempvalue = "powerpoint"
+                tempvalue = "PowerPoint"
                 temp1 = "no"
                 ' Only the exact string "yes" sets it. This sub never saves bPowerPoint.
                 If Getregistrysetting(tempvalue, temp1) = "yes" Then bPowerPoint = CBool("True")
@@ -129,7 +129,7 @@ Partial Public Module MPCWizMain
                 iReduceRows = Getregistrysettinginteger(temp1, tempvalue)
                 tempvalue = "refreshnotes" : temp1 = "0"
                 refreshnotes = Getregistrysettinginteger(tempvalue, temp1)
-                temp1 = "stoplighttype" : tempvalue = "none"
+                temp1 = "Stoplighttype" : tempvalue = "none"
                 Stoplighttype = Getregistrysetting(temp1, tempvalue)
 
                 tempvalue = "projectrefreshvariable" : temp1 = "uniqueid"
@@ -214,8 +214,8 @@ Partial Public Module MPCWizMain
                 tempvalue = "ganttshowstatusline"
                 temp1 = CStr(ganttshowstatusline)
                 Saveregistrysetting(tempvalue, temp1)
-                temp1 = "graph1type" : Saveregistrysetting(temp1, Graph1Type)
-                temp1 = "graph2type" : Saveregistrysetting(temp1, Graph2Type)
+                temp1 = "Graph1Type" : Saveregistrysetting(temp1, Graph1Type)
+                temp1 = "Graph2Type" : Saveregistrysetting(temp1, Graph2Type)
                 temp1 = "graphcum1"
                 tempvalue = CStr(graphcum1)
                 Saveregistrysetting(temp1, tempvalue)
@@ -243,12 +243,12 @@ Partial Public Module MPCWizMain
                 temp1 = "iShowLegend"
                 tempvalue = CStr(iShowLegend)
                 Saveregistrysetting(temp1, tempvalue)
-                tempvalue = "isdatesensitive" : temp1 = CStr(isDateSensitive)
+                tempvalue = "isDateSensitive" : temp1 = CStr(isDateSensitive)
                 Saveregistrysetting(tempvalue, temp1)
                 temp1 = "iShowNotesOnSchedule"
                 tempvalue = CStr(iShowNotesOnSchedule)
                 Saveregistrysetting(temp1, tempvalue)
-                tempvalue = "LinesPerPage"
+                tempvalue = "linesperpage"
                 temp1 = CStr(LinesPerPage)
                 Saveregistrysetting(tempvalue, temp1)
                 temp1 = "majortypestring" : Saveregistrysetting(temp1, majortypestring)
@@ -296,7 +296,7 @@ Partial Public Module MPCWizMain
                 temp1 = "stoplight5" : Saveregistrysetting(temp1, ganttstoplight5)
 
 
-                temp1 = "stoplighttype" : Saveregistrysetting(temp1, Stoplighttype)
+                temp1 = "Stoplighttype" : Saveregistrysetting(temp1, Stoplighttype)
 
                 temp1 = "showlegend"
                 tempvalue = CStr(iShowLegend)

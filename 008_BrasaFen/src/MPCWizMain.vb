@@ -373,7 +373,7 @@ Partial Public Module MPCWizMain
         templabel = "CCSymNoteSTring"
         Dim CCNotesString = Getregistrysetting(templabel, "none,none,none,none,none,none,none")
 
-        templabel = "CCBartypestring"
+        templabel = "CCBarTypeString"
         Dim CCTypeString As String = Getregistrysetting(templabel, "1,0,3,0,5,0")
 
         ' Every list below follows the same rules. At most 9 values are used (UBound capped at 8).

@@ -154,7 +154,9 @@ Public Class JobTests
     End Sub
 
     ''' <summary>J6: refresh opens the chart's Project file in MS Project (its stand-in reads the MS Project
-    ''' XML file) and moves each tagged symbol to its task's finish; the report is kept in a file.</summary>
+    ''' XML file) and moves each tagged symbol to its task's finish; the report is kept in a file. Refreshed
+    ''' again (Handle slips on), the symbols differ from their tasks only in the time of day, which "Ignore
+    ''' times", ticked as the refresh screen opens, leaves out: no date counts as changed.</summary>
     <Fact>
     Public Sub J6_RefreshMovesTaggedSymbolsToTheProjectDates()
         Using h As New TestHome()
@@ -169,6 +171,16 @@ Public Class JobTests
                 run.WaitForEnd()
             End Using
             Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", New SavedChart(h.Data("bridge.mlr")).TaggedDates())
+            ' The symbols go back to the start of their days: their tasks end at 17:00 of the same days.
+            File.WriteAllLines(h.Data("bridge.mlr"), File.ReadAllLines(h.Data("bridge.mlr")).Where(Function(l) Not l.Contains(vbTab & "SymbolHour" & vbTab)))
+            h.Settings("handleslips") = "1"
+            Using run As New ProgramRun(h)
+                run.Click("refresh", closes:=True)
+                run.WaitFor("Refresh Report")
+                run.Click("close", closes:=True)
+                run.WaitForEnd()
+            End Using
+            Assert.Contains("Dates changed:        0", File.ReadAllText(Path.Combine(h.Home, "milesrefreshfile.txt")))
         End Using
     End Sub
 

@@ -82,7 +82,7 @@ Public Class RuleTests
         m.AddSymbol(1, "05/29/2026", 4, 0, 0, 0, 0, 0, 12, 0, "", "", "", "")
         m.Close()
         Dim app = OpenExcel(MakeWorkbook(folder, 7))
-        SetSetting("RefreshmilestonesFileName", chart)
+        SetSetting("refreshmilestonesfilename", chart)
         Using New Answerer("refresh", "close", "No")
             Call New CommonClass().StartRefresh(app)
         End Using
