@@ -1125,7 +1125,7 @@ Namespace ChartHost
         Public Function MilesXMLOpenFile(Optional fileName As Object = Nothing) As String
             Dim p As String = If(fileName Is Nothing, "", CStr(fileName))
             If p = "" Then
-                For Each key In {"XMLFilename", "RefreshMSProjectFileName", "MSProjectFileName2", "msprojectfilename"}
+                For Each key In {"XMLFilename", "RefreshMSProjectFileName", "MSProjectFileName2", "MSProjectFileName"}
                     Dim v As String = Interaction.GetSetting("milestones", "cyvovex", key, "")
                     If v <> "" AndAlso LCase(Path.GetExtension(v)) = ".xml" AndAlso File.Exists(LocalPath(v)) Then p = v : Exit For
                 Next
