@@ -63,6 +63,7 @@ Partial Module MPCSummaryGraphs
                         Dim n As Integer = SmartStringToInt(CStr(.getnumberofsymbolsinline(row)), 0) + 1
                         .AddSymbol(row, FormatTheDateString(ObjMilestones, sd.Finish), sd.Symbol, 1, 0, 1, 0, 1, 12, 0, sd.Text, "", "",
                                    GetSymbolTagString(sd.Uid, "finish", FinishSymbolTextLine1, "none", "none", FinishSymbolNoteField))
+                        NTotalTasksImported += 1
                         levelCounts(k Mod rows) += 1
                         Dim level As Integer = FinishDateCycle((levelCounts(k Mod rows) - 1) Mod FinishDateCycle.Length)
                         .setsymbolproperty(row, n, "VerticalLevel2", level)

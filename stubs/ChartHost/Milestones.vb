@@ -286,14 +286,23 @@ Namespace ChartHost
             Return m
         End Function
 
-        ' Templates can't be had here: a template path is recorded as loaded; a chart file this stand-in
-        ' wrote is read into the chart.
+        ' Templates can't be had here: a template path (a blank file of sys/msp, or none) is recorded as
+        ' loaded; a chart file this stand-in wrote is read into the chart.
         Private Function LoadTemplate(p As Object) As Integer
             Dim s As String = CStr(p)
             If IsChartFile(s) Then LoadChart(s)
-            SetIn("templates", s, If(File.Exists(LocalPath(s)), "loaded", "loaded (file not here)"))
+            SetIn("templates", s, If(FileHere(LocalPath(s)), "loaded", "loaded (file not here)"))
             Log("template loaded: " & s)
             Return 1
+        End Function
+
+        ' The host's folders are Windows folders: a file name is found whatever its case.
+        Private Shared Function FileHere(p As String) As Boolean
+            Try
+                Return Directory.GetFiles(Path.GetDirectoryName(Path.GetFullPath(p))).Any(Function(f) String.Equals(Path.GetFileName(f), Path.GetFileName(p), StringComparison.OrdinalIgnoreCase))
+            Catch
+                Return False ' no path, or no such folder
+            End Try
         End Function
 
         Private Shared Function BlankImage(Optional target As String = Nothing) As String

@@ -81,7 +81,8 @@ Public Class JobTests
     End Sub
 
     ''' <summary>J2: an MS Project XML file through the built-in chart types page (Finish Dates
-    ''' Scattered): one lane per top-level task, each finish tagged with its task's UniqueID.</summary>
+    ''' Scattered): one lane per top-level task, each finish tagged with its task's UniqueID; the creation
+    ''' report counts them.</summary>
     <Fact>
     Public Sub J2_BuildXmlMakesTheChartFromTheXmlFile()
         Using h As New TestHome()
@@ -95,6 +96,7 @@ Public Class JobTests
             Dim c = Chart(h)
             Assert.Equal({"Survey", "Repair"}, c.Cells.Values.Select(Function(r) r(1)).ToArray())
             Assert.Equal("2:2/26 3:2/27 5:4/24 6:5/22 7:5/29", c.TaggedDates())
+            Assert.Contains("Rows added:  5", File.ReadAllText(Path.Combine(h.Home, "milesprojcreation.txt")))
         End Using
     End Sub
 
@@ -116,8 +118,28 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>J4: a chart type picked on the built-in chart types page (the category Presentation, whose
+    ''' first type is Presentation Timeline) loads its template from the chart host's folder and builds that
+    ''' type: a row per top-level task with its bar and its tasks' finishes.</summary>
+    <Fact>
+    Public Sub J4_ChartTypesPageBuildsThePickedType()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "build"
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            Using run As New ProgramRun(h)
+                run.Click("Built-in template")
+                run.Click("Milestone", "Down")
+                run.WaitFor("Presentation Timeline")
+                run.Click("make chart")
+                run.WaitForEnd()
+            End Using
+            Assert.Contains(String.Join(vbTab, "scope", "templates", h.Settings("sysfolder") & "msp\\presentationtimeline.mlr", "loaded"), File.ReadAllLines(Path.Combine(h.ChartFolder, "chart1.mlr")))
+            Assert.Equal("1:2/2 1:2/27 2:2/26 3:2/27 4:3/2 4:5/29 5:4/24 6:5/22 7:5/29", Chart(h).TaggedDates())
+        End Using
+    End Sub
+
     ''' <summary>J5 buildppt: a build with the PowerPoint setting on copies the finished chart to a slide
-    ''' (the PowerPoint options window, then the PowerPoint stand-in's listing).</summary>
+    ''' (the PowerPoint options window, then the PowerPoint stand-in's listing), its picture made in TEMP.</summary>
     <Fact>
     Public Sub J5_BuildWithPowerPointCopiesTheChartToASlide()
         Using h As New TestHome()
@@ -132,12 +154,12 @@ Public Class JobTests
             End Using
             Dim listing = Slides(h)
             Assert.Single(listing)
-            Assert.StartsWith("slide 1 | section  | picture ", listing(0))
+            Assert.StartsWith("slide 1 | section  | picture " & Path.Combine(h.Home, "tmp") & "/", listing(0))
         End Using
     End Sub
 
     ''' <summary>J5: copytopowerpointfrommilestones puts each page of the named chart on a slide of a new
-    ''' presentation (the PowerPoint stand-in's listing in the temp folder).</summary>
+    ''' presentation (the PowerPoint stand-in's listing in the temp folder), the pictures made there too.</summary>
     <Fact>
     Public Sub J5_CopyToPowerPointMakesASlidePerPage()
         Using h As New TestHome()
@@ -149,7 +171,7 @@ Public Class JobTests
             End Using
             Dim listing = Slides(h)
             Assert.Single(listing)
-            Assert.StartsWith("slide 1 | section  | picture ", listing(0))
+            Assert.StartsWith("slide 1 | section  | picture " & Path.Combine(h.Home, "tmp") & "/", listing(0))
         End Using
     End Sub
 

@@ -7,7 +7,7 @@ Imports Xunit
 
 ''' <summary>A temporary home for one run: the Mono registry settings (app "milestones", section
 ''' "cyvovex"), the chart folder of the chart host stand-in (home/milestones-charts) and copies of the
-''' test schedules (home/data).</summary>
+''' test schedules (home/data); sysfolder is the chart host stand-in's sys folder beside the tests.</summary>
 Friend Class TestHome
     Implements IDisposable
 
@@ -15,14 +15,13 @@ Friend Class TestHome
     Public ReadOnly Settings As New Dictionary(Of String, String)
 
     Public Sub New()
-        Directory.CreateDirectory(Path.Combine(Home, "sys", "msp"))
         Directory.CreateDirectory(Path.Combine(Home, "tmp"))
         Dim data = Path.Combine(Home, "data")
         Directory.CreateDirectory(data)
         For Each f In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data"))
             File.Copy(f, Path.Combine(data, Path.GetFileName(f)))
         Next
-        Settings("sysfolder") = Path.Combine(Home, "sys") & "/"
+        Settings("sysfolder") = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sys") & "/"
     End Sub
 
     ''' <summary>The path of a test schedule copied into this home (data/plan.xml, data/p6.xml).</summary>
@@ -70,13 +69,13 @@ Friend Class TestHome
     End Sub
 End Class
 
-''' <summary>Runs CyvoVex.exe from its start with HOME set to a TestHome (and TMPDIR in it), and works
+''' <summary>Runs CyvoVex.exe from its start with HOME set to a TestHome (and TMPDIR and TEMP in it), and works
 ''' its windows with xdotool.</summary>
 Partial Friend Class ProgramRun
     Public Sub New(ByVal home As TestHome)
         home.WriteSettings()
         ' A crash of the runtime itself ends the process instead of waiting for a debugger.
-        Start("CyvoVex", home.Home, New Dictionary(Of String, String) From {{"MONO_DEBUG", "no-gdb-backtrace"}, {"TMPDIR", Path.Combine(home.Home, "tmp")}})
+        Start("CyvoVex", home.Home, New Dictionary(Of String, String) From {{"MONO_DEBUG", "no-gdb-backtrace"}, {"TMPDIR", Path.Combine(home.Home, "tmp")}, {"TEMP", Path.Combine(home.Home, "tmp")}})
     End Sub
 
     ''' <summary>Waits until a visible window (a form or one of its controls) of the program has the text

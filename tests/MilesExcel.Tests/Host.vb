@@ -60,7 +60,8 @@ Friend Module Host
         Directory.CreateDirectory(folder)
         Try : DeleteSetting("milestones", "cyvovex") : Catch : End Try
         SaveSetting("milestones", "charthost", "chartfolder", folder)
-        SetSetting("sysfolder", folder & "/")
+        SetSetting("sysfolder", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sys") & "/")
+        Environment.SetEnvironmentVariable("TEMP", folder)
         Return folder
     End Function
 

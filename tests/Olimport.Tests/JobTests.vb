@@ -7,7 +7,7 @@ Public Class JobTests
 
     Private Shared Sub ImportSettings(ByVal h As TestHome)
         h.Settings("Outlookinterfacetype") = "import"
-        h.Settings("sysfolder") = h.Home & "/sys/"
+        h.Settings("sysfolder") = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sys") & "/"
         h.Settings("outlookselectedindex") = "1"
         h.Settings("olScheduleStartDate") = "2015-01-01"
         h.Settings("olScheduleFinishDate") = "2015-03-31"

@@ -56,12 +56,12 @@ Friend Class TestHome
     End Sub
 End Class
 
-''' <summary>Runs olimport.exe from its start with HOME set to a TestHome, and works its windows with
+''' <summary>Runs olimport.exe from its start with HOME (and TEMP) set to a TestHome, and works its windows with
 ''' xdotool.</summary>
 Partial Friend Class ProgramRun
     Public Sub New(ByVal home As TestHome)
         home.WriteSettings()
-        Start("olimport", home.Home, New Dictionary(Of String, String) From {{"OUTLOOK_STORE", Nothing}})
+        Start("olimport", home.Home, New Dictionary(Of String, String) From {{"OUTLOOK_STORE", Nothing}, {"TEMP", home.Home}})
     End Sub
 
     ''' <summary>Waits until exactly one visible window (a form or one of its controls) has the text name,
