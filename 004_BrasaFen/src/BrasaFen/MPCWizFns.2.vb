@@ -42,6 +42,10 @@ Partial Public Module MPCWizFns
             Logerrormessage(line2, "populatecolumn")
 
         End Try
+        If objmpc Is Nothing Then
+            If MPCFormsFns.OwnsTheProcess() Then System.Environment.Exit(0)
+            Exit Sub
+        End If
         Logthis("1", "populatecolumn", MPCMainA.objmilestones)
 
         If MPCMainA.MicrosoftProjectObject Is Nothing Then
@@ -59,6 +63,8 @@ Partial Public Module MPCWizFns
             MPCMainA.MicrosoftProjectObject.Quit(MSProject.PjSaveType.pjPromptSave)
             MPCMainA.MicrosoftProjectObject = Nothing
             Call MPCFormsFns.CleanupAndEnd()
+            If MPCFormsFns.OwnsTheProcess() Then System.Environment.Exit(0)
+            Exit Sub
         End If
 
         cellcontents = 0
@@ -171,8 +177,8 @@ Partial Public Module MPCWizFns
                                     objtask = MPCFormsFns.objproject.Application.ActiveSelection.Tasks.Item(1)
                                     cellstrcontents = MPCaltezo.GetTaskValue(objtask, classicec)
                                     objmpc.putcell(itemp, columnnumber, cellstrcontents)
-                                    ' the name is tagged, the field value is displayed
-                                    objmpc.putcelltag(itemp, columnnumber, taskname)
+                                    ' the full tag is kept, the field value is displayed
+                                    objmpc.putcelltag(itemp, columnnumber, contents)
                                     objmpc.refreshtask(itemp)
 
                                 End If    ' searching for the find...
