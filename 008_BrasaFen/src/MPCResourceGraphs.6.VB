@@ -18,7 +18,11 @@ Partial Module MPCResourceGraphs
 			ok2set = False
 			Select Case MPCMain.defaultworkunits
 				Case 3
-					tempstring = minutesin & " m"
+					If flagx <> 2 Then
+						tempstring = minutesin & " m"
+					Else
+						tempstring = minutesin
+					End If
 					ok2set = True
 				Case 5
 					If flagx <> 2 Then
@@ -36,9 +40,9 @@ Partial Module MPCResourceGraphs
 					ok2set = True
 				Case 9
 					If flagx <> 2 Then
-						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60 / MPCMain.HoursPerDay), 2)) & " w"
+						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60 / ObjProject.HoursPerWeek), 2)) & " w"
 					Else
-						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60 / MPCMain.HoursPerDay), 2))
+						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60 / ObjProject.HoursPerWeek), 2))
 					End If
 					ok2set = True
 			End Select

@@ -638,6 +638,7 @@ Public Class Project
     ''' <summary>Custom field name (such as "Text1") to its alias.</summary>
     Friend ReadOnly Aliases As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
     Friend MinutesPerDay As Double = 480
+    Friend MinutesPerWeek As Double = 2400
 
     Public Property Name As String = ""
     Public Property FullName As String = ""
@@ -704,6 +705,12 @@ Public Class Project
     Public ReadOnly Property HoursPerDay As Object
         Get
             Return MinutesPerDay / 60
+        End Get
+    End Property
+
+    Public ReadOnly Property HoursPerWeek As Object
+        Get
+            Return MinutesPerWeek / 60
         End Get
     End Property
 

@@ -22,6 +22,7 @@ Friend Module MspdiFile
         If root.Element(ns + "StatusDate") IsNot Nothing Then p.StatusDate = ToDate(root.Element(ns + "StatusDate").Value)
         If root.Element(ns + "CurrentDate") IsNot Nothing Then p.CurrentDate = ToDate(root.Element(ns + "CurrentDate").Value)
         If root.Element(ns + "MinutesPerDay") IsNot Nothing Then p.MinutesPerDay = Val(root.Element(ns + "MinutesPerDay").Value)
+        If root.Element(ns + "MinutesPerWeek") IsNot Nothing Then p.MinutesPerWeek = Val(root.Element(ns + "MinutesPerWeek").Value)
 
         ' Custom field definitions: FieldID to field name, and the alias the user gave it.
         Dim fieldNames As New Dictionary(Of String, String)

@@ -90,7 +90,11 @@ Module MPCWizFns2
 
             Select Case defaultworkunits
                 Case 3 'minutes
-                    ansx = minutesin & " m"
+                    If flagx <> 2 Then
+                        ansx = minutesin & " m"
+                    Else
+                        ansx = minutesin
+                    End If
                     Answerdone = True
                 Case 5 'hours
                     'NB ansx isn't adjusted for hour day resolution as it deals with strict requirement for hours
@@ -112,9 +116,9 @@ Module MPCWizFns2
 
                 Case 9 'weeks
                     If flagx <> 2 Then
-                        ansx = Math.Round(minutesin / 60 / HoursPerDay, 2) & " w"
+                        ansx = Math.Round(minutesin / 60 / objproject.HoursPerWeek, 2) & " w"
                     Else
-                        ansx = Math.Round(minutesin / 60 / HoursPerDay, 2)
+                        ansx = Math.Round(minutesin / 60 / objproject.HoursPerWeek, 2)
                     End If
                     Answerdone = True
             End Select
