@@ -129,7 +129,7 @@ Public Class FormLinkSymbolToProject
                 Exit Sub
             End If
 
-            If enterprisefieldcount > 0 Then
+            If enterprisefieldcount >= 0 Then
                 ' The heading row is added as an ordinary item, so it can be selected like a
                 ' field.
                 CBrefreshwith.Items.Add("----- Enterprise ------")
@@ -138,7 +138,7 @@ Public Class FormLinkSymbolToProject
                 CBSymbolText3.Items.Add("----- Enterprise ------")
                 CBSymbolNote.Items.Add("----- Enterprise ------")
 
-                For i = 1 To enterprisefieldcount
+                For i = 0 To enterprisefieldcount
                     If enterprisefields(i) <> Nothing Then
                         CBrefreshwith.Items.Add(enterprisefields(i))
                         CBSymbolText.Items.Add(enterprisefields(i))

@@ -243,7 +243,7 @@ Public Class FormLinkToProjectTasks
             If objProject.Type = Microsoft.Office.Interop.MSProject.PjProjectType.pjProjectTypeNonEnterprise Then Exit Try
             ' put the enterprise fields in if any
             MPCFormsFns.GetCustomEnterpriseFieldsFromRegistry()
-            If enterprisefieldcount > 0 Then
+            If enterprisefieldcount >= 0 Then
                 AddenterpriseIDFieldstolist()
 
                 ' The separator is an ordinary item and can be picked like a field name.

@@ -482,9 +482,9 @@ Partial Public Module MPCFormsFns
             names.Add("Project")
             ' Enterprise custom fields.
             If objproject Is Nothing OrElse objproject.Type = Microsoft.Office.Interop.MSProject.PjProjectType.pjProjectTypeNonEnterprise Then Return names
-            ' enterprisefields is read from index 1 to enterprisefieldcount, so the array must
-            ' hold at least that many entries. Empty entries are skipped.
-            For i As Integer = 1 To enterprisefieldcount
+            ' enterprisefields is read from index 0 to enterprisefieldcount, the last index.
+            ' Empty entries are skipped.
+            For i As Integer = 0 To enterprisefieldcount
                 If Len(If(enterprisefields(i), "")) > 0 Then names.Add(enterprisefields(i))
             Next
         Catch ex2 As Exception

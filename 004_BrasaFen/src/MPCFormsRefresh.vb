@@ -825,9 +825,9 @@ Public Module MPCFormsRefresh
                 ' the interface is a multi-file refresh, or when objproject.Type is 2 or more.
                 If Not enterprisefieldsonlist Then
                     If objproject Is Nothing OrElse Not (ProjectInterfaceType <> "refreshmulti" And ProjectInterfaceType <> "refreshmultipserver") OrElse objproject.Type >= 2 Then
-                        If enterprisefieldcount > 0 Then
+                        If enterprisefieldcount >= 0 Then
                             Dim j As Integer
-                            For j = 0 To enterprisefieldcount - 1
+                            For j = 0 To enterprisefieldcount
                                 combo.Items.Add(enterprisefields(j))
                                 nValidRefreshFields = nValidRefreshFields + 1
                                 ' Array storing stops once the count passes 998, so writes stay at

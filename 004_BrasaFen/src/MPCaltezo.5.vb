@@ -1112,7 +1112,7 @@ Partial Public Module MPCaltezo
 
                 Case Else
                     Dim i As Integer
-                    If enterprisefieldcount > 0 Then
+                    If enterprisefieldcount >= 0 Then
                         ' The upper bound is inclusive, so enterprisefields and enterprisecontants
                         ' must both hold an entry at index enterprisefieldcount. There is no Exit
                         ' For, so if two names match, the last one wins. Spaces are removed from

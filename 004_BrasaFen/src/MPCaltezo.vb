@@ -71,7 +71,7 @@ Partial Public Module MPCaltezo
 
                         ' Field names are compared ignoring spaces and case. If several match, the
                         ' last one read wins.
-                        If enterprisefieldcount > 0 Then
+                        If enterprisefieldcount >= 0 Then
                             For zintctr = 0 To enterprisefieldcount
                                 If LCase(Replace(SelectionFlag, " ", "")) = LCase(Replace(enterprisefields(zintctr), " ", "")) Then
 

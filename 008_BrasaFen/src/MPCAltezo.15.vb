@@ -863,11 +863,11 @@ Partial Public Module MPCAltezo
                 ' enterprisefields and enterprisecontants are parallel arrays read by the same
                 ' index. Names are compared with case folded and spaces removed, so "Cost Center"
                 ' in the list matches "costcenter". The loop does not stop at the first hit, so
-                ' when two entries match, the later index wins. With enterprisefieldcount at 0,
-                ' nothing is looked up and the result stays "".
+                ' when two entries match, the later index wins. With enterprisefieldcount at -1
+                ' (no fields), nothing is looked up and the result stays "".
                 Case Else
                     Logthis("field: " & whichvalue, "GetTaskValue", ObjMilestones)
-                    If enterprisefieldcount > 0 Then
+                    If enterprisefieldcount >= 0 Then
                         For i = 0 To enterprisefieldcount
                             If LCase(whichvalue) = LCase(Replace(enterprisefields(i), " ", "")) Then
                                 newvalue = tsk.GetField(enterprisecontants(i))

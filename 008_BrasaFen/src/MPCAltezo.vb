@@ -114,7 +114,7 @@ Partial Public Module MPCAltezo
                         Case "flag20"
                             flagvalue = CStr(taskin.Flag20)
                         Case Else
-                            If MPCWizMain.enterprisefieldcount > 0 Then
+                            If MPCWizMain.enterprisefieldcount >= 0 Then
                                 For i As Integer = 0 To MPCWizMain.enterprisefieldcount
                                     ' Spaces and case are ignored when matching. If two enterprise
                                     ' names match, the later one's value wins. If no name matches,

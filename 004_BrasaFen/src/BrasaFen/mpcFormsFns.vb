@@ -142,7 +142,7 @@ Partial Public Module MPCFormsFns
                     Else
 
 
-                        If objproject.Type <> PjProjectType.pjProjectTypeNonEnterprise AndAlso enterprisefieldcount > 0 Then 'is oEnterprise project 
+                        If objproject.Type <> PjProjectType.pjProjectTypeNonEnterprise AndAlso enterprisefieldcount >= 0 Then 'is oEnterprise project 
                             Addtofieldlist(fieldlist, "------Enterprise------", fieldenumerator)
                             ' Inclusive upper bound, because enterprisefieldcount is the last
                             ' index. With 3 fields it is 2, and indices 0 to 2 are added.
@@ -277,12 +277,14 @@ Partial Public Module MPCFormsFns
                 Try
                     FormGetEnterpriseFieldsStatus.tbserverid.Text = n
                     ' unusedfieldcount resets on every kept field. The scan therefore stops after
-                    ' more than 10,000 consecutive "unavailable" names.
+                    ' more than 10,000 consecutive unused constants.
                     If unusedfieldcount > 10000 Then Exit For
                     SS = objproject.Application.FieldConstantToFieldName(n)
                 Catch ex As Exception
                     Logerrormessage("1", "GetServerCustomEnterpriseTaskFields")
                     Logerrormessage("unusedfieldcount: " & unusedfieldcount, " n: " & n)
+                    SS = ""
+                    unusedfieldcount += 1
                 End Try
                 Try
 
@@ -369,7 +371,7 @@ Partial Public Module MPCFormsFns
         Dim thisfieldtype As String
 
         ' The per-type counts are reset before this exit, so stale typed lists are never counted.
-        If enterprisefieldcount <= 0 Then Exit Sub
+        If enterprisefieldcount < 0 Then Exit Sub
 
         ' The typed arrays are filled from index 1, and index 0 is left unused. Each
         ' nEnterprise*Fields value equals its last filled index.
