@@ -22,6 +22,7 @@ Public Module common2
             Call Displayrefreshresultsx()
             FormRefreshReport.Show()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             Call CleanupAndEnd()
 
         End Try
@@ -36,6 +37,7 @@ Public Module common2
             Call Getregistrysetting("refreshreportstring", "refresh complete")
             Call Displayrefreshresultsx()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             Call CleanupAndEnd()
 
         End Try
