@@ -239,7 +239,7 @@ Public Class FormCodeDefinitions1
             Dim custom(0 To 33) As Integer
             With objmilestonestemp
                 For i = 1 To 25
-                    custom(i) = CInt(.getMilestonesColor(i))
+                    custom(i - 1) = CInt(.getMilestonesColor(i))
                 Next i
             End With
             ' The assignment is the last step, so any failure leaves the dialog's custom colors as

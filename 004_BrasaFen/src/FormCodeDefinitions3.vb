@@ -155,7 +155,7 @@ Public Class FormCodeDefinitions3
             Dim milestones As Object = objmilestonestemp
             Dim n As Integer
             For n = 1 To 25
-                customColors(n) = milestones.getMilestonesColor(n)
+                customColors(n - 1) = milestones.getMilestonesColor(n)
             Next
             milestones = Nothing
             ColorDialog1.CustomColors = customColors
