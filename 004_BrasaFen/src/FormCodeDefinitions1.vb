@@ -818,8 +818,9 @@ Public Class FormCodeDefinitions1
         ' Afterwards the arrays are packed and the grid reloaded, since the dialog may have loaded
         ' a set.
         GetCodeDefinitions1FromControls()
-        Dim dlg As New FormManagedCodeSets
-        dlg.ShowDialog(Me)
+        Using dlg As New FormManagedCodeSets
+            dlg.ShowDialog(Me)
+        End Using
 
         NormalizeAndPack()
         LoadGridFromArrays()

@@ -658,8 +658,9 @@ Public Class FormCodeDefinitions2
     Private Sub BTNManageSets_Click(sender As Object, e As EventArgs) Handles BTNManageSets.Click
         ' Push the grid's latest values into the arrays before the dialog opens.
         GetValuesFromForm()
-        Dim objFormsavex As New FormManagedCodeSets()
-        objFormsavex.ShowDialog(Me)
+        Using objFormsavex As New FormManagedCodeSets()
+            objFormsavex.ShowDialog(Me)
+        End Using
         ' Whatever the arrays hold after the dialog is packed and redisplayed.
         NormalizeAndPack()
         LoadGridFromArrays()

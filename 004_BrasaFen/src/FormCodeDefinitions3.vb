@@ -653,8 +653,9 @@ Public Class FormCodeDefinitions3
     Private Sub BTNManageSets_Click(sender As Object, e As EventArgs) Handles BTNManageSets.Click
         ' Apply any in-progress edits so the set management dialogs act on them.
         GetCodeDefinitions3FromControls()
-        Dim frm As New FormManagedCodeSets
-        frm.ShowDialog(Me)
+        Using frm As New FormManagedCodeSets
+            frm.ShowDialog(Me)
+        End Using
         ' The user may have saved, retrieved or deleted a set.
         NormalizeAndPack()
         LoadGridFromArrays()
