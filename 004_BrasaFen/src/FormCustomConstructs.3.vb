@@ -38,7 +38,7 @@ Partial Public Class FormCustomConstructs
                 hmpname = BTNBar1.Height
                 wmpname = BTNBar1.Width
                 ' recreate the button pictures in the new size, then display them
-                Getcustomsymbolandconnectorbitmapnames(hmpname)
+                Getcustomsymbolandconnectorbitmapnames(BTNSymbol1.Height - 2)
                 Refreshpictures()
                 IusingCustomCodedTemplate = 1
                 BUsingCustomConstructTemplate = True
