@@ -31,7 +31,7 @@ Public Class FormCustomConstructsChooseBar
     End Sub
 
     Private Sub FormCustomConstructsChooseBar_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim barnumber As Integer = 0
+        barnumber = 0
 
         Try
             'set initial state
@@ -64,14 +64,14 @@ Public Class FormCustomConstructsChooseBar
                 UPDOWNToolbox1.Enabled = False
             Else
                 UPDOWNToolbox1.Enabled = True
-                ' The field barnumber is only set here and in HANDLEOK, so while it is still 0,
+                ' The field barnumber is only set in Load, here and in HANDLEOK, so while it is still 0,
                 ' switching to a bar starts at row 1.
                 If barnumber = 0 Then
                     barnumber = 1
                     UPDOWNToolbox1.Value = 1
                 End If
-                ' The picture follows the field barnumber, not the current up-down value.
-                BTNBar1.Image = FormCustomConstructs.ToolboxPicture(ConnectorBitmapNames(barnumber), Size.Empty)
+                ' The picture follows the current up-down value.
+                UPDOWNToolbox1_ValueChanged(UPDOWNToolbox1, EventArgs.Empty)
             End If
 
         Catch ex As Exception
