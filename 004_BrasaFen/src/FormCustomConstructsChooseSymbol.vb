@@ -84,10 +84,10 @@ Public Class FormCustomConstructsChooseSymbol
             CBcustomsymbolnote.Text = CCSymbolNote(WhichCustomConstructSymbol)
 
             ' This runs after the override box is set, because checking that box sets the spinner
-            ' to 0. Loading the value earlier would lose it. Levels above 3 or below -3, including
+            ' to 0. Loading the value earlier would lose it. Levels above 5 or below -5, including
             ' the marker 6, leave the override off.
             CurrentSetting = CCLevel(WhichCustomConstructSymbol)
-            If CurrentSetting > 3 Or CurrentSetting < -3 Then
+            If CurrentSetting > 5 Or CurrentSetting < -5 Then
                 CHKoverrideLevel.Checked = False
             Else
                 UpDownOverrideLevel.Value = CurrentSetting
@@ -97,7 +97,7 @@ Public Class FormCustomConstructsChooseSymbol
             Setupdatefields()
 
             Call CBDateField.Items.Clear()
-            If LCase(datefieldlist(0) <> "none") Then
+            If LCase(datefieldlist(0)) <> "none" Then
                 Call CBDateField.Items.Add("none")
             End If
             ' Unlike the field list, this loop skips short entries instead of stopping. It always
