@@ -19,8 +19,8 @@ Public Class FormLinkSymbolToProject
             If k > 0 Then
                 ' The loop runs 0 To k inclusive, so k + 1 slots are read.
                 For ij As Integer = 0 To k
-                    Replace(refreshmultinicknames(ij), "<", "")
-                    Replace(refreshmultinicknames(ij), ">", "")
+                    refreshmultinicknames(ij) = Replace(refreshmultinicknames(ij), "<", "")
+                    refreshmultinicknames(ij) = Replace(refreshmultinicknames(ij), ">", "")
                     ' In VB a string equals Nothing when it is empty, so both empty and unset
                     ' slots are skipped.
                     If refreshmultinicknames(ij) <> Nothing Then
@@ -359,6 +359,13 @@ Public Class FormLinkSymbolToProject
             saveregistrysetting("StartSymbolTextLine1", StartSymbolTextLine1)
             saveregistrysetting("StartSymbolTextLine2", StartSymbolTextLine2)
             saveregistrysetting("StartSymbolTextLine3", StartSymbolTextLine3)
+            If CHKUseKeyedUniqueID.CheckState = CheckState.Checked Then
+                saveregistrysetting("iUseKeyedUniqueID", "1")
+                iUseKeyedUniqueID = 1
+            Else
+                saveregistrysetting("iUseKeyedUniqueID", "0")
+                iUseKeyedUniqueID = 0
+            End If
 
             saveregistrysetting("updatedate", "1")
             If CHKUpdateSymbolText.CheckState = CheckState.Checked Then
@@ -368,8 +375,7 @@ Public Class FormLinkSymbolToProject
             End If
 
             If retval >= 1 Then
-                ' iUseKeyedUniqueID is not read from the check box here. It keeps the value set at
-                ' load or by an earlier tag.
+                ' iUseKeyedUniqueID is read from the check box above.
                 If iUseKeyedUniqueID = 1 Then
                     Linksymbols2KeyedUniqueID()
                 Else
