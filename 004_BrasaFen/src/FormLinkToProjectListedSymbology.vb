@@ -19,7 +19,9 @@ Public Class FormLinkToProjectListedSymbology
         CBFinishSymbolTextLine3.Text = Getregistrysetting("FinishSymbolTextLine3", "none")
         CBStartSymbolNote.Text = Getregistrysetting("StartSymbolNote", "none")
         CBFinishSymbolNote.Text = Getregistrysetting("FinishSymbolNote", "none")
-        CBStatusField.Text = Getregistrysetting("statusdatefield", "%complete")
+        Dim storedStatusField As String
+        storedStatusField = Getregistrysetting("statusdatefield", "%complete")
+        CBStatusField.Text = storedStatusField
         CBStatusField.Text = statusdatefield
         ' The registry holds the symbology as 1-based while the combo is 0-based, so the default
         ' "1" selects "Milestone: Finish". A stored 0 leaves nothing selected, and anything past
@@ -57,8 +59,9 @@ N0020:      msg = "E2"
             Call Logerrormessage(msg, "TagTaskListedSymbology_Load")
         End Try
         ' This runs last because it clears the status list and resets the status text to "Date1"
-        ' or "% Complete" for the chosen symbology, replacing what was loaded above.
+        ' or "% Complete" for the chosen symbology, so the stored status field is put back after it.
         Setthestatusfieldcontrol()
+        CBStatusField.Text = storedStatusField
     End Sub
 
     Private Sub RBoptimizesymbology2_CheckedChanged(sender As Object, e As EventArgs) Handles RBoptimizesymbology2.CheckedChanged
@@ -259,7 +262,11 @@ N0020:      msg = "E2"
             ' 2r. Row 3 gives 5 and 6, and row 32 gives 63 and 64.
             startindex = toolboxRow * 2 - 1
             finishindex = toolboxRow * 2
+            Dim previousImage As System.Drawing.Image = PICComboRow1.Image
             PICComboRow1.Image = System.Drawing.Bitmap.FromFile(ComboBitmapNames(toolboxRow))
+            If (previousImage IsNot Nothing) Then
+                previousImage.Dispose()
+            End If
             Labelsymbol1type.Text = symbolusagetypes(startindex)
             Labelsymbol2type.Text = symbolusagetypes(finishindex)
             Labellevelstart.Text = symbollevel(startindex)
