@@ -145,8 +145,8 @@ Public Class FormLinkToProjectTasks
                 ' The loop runs to mfieldcount inclusive, so the nickname array needs mfieldcount
                 ' + 1 slots; empty entries are skipped.
                 For incount = 0 To mfieldcount
-                    Replace(MPCFormsRefresh.refreshmultinicknames(incount), "<", "")
-                    Replace(MPCFormsRefresh.refreshmultinicknames(incount), ">", "")
+                    MPCFormsRefresh.refreshmultinicknames(incount) = Replace(MPCFormsRefresh.refreshmultinicknames(incount), "<", "")
+                    MPCFormsRefresh.refreshmultinicknames(incount) = Replace(MPCFormsRefresh.refreshmultinicknames(incount), ">", "")
                     If MPCFormsRefresh.refreshmultinicknames(incount) <> vbNullString Then
                         CBNickname.Items.Add(MPCFormsRefresh.refreshmultinicknames(incount))
                     End If
@@ -199,7 +199,6 @@ Public Class FormLinkToProjectTasks
 
         FormLinkToProjectListedSymbology.CBFinishSymbolTextLine1.Items.Add("none")
         FormLinkToProjectListedSymbology.CBFinishSymbolTextLine2.Items.Add("none")
-        FormLinkToProjectListedSymbology.CBFinishSymbolTextLine3.Items.Add("none")
         FormLinkToProjectListedSymbology.CBFinishSymbolTextLine3.Items.Add("none")
 
         FormLinkToProjectListedSymbology.CBStartSymbolNote.Items.Add("none")
