@@ -187,6 +187,8 @@ Public Class FormOptionalSymbology
 		CBganttoptionalSymbolText4.Text = ganttoptionalSymbolText(4)
 		CBganttoptionalSymbolText5.Text = ganttoptionalSymbolText(5)
 		CBganttoptionalSymbolText6.Text = ganttoptionalSymbolText(6)
+		CBganttoptionalSymbolText7.Text = ganttoptionalSymbolText(7)
+		CBganttoptionalSymbolText8.Text = ganttoptionalSymbolText(8)
 		' Out-of-range types fall back to 10. For example, 0 becomes 10 and 40 becomes 10, while 1
 		' to 31 are kept.
 		For X = 1 To 11
