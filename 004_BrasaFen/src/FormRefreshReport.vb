@@ -30,11 +30,14 @@ Public Class FormRefreshReport
         Dim line1 As String
         Dim line2 As String
         Dim line3 As String
+        Dim onClipboard As Boolean = False
+        Dim savedToFile As Boolean = False
 
         ' Clipboard.SetText throws on an empty string; the exception is only logged, so the file
         ' is still written.
         Try
             My.Computer.Clipboard.SetText(refreshstringxxx)
+            onClipboard = True
         Catch myerror As Exception
             Dim NewErr As String = "Exception: " + myerror.Message
             LogErrorMessage(NewErr, "FormRefreshReport")
@@ -43,14 +46,15 @@ Public Class FormRefreshReport
         Try
             ' False overwrites any earlier report at this path.
             My.Computer.FileSystem.WriteAllText(refreshfilename, refreshstringxxx, False)
+            savedToFile = True
         Catch myerror As Exception
             Dim NewErr As String = "Exception: " + myerror.Message
             LogErrorMessage(NewErr, "FormRefreshReport")
         End Try
         Try
-            line1 = "Report is saved to: "
+            line1 = If(savedToFile, "Report is saved to: ", "Report could not be saved to: ")
             line2 = refreshfilename
-            line3 = "Additionally, the report is on the clipboard."
+            line3 = If(onClipboard, "Additionally, the report is on the clipboard.", "")
             Me.ReportLine1.Text = line1
             Me.ReportLine2.Text = line2
             Me.ReportLine3.Text = line3
@@ -87,12 +91,14 @@ Public Class FormRefreshReport
             ' printLineIndex carries over between pages, so it must be reset here before each
             ' print job.
             printLineIndex = 0
+            If printFont IsNot Nothing Then printFont.Dispose()
             printFont =
  New Font("Arial", 10)
 
-            Dim pd As New PrintDocument()
-            AddHandler pd.PrintPage, AddressOf Pd_PrintPage
-            pd.Print()
+            Using pd As New PrintDocument()
+                AddHandler pd.PrintPage, AddressOf Pd_PrintPage
+                pd.Print()
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)

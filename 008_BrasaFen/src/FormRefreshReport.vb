@@ -37,6 +37,7 @@ Public Class FormRefreshReport
             MyPrintDialog.Document = MyPrintDocument
             streamToPrint = New StreamReader(MPCRefreshMain.refreshfilename)
             Try
+                If printFont IsNot Nothing Then printFont.Dispose()
                 printFont = New Font("Arial", 10)
                 MyPrintDocument.Print()
             Finally
