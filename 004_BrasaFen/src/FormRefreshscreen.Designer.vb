@@ -373,7 +373,7 @@ Partial Class FormRefreshscreen
         'CHKReportExceptions
         '
         Me.CHKReportExceptions.BackColor = System.Drawing.Color.Transparent
-        Me.CHKReportExceptions.Cursor = System.Windows.Forms.Cursors.SizeAll
+        Me.CHKReportExceptions.Cursor = System.Windows.Forms.Cursors.Default
         Me.CHKReportExceptions.Font = New System.Drawing.Font("Segoe UI", 9.0!)
         Me.CHKReportExceptions.ForeColor = System.Drawing.SystemColors.ControlText
         Me.CHKReportExceptions.Location = New System.Drawing.Point(14, 150)
