@@ -37,7 +37,7 @@ Partial Public Class FormRefreshscreen
         Dim sTemp As String
         If bRefreshScreenInitialized = 0 Then Exit Sub
         sTemp = FixedUpText(CBRefreshwith.Text)
-        If sTemp <> "uniqueid" Then CHKRefreshAllColumns.Enabled = True Else CHKRefreshAllColumns.Enabled = True
+        If sTemp <> "uniqueid" Then CHKRefreshAllColumns.Enabled = False Else CHKRefreshAllColumns.Enabled = True
     End Sub
 
     ''' <summary>
