@@ -53,6 +53,7 @@ Public Class FormWizardChartTitle
         Try
             ' The preview is drawn once the form is on screen, because UpdateTitle skips all work
             ' while the form is not visible.
+            UpdateTitle()
             Refreshpictures()
         Catch ex As Exception
             Dim str As String = "E-shown"
@@ -475,11 +476,13 @@ Public Class FormWizardChartTitle
     End Sub
 
     Private Sub FINISHBUTTON_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WIZFINISHBUTTON.Click
-        ' If the user declines the confirmation, they stay on this page. The titles are not reread
-        ' here; in entered mode UpdateTitle has already saved them on each key release.
+        ' If the user declines the confirmation, they stay on this page. The titles are reread
+        ' here and applied to the sample chart before the form is hidden.
         If Not ConfirmMakeChart(Me) Then
             Exit Sub
         End If
+        Call Getcharttitleoptions()
+        UpdateTitle()
         Me.Hide()
         ' The form is hidden first, and the chart is then built from objproject and the sample
         ' chart object.
