@@ -468,7 +468,7 @@ Partial Public Class FormWizardChartTypes
                     CBMinorType.Text = GetFullUpperCaseText(MPCWizMain.ptemplatename, MPCWizMain.ptemplatename)
                 Else
                     If bIsFileXML Then
-                        CBMinorType.Text = "Top Level With Cost Plus Work"
+                        CBMinorType.Text = "Presentation Timeline"
                     Else
                         CBMinorType.Text = "Presentation Timeline"
                     End If
@@ -628,6 +628,8 @@ Partial Public Class FormWizardChartTypes
                 End If
                 If Iscurrenttemplateinthiscategory(MPCWizMain.ptemplatename) Then
                     CBMinorType.Text = GetFullUpperCaseText(MPCWizMain.ptemplatename, MPCWizMain.ptemplatename)
+                ElseIf bIsFileXML Then
+                    CBMinorType.Text = "Critical Tasks"
                 Else
                     CBMinorType.Text = "Work Remaining Vs Money Remaining"
                 End If
