@@ -7,7 +7,8 @@ Imports BrasaFen.MPCWizMain
 ''' </summary>
 Public Class FormWizardChartTypesoptions
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        valuesetalignment = CBEV.Text
+        spibarstring = LCase(Replace(CBEV.Text, " ", ""))
+        Saveregistrysetting("spibarstring", spibarstring)
         Me.Hide()
         FormWizardChartTypes.Show()
     End Sub
