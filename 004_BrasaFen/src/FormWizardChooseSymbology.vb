@@ -317,7 +317,7 @@ Partial Public Class FormWizardChooseSymbology
                 BTNOptionalSymbols.Hide()
 
 
-            Case "milestones-finishdates"
+            Case "milestones-finishdates", "finishdates"
                 CBsymbology.Text = "Milestones - Finish Dates"
                 myTemplateName = "FinishDates.mlr"
                 WizardSymbologyType = "finishdates"
