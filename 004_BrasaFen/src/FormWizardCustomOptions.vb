@@ -123,7 +123,7 @@ Public Class FormWizardCustomOptions
                             objpowerpointapplication.settitle3(TBtitle3override.Text)
                             Saveregistrysetting("title3override", title3override)
                         End If
-                    Else ' get the title from the project
+                    ElseIf RBfromproject.Checked Then ' get the title from the project
                         objpowerpointapplication.settitle1(TBFromProject1.Text)
                         objpowerpointapplication.settitle2(TBFromProject2.Text)
                         objpowerpointapplication.settitle3("")
@@ -233,7 +233,7 @@ Public Class FormWizardCustomOptions
         Updatecustomtitle()
     End Sub
 
-    Private Sub RBfromproject_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RBfromproject_CheckedChanged(sender As Object, e As EventArgs) Handles RBfromproject.CheckedChanged
         If bCustomOptionsInitialized Then
             If RBfromproject.Checked Then
                 iCustomTitleOption = 2
