@@ -253,7 +253,7 @@ Public Class FormWizardCustomTemplate
 
 
                 ' this is the total number of templates to be considered currently
-                nCustomTemplates = nRealCustomTemplates
+                nCustomTemplates = nRealCustomTemplates + 1
 
                 ' this is the currently highlighted template
 
@@ -273,10 +273,9 @@ Public Class FormWizardCustomTemplate
         End If
 
 
-        ' From here nCustomTemplates holds the index of the last kept template (kept count minus
-        ' one), not a count. With one kept template it is 0, so this load is skipped. With none
-        ' kept it is -1, and the customtemplatex lookup above has already fallen into the Catch
-        ' and logged E2.
+        ' From here nCustomTemplates holds the number of kept templates, so the last kept one is
+        ' at index nCustomTemplates - 1. With none kept it is 0, so this load is skipped, and the
+        ' customtemplatex lookup above has already fallen into the Catch and logged E2.
         Try
             ''    when templates are found, read the most recent one (highest number)
             ''    to capture the defaults to be used from then on.
@@ -333,19 +332,21 @@ Public Class FormWizardCustomTemplate
             If nCustomTemplates > 0 Then
 
                 lastcustomtemplate = customtemplatex(nCustomTemplates - 1)
+                tempstring = CStr(CBcustomtemplate.Items(nCustomTemplates - 1))
 
             End If
 
-            ' tempstring is the member left by the scan loop, i.e. the file name of the last entry
-            ' scanned.
+            ' tempstring is the file name of the last kept template when one was kept, otherwise
+            ' the member left by the scan loop.
             CBcustomtemplate.Text = tempstring
 
 
         Catch ex As Exception
-            ' Any failure above skips every step down to LoadDone, including the tag text and
-            ' template description. Pictures are still refreshed and the form is still marked
+            ' Any failure above is logged, and the options, template description and tag text
+            ' steps below still run. Pictures are still refreshed and the form is still marked
             ' initialized, so later template picks are handled.
-            GoTo LoadDone
+            tstring = "Exception: " & ex.Message
+            Logerrormessage(tstring, "frmCustom1_Load")
         End Try
 
         ' This is the default from latest settings.
@@ -767,8 +768,8 @@ LoadDone:
 
             ncustomtemplate = CBcustomtemplate.SelectedIndex
 
-            ' -1 means no template was kept during load.
-            If nCustomTemplates > -1 Then
+            ' 0 means no template was kept during load.
+            If nCustomTemplates > 0 Then
 
 
                 ' Set from the display text first, so that if the lookup or the load below fails,
