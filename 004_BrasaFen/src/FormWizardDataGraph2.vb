@@ -603,7 +603,8 @@ Inherits System.Windows.Forms.Form
             ' If() turns Nothing into "", and Val reads a leading number. For example, "abc" gives
             ' 0, which is below the 0.25 minimum, so the result is 1.5. "7" is above the maximum
             ' of 6, so it also gives 1.5.
-            Dim v As Decimal = CDec(Val(Trim(If(stored, ""))))
+            Dim v As Decimal
+            If Not Decimal.TryParse(Trim(If(stored, "")), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, v) Then v = CDec(Val(Trim(If(stored, ""))))
             If v < NUD_Height1.Minimum OrElse v > NUD_Height1.Maximum Then Return CDec(1.5)
             Return v
         Catch

@@ -948,10 +948,11 @@ Partial Public Class FormWizardDatagraph1
     Private Function DGHeightControlValue(ByVal stored As String) As Decimal
         Dim v As Decimal
         Try
-            ' Val reads the leading number with "." as the separator, and text that is not a
-            ' number gives 0. The control accepts 0.25 to 6. For example, "2.5" gives 2.5, while
-            ' "7", "0" and "abc" all give 1.5.
-            v = Val(Trim(If(stored, "")))
+            ' The height is saved in the current culture, so it is read in it first; otherwise Val
+            ' reads the leading number with "." as the separator, and text that is not a number
+            ' gives 0. The control accepts 0.25 to 6. For example, "2.5" gives 2.5, while "7", "0"
+            ' and "abc" all give 1.5.
+            If Not Decimal.TryParse(Trim(If(stored, "")), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.CurrentCulture, v) Then v = Val(Trim(If(stored, "")))
             If v < NUD_Height1.Minimum OrElse v > NUD_Height1.Maximum Then
                 Return 1.5D
             End If
