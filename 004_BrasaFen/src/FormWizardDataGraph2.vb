@@ -141,6 +141,8 @@ Inherits System.Windows.Forms.Form
         Else
             CHKgraphcum6.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
+        ' The stored height, patterns and colours are restored before the first redraw saves them.
+        DGRestoreLook()
         ' Set before SetOwnCumval on purpose. From here on, changes made by the code reach the
         ' handlers as if the user made them.
         bDataGraph2Initialized = True

@@ -167,9 +167,12 @@ Partial Public Class FormWizardDatagraph1
             WIZFINISHBUTTON.Enabled = True
             WIZCANCELBUTTON.Enabled = True
 
-            ' Only "line" selects the Line button, and any other stored type selects Bar.
+            ' Only "line" selects the Line button and "widebar" the Wide Bar button. Any other
+            ' stored type selects Bar.
             If MPCWizMain.Graph1Type = "line" Then
                 RBgraph1line.Checked = True
+            ElseIf MPCWizMain.Graph1Type = "widebar" Then
+                RBGraph1WideBar.Checked = True
             Else
                 RBGraph1bar.Checked = True
             End If
@@ -263,6 +266,7 @@ Partial Public Class FormWizardDatagraph1
         ' that follows is the first one to save and draw.
         bDataGraphInitialized = True
 
+        DGRestoreLook()
         Updatepic()
 
     End Sub
