@@ -146,10 +146,12 @@ Sub Initfinaloptions()
         End If
 
     Else
-        ' The chart's value must lie within the up/down range of 3 to 300; setting Value outside
-        ' it throws.
+        ' The up/down takes the chart's value only when it lies within its range of 3 to 300;
+        ' setting Value outside it throws.
         MPCWizMain.LinesPerPage = CInt(objmilestonestemp.getlinesperpage())
-        UpdownLinesPerPage.Value = New Decimal(MPCWizMain.LinesPerPage)
+        If MPCWizMain.LinesPerPage >= UpdownLinesPerPage.Minimum AndAlso MPCWizMain.LinesPerPage <= UpdownLinesPerPage.Maximum Then
+            UpdownLinesPerPage.Value = New Decimal(MPCWizMain.LinesPerPage)
+        End If
         CHKSetBestFit.Enabled = False
         CHKLegend.CheckState = System.Windows.Forms.CheckState.Unchecked
         CHKreducerows.Enabled = False
@@ -281,7 +283,7 @@ End Sub
         If px < MinPageInches Or px > 300 Then px = 11
         ' Total the widths of chart columns 1 to 5 and 11 to 15, then keep the page at least 3
         ' inches wider than that total. For example, widths summing to 9.6 with an 11 inch page
-        ' give 12.6 > 11, so the width becomes CInt(9.6) + 3 = 13.
+        ' give 12.6 > 11, so the width becomes 9.6 rounded up, plus 3, = 13.
         For i = 1 To 5
             w = Smartstringtodouble(CStr(objmilestonestemp.getcolumnproperty(i, "width")))
             sum += w
@@ -291,7 +293,7 @@ End Sub
             sum += w
         Next i
         If sum + 3.0R > px Then
-            Dim tw As Integer = CInt(sum) + 3
+            Dim tw As Integer = CInt(Math.Ceiling(sum)) + 3
             TBpagesizex.Text = CStr(tw)
             px = tw
         End If
