@@ -373,6 +373,10 @@ Partial Public Class FormWizardStoplights
                 RBCompareTwoDateColumns.Enabled = True
                 RBCompareTwoNumberColumns.Enabled = True
                 RBBasedonstatus.Enabled = True
+                If RBSingleNumber.Checked Then Stoplighttype = "SingleNumber"
+                If RBCompareTwoDateColumns.Checked Then Stoplighttype = "CompareTwoDateColumns"
+                If RBCompareTwoNumberColumns.Checked Then Stoplighttype = "CompareTwoNumberColumns"
+                If RBBasedonstatus.Checked Then Stoplighttype = "basedonstatus"
 
                 Call objmilestonestemp.setcolumnproperty(nextrightcolumn, "hidden", "no")
 
