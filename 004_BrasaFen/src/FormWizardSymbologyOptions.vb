@@ -376,6 +376,10 @@ Public Class FormWizardSymbologyOptions
             sValue = "0"
             Saveregistrysetting(sKey, sValue)
 
+            sKey = "icriticallinksred"
+            sValue = "0"
+            Saveregistrysetting(sKey, sValue)
+
             ' The boxes are disabled after clearing them, so the user cannot turn the options back
             ' on for this chart.
             CHKganttshowdependencies.Enabled = False
