@@ -132,9 +132,9 @@ Partial Public Module MPCCreateProjFromMiles
                 ' Start is set before Finish so the finish is applied against the row's own start.
                 newtask.Start = CDate(thisstartdate)
                 newtask.Finish = CDate(thisenddate)
-                ' Baseline dates are written only when the task's current BaselineStart reads as a
+                ' Baseline dates are written only when the row's baseline start date reads as a
                 ' date.
-                If IsDate(newtask.BaselineStart) Then
+                If IsDate(thisbaselinestartdate) Then
                     newtask.BaselineStart = CDate(thisbaselinestartdate)
                     newtask.BaselineFinish = CDate(thisbaselinefinishdate)
                 End If
