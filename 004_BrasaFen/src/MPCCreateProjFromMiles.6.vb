@@ -16,6 +16,7 @@ Partial Public Module MPCCreateProjFromMiles
       Dim dbaseline As DateTime
       Dim slaststrDate As DateTime
       Dim dtemp As DateTime
+      Dim bswapped As Boolean
 
       l1 = 0
 		numberofprojecttasks = 0 'reset to zero at start so that when a new mpp file is created the numbers will start from 0
@@ -137,6 +138,7 @@ Partial Public Module MPCCreateProjFromMiles
                      Try
                         objTask2.OutlineLevel = l 'name tasks in subprojects and add outline level
                         stasklev = l 'set the stasklev to the current outline level
+                        bswapped = False
                         If IsDate(sbaseline) Then
                            If IsDate(slaststr) Then
                               dbaseline = CDate(sbaseline)
@@ -148,6 +150,7 @@ Partial Public Module MPCCreateProjFromMiles
                                  dtemp = dbaseline
                                  dbaseline = slaststrDate
                                  slaststrDate = dtemp
+                                 bswapped = True
                               End If
                               objTask2.Start = dbaseline 'baseline
                               objTask2.Finish = slaststrDate
@@ -177,11 +180,16 @@ Partial Public Module MPCCreateProjFromMiles
                            ' Str puts a leading space before positive numbers, which Trim removes
                            ' before the ID goes into the tag.
                            uniqid = Trim(Str(objTask2.UniqueID))
-                           ' A connected pair shares one UniqueID. The first symbol is tagged
-                           ' start and the second finish. A lone symbol is tagged finish only.
-                           If iconnecteditem > 0 AndAlso iconnecteditem <> iinline Then 'this symbol is connected to another symbol in same line
-                              Objmilestones1.setsymbolproperty(i, iinline, "SymbolTag", uniqid & ",start,name")
-                              Objmilestones1.setsymbolproperty(i, iconnecteditem, "SymbolTag", uniqid & ",finish,name")
+                           ' A connected pair shares one UniqueID. The symbol holding the start
+                           ' date is tagged start and the other finish. A lone symbol is tagged finish only.
+                           If iconnecteditem > 0 AndAlso iconnecteditem <= numsym AndAlso iconnecteditem <> iinline Then 'this symbol is connected to another symbol in same line
+                              If bswapped Then
+                                 Objmilestones1.setsymbolproperty(i, iinline, "SymbolTag", uniqid & ",finish,name")
+                                 Objmilestones1.setsymbolproperty(i, iconnecteditem, "SymbolTag", uniqid & ",start,name")
+                              Else
+                                 Objmilestones1.setsymbolproperty(i, iinline, "SymbolTag", uniqid & ",start,name")
+                                 Objmilestones1.setsymbolproperty(i, iconnecteditem, "SymbolTag", uniqid & ",finish,name")
+                              End If
                            Else
                               Objmilestones1.setsymbolproperty(i, iinline, "SymbolTag", uniqid & ",finish,name")
                            End If
