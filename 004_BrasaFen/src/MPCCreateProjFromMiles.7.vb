@@ -68,7 +68,7 @@ Partial Public Module MPCCreateProjFromMiles
 
 
             GetOutLineOffset = 0
-            For I As Integer = 1 To temp - 1
+            For I As Integer = 1 To temp
                 lineoutline = SmartStringToInt(.getoutlinelevel(I), 1)
                 linesymbols = SmartStringToInt(.getnumberofsymbolsinline(I), 0)
                 If lineoutline < LowestOutlineLevel Then LowestOutlineLevel = lineoutline
