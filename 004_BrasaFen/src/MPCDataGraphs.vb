@@ -202,6 +202,11 @@ Module MPCDataGraphs
                                     .setvaluesetproperty(thistext, "Type", 1)  '1=modPDS.AIVsTSum
                                     DGApplyValueSetLook(objmilestones, vscount, Graph2Type)
                                     .setdatagraphproperty(2, "IncludeValueSet", thistext)
+                                    If graphcum(thisdatagraph) = 1 Then
+                                        .setvaluesetproperty(vscount, "Show", "GraphCumulativeOn")
+                                    Else
+                                        .setvaluesetproperty(vscount, "Show", "GraphCumulativeOff")
+                                    End If
                                 End If
                             Next
 
@@ -224,7 +229,7 @@ Module MPCDataGraphs
                                 End If
                                 If whichdatagraphontop = 2 Then
                                     .setdatagraphproperty(2, "PlotInScheduleArea", "on")
-                                    .setdatagraphproperty(1, "Height", 0.4)
+                                    .setdatagraphproperty(2, "Height", 0.4)
                                 End If
                             End If
                         End If

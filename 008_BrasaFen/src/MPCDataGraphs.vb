@@ -621,8 +621,6 @@ cleanup:
 
                                 'sets graphing of cumulative 
                                 If IsCumulative(vn) = 1 Then
-                                    ' IsCumulative is only consulted for graph 1 sets. Graph 2
-                                    ' sets get no cumulative setting here.
                                     .setvaluesetproperty(vstartingn, "Show", "GraphCumulativeOn")
 
                                 Else
@@ -677,6 +675,12 @@ cleanup:
 
                                 DGApplyValueSetLook(ObjMilestones, vstartingn, Graph2Type)
                                 .setdatagraphproperty(2, "IncludeValueSet", vname)
+
+                                If IsCumulative(vn) = 1 Then
+                                    .setvaluesetproperty(vstartingn, "Show", "GraphCumulativeOn")
+                                Else
+                                    .setvaluesetproperty(vstartingn, "Show", "GraphCumulativeOff")
+                                End If
 
                             End If 'of not custom template
 
