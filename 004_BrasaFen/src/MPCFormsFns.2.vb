@@ -280,7 +280,7 @@ Partial Public Module MPCFormsFns
                     temp = "E25e"
 
                     regsetting = "pagesizey"
-                    regval = "11"
+                    regval = "8.5"
                     regvalH = Getregistrysetting(regsetting, regval)
                     temp = "E25e"
 
@@ -290,8 +290,8 @@ Partial Public Module MPCFormsFns
                     regvalW = Replace(regvalW, ",", ".")
                     regvalH = Replace(regvalH, ",", ".")
 
-                    pagesizex = regvalW
-                    pagesizey = regvalH
+                    pagesizex = Val(regvalW)
+                    pagesizey = Val(regvalH)
 
                     ' Widths below 5, or exactly 8, fall back to Letter landscape. For example, a
                     ' stored width of "8" gives 11 by 8.5, and a width of "4.5" also gives 11 by
@@ -572,7 +572,7 @@ Partial Public Module MPCFormsFns
                 End If
 
                 '*****************
-                regsetting = "shrink"
+                regsetting = "reducerows"
                 regval = iReduceRows
                 Call Saveregistrysetting(regsetting, regval)
 
@@ -716,7 +716,7 @@ Partial Public Module MPCFormsFns
         applyshadowsandhighlights = 1
 
         GanttShowOptionalBar(1) = 0
-        GanttShowOptionalBar(1) = 0
+        GanttShowOptionalBar(2) = 0
 
         ' This default lasts only if the load below fails before it reaches the alignment setting.
         ' Otherwise GetValuesetalignmentSetting overwrites it.

@@ -528,13 +528,14 @@ Partial Public Module MPCMain
 
 
             regname = "pagesizex"
-            ' Page sizes stay as strings; "11." and "8.5" are not parsed here.
+            ' A comma is read as a point and Val parses the point in every culture, so "8.5" and
+            ' "8,5" both give 8.5.
             temp = "11."                'jdate61
-            Mpcwizmain.pagesizex = Getregistrysetting(regname, temp)
+            Mpcwizmain.pagesizex = Val(Replace(Getregistrysetting(regname, temp), ",", "."))
 
             regname = "pagesizey"
             temp = "8.5"                'jdate61
-            Mpcwizmain.pagesizey = Getregistrysetting(regname, temp)
+            Mpcwizmain.pagesizey = Val(Replace(Getregistrysetting(regname, temp), ",", "."))
 
         Catch ex As Exception
             ' Any exception stops the sequence, so every setting after the failing key keeps its

@@ -101,10 +101,10 @@ Partial Public Module MPCWizMain
                     temp3 = Getregistrysetting(tempvalue, temp1)
                     ' Stored sizes always use a period as the decimal separator, because the save
                     ' path converts with CStr and swaps any comma for a period. The same swap is
-                    ' applied here before CDbl.
+                    ' applied here before Val, which reads a period whatever the culture.
                     temp2 = Replace(temp2, ",", ".")
                     temp3 = Replace(temp3, ",", ".")
-                    pagesizex = CDbl(temp2) : pagesizey = CDbl(temp3)
+                    pagesizex = Val(temp2) : pagesizey = Val(temp3)
                     ' A width below 5 or exactly 8 resets both sides to 11 by 8.5, e.g. a stored 8
                     ' by 10.5 becomes 11 by 8.5. Height alone is never checked against 5.
                     If pagesizex < 5 Or pagesizex = 8 Then ' get rid of erroneous sizes... old values 8 and 10.5
