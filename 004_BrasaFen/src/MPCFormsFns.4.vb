@@ -492,13 +492,13 @@ SetupStatusFields:
 
                     Case 11
                         wft.CBStartSymbolTextLine1.Items.Add(fieldnamelist(ncount))
-                        wft.CBStartSymbolTextLine2.Items.Add(fieldlist(ncount))
-                        wft.CBStartSymbolTextLine3.Items.Add(fieldlist(ncount))
+                        wft.CBStartSymbolTextLine2.Items.Add(fieldnamelist(ncount))
+                        wft.CBStartSymbolTextLine3.Items.Add(fieldnamelist(ncount))
                         wft.CBStartSymbolNote.Items.Add(fieldnamelist(ncount))
                     Case 12
                         wft.CBFinishSymbolTextLine1.Items.Add(fieldnamelist(ncount))
-                        wft.CBFinishSymbolTextLine2.Items.Add(fieldlist(ncount))
-                        wft.CBFinishSymbolTextLine3.Items.Add(fieldlist(ncount))
+                        wft.CBFinishSymbolTextLine2.Items.Add(fieldnamelist(ncount))
+                        wft.CBFinishSymbolTextLine3.Items.Add(fieldnamelist(ncount))
                         wft.CBSymbolNoteFinish.Items.Add(fieldnamelist(ncount))
 
                     Case 17
