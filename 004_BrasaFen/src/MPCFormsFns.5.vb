@@ -50,9 +50,9 @@ Partial Module MPCFormsFns
 			Logthis("1", "setupallfieldsxml", objmilestones)
 			Dim iFieldNumber As Integer = UBound(fieldnamelist)
             For iIndex As Integer = 0 To 900
-                ' Only entries longer than two characters are added. Every index up to 900 is
+                ' Only entries of two or more characters are added. Every index up to 900 is
                 ' visited, so gaps in fieldlist are skipped rather than ending the scan.
-                If Len(fieldlist(iIndex)) > 2 Then
+                If Len(fieldlist(iIndex)) > 1 Then
                     Select Case whichcombobox
                         Case 1
                             FormWizardChooseColumns.CBcolumnleft1.Items.Add(fieldlist(iIndex))
