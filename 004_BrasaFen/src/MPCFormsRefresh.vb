@@ -119,6 +119,11 @@ Public Module MPCFormsRefresh
 
                     Logerrormessage(ss, "RefreshMain")
                 End Try
+                If objmilestones Is Nothing Then
+                    DoStandardMessageBox("Trouble getting connection to Milestones Professional")
+                    CleanupAndEnd()
+                    Exit Sub
+                End If
             End If
             objmilestonestemp = objmilestones
             Try
@@ -161,7 +166,7 @@ Public Module MPCFormsRefresh
         End Try
         Writeoutdebugautomationint("2")
 
-        If ProjectInterfaceType <> "psrefreshmenu" And ProjectInterfaceType <> "refreshmultipserversellines" And ProjectInterfaceType <> "refreshmultipserver" And ProjectInterfaceType = "psrefreshmenusellines" Then
+        If ProjectInterfaceType <> "psrefreshmenu" And ProjectInterfaceType <> "refreshmultipserversellines" And ProjectInterfaceType <> "refreshmultipserver" And ProjectInterfaceType <> "psrefreshmenusellines" Then
             GetScheduleTagAndOpenFile()
         End If
 
