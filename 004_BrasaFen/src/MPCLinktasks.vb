@@ -328,7 +328,9 @@ Module MPCLinktasks
 
         'MPCLINK-896 wrap the whole linking run in BulkUpdateBegin/BulkUpdateEnd
         BulkUpdateBegin(objMilestonesLinking)
-        If iInsertNewTasks = 1 Then
+        If tasks Is Nothing Then
+            'selection could not be read, nothing to link
+        ElseIf iInsertNewTasks = 1 Then
             'new rows
             bupdatecolumns = True
             For Each tsk In tasks
@@ -689,7 +691,7 @@ Module MPCLinktasks
                         nicknamestringfortag = nicknamestring
                         'mpcerror07
                         'this could be multi-level for multiple field info
-                        GetSymbolTagString(columnvalue, TaskDateField_Linking, StartSymbolTextLine1, StartSymbolTextLine2, StartSymbolTextLine2, StartSymbolNoteField)
+                        GetSymbolTagString(columnvalue, TaskDateField_Linking, StartSymbolTextLine1, StartSymbolTextLine2, StartSymbolTextLine3, StartSymbolNoteField)
                         GetSymbolTagString(columnvalue, "finish", FinishSymbolTextLine1, FinishSymbolTextLine2, FinishSymbolTextLine3, FinishSymbolNoteField)
                         GetSymbolTagString(columnvalue, "start", StartSymbolTextLine1, StartSymbolTextLine2, StartSymbolTextLine3, StartSymbolNoteField)
                     Catch ex As Exception
@@ -1024,7 +1026,7 @@ Module MPCLinktasks
                     For i As Short = 1 To 20
                         objMilestonesLinking.putcelltag(milestonesrow, i, Trim(actualuniqueid))
                         Dim columntag As String = objMilestonesLinking.getcolumnproperty(i, "columntag")
-                        If columntag <> "none" And Len(StartSymbolTextLine1) > 1 Then
+                        If columntag <> "none" And Len(columntag) > 1 Then
                             Dim celltext As String = Gettherealfieldtext(columntag)
                             objMilestonesLinking.putcell(milestonesrow, i, celltext)
                         End If
