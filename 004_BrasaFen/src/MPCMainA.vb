@@ -354,11 +354,11 @@ Module MPCMainA
             symboltag = GetSymbolTagString(atag, "baselinestart", "none", "none", "none", "none")
             objmilestones.AddSymbol(currenttask, FormatTheDateStringShort(objmilestones, taskin.BaselineStart), 11, 6, amilestonesm + 2, 0, 0, 0, nhour, nMinute, "", "", "", symboltag)
 
-            ' The baseline finish hour is only reduced when the baseline start hour is not zero.
-            ' For example, a baseline start at 08:00 and a finish at 17:30 plot the finish at hour
-            ' 16, minute 30.
+            ' The baseline finish hour is reduced by one unless it is zero. For example, a baseline
+            ' finish at 17:30 plots at hour 16, minute 30; a finish at 00:xx stays at hour 0.
+            nhour = Hour(taskin.BaselineFinish)
             If nhour > 0 Then
-                nhour = Hour(taskin.BaselineFinish) - 1
+                nhour = nhour - 1
             End If
             nMinute = Minute(taskin.BaselineFinish)
             symboltag = GetSymbolTagString(atag, "baselinefinish", "none", "none", "none", "none")
