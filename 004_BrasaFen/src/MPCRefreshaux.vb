@@ -24,6 +24,8 @@ Module MPCRefreshaux
         o = objmilestones
         FNname = "gettag"
         RefreshScheduleTag = o.getexpandedscheduletag
+        RefreshScheduleTagsize = 0
+        ptemplatename = ""
         ' A missing or short schedule tag skips parsing, but the rows are still scanned for tags.
         If Len(RefreshScheduleTag) < 3 Then GoTo skipitbecausemissing
 
@@ -102,14 +104,13 @@ skipitbecausecolumnstagged:
                         End If
 
                     Catch myexception As System.Exception
-                        ' Any failure resets all five settings and jumps to goodend, which skips
-                        ' opening the project file and setting the outline level.
+                        ' Any failure resets all five settings, and the project file is still
+                        ' opened and the outline level set below.
                         StartSymbolTextLine1 = "none"
                         FinishSymbolTextLine1 = "none"
                         chartcreationversion = msprojectversion
                         CodeFieldforDynamicRollup = "name"
                         projectrefreshvariable = "uniqueid"
-                        GoTo goodend
                     End Try
                 Catch myexception As System.Exception
                     msg = "Exception: " & myexception.Message
