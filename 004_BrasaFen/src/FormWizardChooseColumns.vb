@@ -92,7 +92,7 @@ Public Class FormWizardChooseColumns
 
             'Special code for GanttBars-Spacesaver. Because of Registry name mess.
             'Basically we need it to use the name field in column 1.
-            If LCase(WizardSymbologyType) = "ganttbars-spacesaver" Then
+            If LCase(Replace(WizardSymbologyType, " ", "")) = "ganttbars-spacesaver" Then
                 CBcolumnleft1.Text = "name"
                 Call DisableOrEnableColumnFields(0)
             End If
@@ -125,7 +125,7 @@ Public Class FormWizardChooseColumns
             'unless we don't need one or more significant fields, fill them.
             'Any time, dates always needed, even from old file.
             'so if name  is not needed reset it.
-            If LCase(WizardSymbologyType) = "ganttbars-spacesaver" Then
+            If LCase(Replace(WizardSymbologyType, " ", "")) = "ganttbars-spacesaver" Then
                 CBcolumnleft1.Text = "name"
                 Call DisableOrEnableColumnFields(0)
             ElseIf ((ColumnLeft(1) <> Nothing) And (ColumnLeft(1) <> "")) Then

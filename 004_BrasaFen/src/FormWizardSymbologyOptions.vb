@@ -329,7 +329,7 @@ Public Class FormWizardSymbologyOptions
 
         CHKganttshowdependencies.Enabled = bShowDependenciesControl
 
-        CHKShadeSymbolsAndBars.Enabled = bShowShadeSymbolsAndBarsControl
+        CHKShadeSymbolsAndBars.Enabled = bShowShadeSymbolsAndBarsControl And bShowPercentControls
 
         CHKDateLine.Enabled = bShowDateLineControl
 

@@ -214,9 +214,9 @@ Friend Module MPCSetControls
 
             FormWizardAddText.CBSymbolNoteFinish.Enabled = bShowFinishNoteControl
 
-            ' This later assignment sets the final Enabled state of CHKShadeSymbolsAndBars. The
-            ' value from bShowPercentControls a few lines above does not survive.
-            FormWizardSymbologyOptions.CHKShadeSymbolsAndBars.Enabled = bShowShadeSymbolsAndBarsControl
+            ' This later assignment sets the final Enabled state of CHKShadeSymbolsAndBars. It
+            ' still keeps the checkbox off when bShowPercentControls is False.
+            FormWizardSymbologyOptions.CHKShadeSymbolsAndBars.Enabled = bShowShadeSymbolsAndBarsControl And bShowPercentControls
 
             FormWizardSymbologyOptions.RBMilestonesSummaryDates.Enabled = bShowSummaryBarControls
             FormWizardSymbologyOptions.RBProjectSummaryDates.Enabled = bShowSummaryBarControls
@@ -227,8 +227,9 @@ Friend Module MPCSetControls
 
     ''' <summary>
     ''' A switch of 1 enables all ten pickers and keeps their text. Any other value resets the
-    ''' layout to a single "Name" column on the left: the other nine show "none", ColumnLeft and
-    ''' ColumnRight 1 to 5 become "none", and all ten pickers are disabled.
+    ''' layout to a single "Name" column on the left: the other nine show "none", ColumnLeft(1)
+    ''' becomes "name", ColumnLeft 2 to 5 and ColumnRight 1 to 5 become "none", and all ten
+    ''' pickers are disabled.
     ''' </summary>
     Sub DisableOrEnableColumnFields(ByVal switch As Integer)
 
@@ -260,10 +261,11 @@ Friend Module MPCSetControls
         FormWizardChooseColumns.CBcolumnright5.Text = "none"
 
         For porder = 1 To 5
-            ' ColumnLeft(1) is set to "none" here too, even though CBcolumnleft1 shows "Name".
+            ' ColumnLeft(1) is set back to "name" after the loop, to match CBcolumnleft1.
             ColumnLeft(porder) = "none"
             ColumnRight(porder) = "none"
         Next
+        ColumnLeft(1) = "name"
 
         FormWizardChooseColumns.CBcolumnleft1.Enabled = False
         FormWizardChooseColumns.CBcolumnleft2.Enabled = False
@@ -313,8 +315,8 @@ Friend Module MPCSetControls
         FormWizardAddText.CBStartSymbolTextLine1.Text =
             GetFullUpperCaseText(StartSymbolTextLine1, StartSymbolTextLine1)
         ' The combos are filled here, before the per-template Select below. A template case that
-        ' assigns StartSymbolTextLine1 or FinishSymbolTextLine1 changes the variable, but not the
-        ' text already placed in these combos during this call.
+        ' assigns StartSymbolTextLine1 or FinishSymbolTextLine1 changes the variable, and those
+        ' two combos are filled again after the Select.
         FormWizardAddText.CBStartSymbolTextLine2.Text =
             GetFullUpperCaseText(StartSymbolTextLine2, StartSymbolTextLine2)
         FormWizardAddText.CBStartSymbolTextLine3.Text =
@@ -354,10 +356,10 @@ Friend Module MPCSetControls
         ' non-XML file, make it visible again.
         FormWizardChartTypes.BTNOptions.Visible = False
 
-        ' Matched on ptemplatename as it stands, not on the FixedUpText form held in minorstring.
-        ' A name only matches if it is already written exactly like a case label, including any
+        ' Matched on the FixedUpText form of ptemplatename held in minorstring.
+        ' A name only matches if that form is written exactly like a case label, including any
         ' trailing space in a label.
-        Select Case ptemplatename
+        Select Case minorstring
 
             Case "aheadbehindschedule"
                 bShowStartTextControl1 = False
@@ -790,6 +792,11 @@ Friend Module MPCSetControls
                 bShowColorCriticalRedControl = False
         End Select
 
+
+        FormWizardAddText.CBStartSymbolTextLine1.Text =
+            GetFullUpperCaseText(StartSymbolTextLine1, StartSymbolTextLine1)
+        FormWizardAddText.CBFinishSymbolTextLine1.Text =
+            GetFullUpperCaseText(FinishSymbolTextLine1, FinishSymbolTextLine1)
 
         ' The Next button is enabled whichever template was chosen, including one with no case.
         FormWizardChartTypes.WIZNEXTBUTTON.Enabled = True
@@ -1235,9 +1242,9 @@ Friend Module MPCSetControls
     ''' </summary>
     Sub Setcolumnfields()
         FNname = "setcolumnfields"
-        ' This is only lower-cased, with spaces kept. The stored type must already read exactly
-        ' "ganttbars-spacesaver" to take this branch.
-        If LCase(WizardSymbologyType) = "ganttbars-spacesaver" Then
+        ' This is lower-cased and stripped of spaces, so "Gantt Bars - Space Saver" takes this
+        ' branch as "ganttbars-spacesaver".
+        If LCase(Replace(WizardSymbologyType, " ", "")) = "ganttbars-spacesaver" Then
             FormWizardChooseColumns.CBcolumnleft1.Text = "Name"
             DisableOrEnableColumnFields(0)
         Else
