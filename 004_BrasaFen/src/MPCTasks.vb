@@ -528,7 +528,6 @@ Public Module MPCTasks
                 Else
                     objCustTask.putcell(currenttask, 3, Format(Math.Abs(tsk.SV), "$#,##0.00;($#,##0.00)"))
                 End If
-                objCustTask.putcell(currenttask, 3, Format(tsk.SV, "$#,##0.00;($#,##0.00)"))
             Catch
                 Logerrormessage("E2", "putoutsingletask")
                 GoTo finishup
@@ -578,7 +577,7 @@ Public Module MPCTasks
             If ScheduleStopLightColumn > -1 Then
 
                 ' Schedule: 4 when the task start isn't a valid date. 2 with no baseline start, or
-                ' when baseline finish equals finish. 3 when baseline finish is later than finish,
+                ' when baseline finish equals finish. 3 when finish is later than baseline finish,
                 ' else 1.
                 If MDateChk(tsk.Start) = False Then
                     StoplightColor = 4
@@ -593,7 +592,7 @@ Public Module MPCTasks
                     If FirstBarStart = False Then
                         If MDateChk(tsk.BaselineStart) = False Or tsk.BaselineFinish = tsk.Finish Then
                             StoplightColor = 2
-                        ElseIf tsk.BaselineFinish > tsk.Finish Then
+                        ElseIf tsk.Finish > tsk.BaselineFinish Then
                             StoplightColor = 3 'red
                         Else
                             StoplightColor = 1 'green

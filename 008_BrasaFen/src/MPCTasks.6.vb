@@ -144,8 +144,8 @@ Partial Public Module MPCTasks
 
                 If ScheduleStopLightColumn > -1 Then
                     ' Schedule codes: 4 when the start fails MDateChk, 2 when the baseline start
-                    ' fails it or the baseline finish equals the finish, 3 when the baseline
-                    ' finish is after the finish, and 1 otherwise.
+                    ' fails it or the baseline finish equals the finish, 3 when the finish is
+                    ' after the baseline finish, and 1 otherwise.
                     If Not MDateChk(tsk.Start, ObjMilestones) Then
                         temp = 4
                     Else
@@ -157,7 +157,7 @@ Partial Public Module MPCTasks
                             If Not MDateChk(tsk.BaselineStart, ObjMilestones) Or tsk.BaselineFinish = tsk.Finish Then
                                 temp = 2
                             Else
-                                If tsk.BaselineFinish > tsk.Finish Then
+                                If tsk.Finish > tsk.BaselineFinish Then
                                     temp = 3
                                 Else
                                     temp = 1
