@@ -264,6 +264,7 @@ UpdateMajorType:
     Sub Checkfororspecialblankcolumns()
 
         Dim cnt As Integer
+        Dim pass As Integer
         ' "special" entries become "none" first so the compaction below treats them as gaps.
         For cnt = 1 To 5
             If LCase(ColumnLeft(cnt)) = "special" Then
@@ -274,6 +275,7 @@ UpdateMajorType:
             End If
         Next
         'Trim out any blank fields between columns
+        For pass = 1 To 4
         For cnt = 4 To 1 Step -1
             If (ColumnLeft(cnt) = "none") And (ColumnLeft(cnt + 1) <> "none") And (Len(ColumnLeft(cnt + 1)) > 2) Then
                 ColumnLeft(cnt) = ColumnLeft(cnt + 1)
@@ -285,6 +287,7 @@ UpdateMajorType:
                 ColumnRight(cnt) = ColumnRight(cnt + 1)
                 ColumnRight(cnt + 1) = "none"
             End If
+        Next
         Next
     End Sub
 

@@ -245,9 +245,11 @@ Partial Public Module MPCWizFns
             If LCase(st.ColumnLeft(i)) = "special" Then st.ColumnLeft(i) = "none"
             If LCase(st.ColumnRight(i)) = "special" Then st.ColumnRight(i) = "none"
         Next
-        ' Single pass from slot 4 down to 1, so a name can cascade several slots; e.g.
-        ' none,none,none,none,"Name" ends with "Name" in slot 1. Entries of two characters or less
-        ' are never moved.
+        ' Passes from slot 4 down to 1, repeated four times, so every gap closes; e.g.
+        ' none,"Name",none,"Start" ends as "Name","Start",none,none. Entries of two characters or
+        ' less are never moved.
+        Dim pass As Integer
+        For pass = 1 To 4
         For i = 4 To 1 Step -1
             If st.ColumnLeft(i) = "none" And st.ColumnLeft(i + 1) <> "none" And Len(st.ColumnLeft(i + 1)) > 2 Then
                 st.ColumnLeft(i) = st.ColumnLeft(i + 1)
@@ -257,6 +259,7 @@ Partial Public Module MPCWizFns
                 st.ColumnRight(i) = st.ColumnRight(i + 1)
                 st.ColumnRight(i + 1) = "none"
             End If
+        Next
         Next
     End Sub
     Function Symbologystring(symbologyindex As Integer) As String
