@@ -38,8 +38,8 @@ Partial Public Module MPCWizFns
                 Else
                     ' When the schedule reports no pages, task lines are removed instead.
                     numberoflines = SmartStringToInt(.getnumberoflines, 1)
-                    If numberoflines > 1 Then
-                        For i = 1 To numberoflines
+                    If numberoflines > 0 Then
+                        For i = numberoflines To 1 Step -1
                             .deletetaskline(i)
                         Next
                     End If
