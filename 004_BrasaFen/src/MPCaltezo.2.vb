@@ -475,19 +475,19 @@ Partial Public Module MPCaltezo
             For Q = 16 To 30
                 tloop = tloop + 1
                 If UpperLimit < tloop Then
-                    Exit Sub
+                    GoTo RecountValueSets
                 End If
                 codedcolor(Q) = SmartStringToInt(varArray(tloop), 0)
 
                 tloop = tloop + 1
                 If UpperLimit < tloop Then
-                    Exit Sub
+                    GoTo RecountValueSets
                 End If
                 codedcode(Q) = varArray(tloop)
 
                 tloop = tloop + 1
                 If UpperLimit < tloop Then
-                    Exit Sub
+                    GoTo RecountValueSets
                 End If
                 codedtitle(Q) = varArray(tloop)
             Next Q
@@ -499,9 +499,9 @@ Partial Public Module MPCaltezo
                 codedsymbology(Q) = varArray(tloop)
             Next Q
 
-            ' These counts, the registry save and the stoplight flag are reached only when the tag
-            ' carries every field; a shorter tag exits earlier and they keep their previous
-            ' values.
+            ' These counts are also reached when the tag ends within entries 16 to 30; a tag that
+            ' ends before them exits earlier and the counts keep their previous values.
+RecountValueSets:
             numberofvaluesetsonDataGraph1 = 0
             numberofvaluesetsonDataGraph2 = 0
 

@@ -316,13 +316,13 @@ Partial Public Module MPCAltezo
             For igc0 = 16 To 30
                 ' Extended codes 16 to 30 mirror the first fifteen: colour, code and title in 195
                 ' to 239, symbology in 240 to 254. Slot 255 (iconfield) is not read back here.
-                p = p + 1 : If iSetIFvariable < p Then Exit Sub
+                p = p + 1 : If iSetIFvariable < p Then GoTo RecountValueSets
 
                 codedcolor(igc0) = SmartStringToInt(strings(p), 0)
-                p = p + 1 : If iSetIFvariable < p Then Exit Sub
+                p = p + 1 : If iSetIFvariable < p Then GoTo RecountValueSets
 
                 codedcode(igc0) = strings(p)
-                p = p + 1 : If iSetIFvariable < p Then Exit Sub
+                p = p + 1 : If iSetIFvariable < p Then GoTo RecountValueSets
                 codedtitle(igc0) = strings(p)
             Next igc0
 
@@ -333,8 +333,10 @@ Partial Public Module MPCAltezo
 
 
             ' Graph 1 counts cost types 1-3 and graph 2 counts cost types 4-6. For example, cost
-            ' types "Cost", "none", "Work" give 2 value sets on graph 1. The counts are only reset
-            ' once the whole tag has been read; an early exit above leaves the previous counts.
+            ' types "Cost", "none", "Work" give 2 value sets on graph 1. The counts are also reset
+            ' when the tag ends within extended codes 16 to 30; a tag that ends before them exits
+            ' earlier and the counts keep their previous values.
+RecountValueSets:
             numberofvaluesetsonDataGraph1 = 0
             numberofvaluesetsonDataGraph2 = 0
             'get a handle on the numerical status field
