@@ -231,9 +231,8 @@ Partial Public Module MPCaltezo
                                     If firstsymbolid = 0 Then firstsymbolid = i
                                 End If
 
-                                ' This is overwritten on every match, so it ends up as the last
-                                ' symbol whose tag contains "start", not the first.
-                                If InStr(sp, "start") > 0 Then firstinstartnoncollapsedid = i
+                                ' Only the first symbol whose tag contains "start" is kept.
+                                If InStr(sp, "start") > 0 And firstinstartnoncollapsedid = 0 Then firstinstartnoncollapsedid = i
                             Next i
 
                             p = p2
@@ -254,11 +253,10 @@ Partial Public Module MPCaltezo
                                             .setsymbolproperty(BrasaFen.MPCWizMain.currenttask, firstsymbolid, "percent1override", 0)
                                         End If
                                     Else
-                                        ' Below 100 the zero goes to the first normal symbol, but
-                                        ' at 100 the value goes to the start-tagged symbol. That
-                                        ' may be a different symbol, or there may be none.
-                                        If firstinstartnoncollapsedid > 0 Then
-                                            .setsymbolproperty(BrasaFen.MPCWizMain.currenttask, firstinstartnoncollapsedid, "percent1override", 100)
+                                        ' Below 100 the zero goes to the first normal symbol, and
+                                        ' at 100 the value goes to that same symbol.
+                                        If firstsymbolid > 0 Then
+                                            .setsymbolproperty(BrasaFen.MPCWizMain.currenttask, firstsymbolid, "percent1override", 100)
                                         End If
                                     End If
                                 End If
