@@ -626,7 +626,8 @@ Partial Public Module MPCaltezo
 
 
                 Case "finishslack", "finish slack"
-                    sta = tsk.FinishSlack
+                    dblworkvalue = Smartobjecttostringtodouble2(tsk.FinishSlack)
+                    sta = MPCWizFns.ComputeDays3(dblworkvalue, 1, 1) ' where portion is 1 and day is 1
                 Case "finishvariance", "finish variance"
                     ' If conversion to days throws, the inner Catch falls back to the raw
                     ' FinishVariance value, so this field never comes back empty for that reason.

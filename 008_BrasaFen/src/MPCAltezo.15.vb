@@ -426,7 +426,8 @@ Partial Public Module MPCAltezo
                 Case "finish10"
                     If MDateChk(tsk.Finish10, ObjMilestones) = True Then newvalue = FormatTheDateString(ObjMilestones, CDate(tsk.Finish10))
                 Case "finishslack", "finish slack"
-                    newvalue = tsk.FinishSlack
+                    newD = Smartobjecttostringtodouble2(tsk.FinishSlack)
+                    newvalue = ComputeDays3(newD, 1, 1, ObjProject, ObjMilestones)
                 Case "finishvariance", "finish variance"
                     ' This inner Try lets a FinishVariance that cannot be converted come back as
                     ' the raw property value. Without it, the failure would reach the outer
