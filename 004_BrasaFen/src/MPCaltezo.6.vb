@@ -10,6 +10,7 @@ Partial Public Module MPCaltezo
         If bGettingAssignmentData = True Then
             If LCase(GetTaskValueAssignmentData(tsk, whichvalue)) = "na" Then
                 ' A value of "na" maps to Date.MinValue, the same value returned on failure.
+                BGetTaskValueDateValid = False
                 GetTaskValueDate = #1/1/0001#
             Else
                 GetTaskValueDate = GetTaskValueAssignmentData(tsk, whichvalue)
