@@ -62,8 +62,8 @@ Partial Public Module MPCaltezo
                     GetTaskValueassignmentdata = ""
 
                 Case "percentcomplete"
-                    GetTaskValueassignmentdata = Int(asn.PercentWorkComplete) & "%"
                     GetTaskValueassignmentdata = "NA"
+                    GetTaskValueassignmentdata = Int(asn.PercentWorkComplete) & "%"
                 Case "%complete"
                     GetTaskValueassignmentdata = "NA"
                     ' Int drops any fraction before "%" is appended. Example: 72 gives "72%".
