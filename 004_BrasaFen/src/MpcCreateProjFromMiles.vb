@@ -66,7 +66,7 @@ Partial Public Module MPCCreateProjFromMiles
     Sub Makeschedules()
         FNname = "makeschedules"
 
-        Dim gg() As String
+        Dim gg() As String = {""}
         Dim listofmilestonesschedules As String = ""
         Dim Numschedules As Integer = 0
 
@@ -90,9 +90,9 @@ Partial Public Module MPCCreateProjFromMiles
             Dodebugmessage("2", "makeschedules", objmilestones)
             objproject = MicrosoftProjectObject.ActiveProject
             Dodebugmessage("3", "makeschedules", objmilestones)
-            ' objproject1 is kept at module level and assigned only when empty, so later calls
-            ' reuse the first application reference.
-            If objproject1 Is Nothing Then objproject1 = MicrosoftProjectObject.Application
+            ' objproject1 is kept at module level and assigned on every call, so it always refers
+            ' to the application just created.
+            objproject1 = MicrosoftProjectObject.Application
 
 
             listofmilestonesschedules = Objmilestones1.getmasterschedulelist
@@ -322,14 +322,15 @@ Partial Public Module MPCCreateProjFromMiles
 
     Sub LoadTextfields(ByVal Milestonestask As Integer)
         Dim columnnumm As Integer
-        ' Only indexes 1 to 20 are filled. A column that throws is logged and skipped, keeps its
-        ' previous text, and does not stop the remaining columns.
+        ' Only indexes 1 to 20 are filled. A column that throws is logged and left empty, and
+        ' does not stop the remaining columns.
         For columnnumm = 1 To 20
             Try
                 textcolumns(columnnumm) = Objmilestones1.getcelltext(Milestonestask, columnnumm)
 
                 textcolumns(columnnumm) = Cleanupstring(textcolumns(columnnumm))
             Catch ex As Exception
+                textcolumns(columnnumm) = ""
                 Logthis("CreateProjectSchedulefromMilestones: skipping columns", "CreateProjectSchedulefromMilestones", objmilestones)
             End Try
         Next columnnumm
