@@ -1203,7 +1203,7 @@ skip1:
             End If
         End If
         Dim tempobjmilestones As Object = objmilestones
-        refreshstringxxx &= vbCrLf & "Opening Microsoft Project File"
+        refreshstringxxx = "" & vbCrLf & "Opening Microsoft Project File"
         refreshstring = " "
         refreshstringxxx = refreshstringxxx & vbCrLf & refreshstring
         refreshstring = "If this message remains for more than a few seconds please check Microsoft Project to see if it needs help opening the file"
