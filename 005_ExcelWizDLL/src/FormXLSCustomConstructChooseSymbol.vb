@@ -90,7 +90,9 @@ Public Class FormXLSCustomConstructChooseSymbol
         If c < 1 Then c = 1
         Try
             Try
+                Dim oldImage As System.Drawing.Image = SymbolImage.Image
                 SymbolImage.Image = System.Drawing.Image.FromFile(SymbolBitmapNames(CCSymShape(c)))
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             Catch ex As Exception
             End Try
             ' NumericUpDown throws when the value is outside 1..64. A bad saved shape then leaves
@@ -194,7 +196,9 @@ Public Class FormXLSCustomConstructChooseSymbol
         If Not mInitialized Then Return
         Try
             Dim sym As Integer = Convert.ToInt32(UpdownCustomSymbolShape.Value)
+            Dim oldImage As System.Drawing.Image = SymbolImage.Image
             SymbolImage.Image = System.Drawing.Image.FromFile(SymbolBitmapNames(sym))
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             UpdateSymbolTypeLabel(sym)
         Catch ex As Exception
             Logerrormessage("E1", "FormXLSCustomConstructChooseSymbol - ShapeValueChanged")

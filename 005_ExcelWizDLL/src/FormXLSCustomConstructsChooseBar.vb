@@ -40,7 +40,9 @@ Public Class FormXLSCustomConstructsChooseBar
                 resizedbitmap = Nothing
             End Try
         End If
+        Dim oldImage As Image = BTNBar1.Image
         BTNBar1.Image = resizedbitmap
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         BTNBar1.Invalidate()
     End Sub
     Private Sub PopulateFromConstruct()
