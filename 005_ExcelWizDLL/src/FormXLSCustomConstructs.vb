@@ -272,6 +272,7 @@ Public Class FormXLSCustomConstructs
                     Symbol7Type.Text = modType
             End Select
         Next
+        Dim oldImages() As Image = ButtonImages()
         Try
             BTNSymbol1.Image = SymbolPicture(1)
             BTNSymbol2.Image = SymbolPicture(2)
@@ -287,6 +288,10 @@ Public Class FormXLSCustomConstructs
             BTNBar4.Image = BarPicture(4)
             BTNBar5.Image = BarPicture(5)
             BTNBar6.Image = BarPicture(6)
+            For Each oldImage As Image In oldImages
+                If oldImage IsNot Nothing Then oldImage.Dispose()
+            Next
+            Dim newImages() As Image = ButtonImages()
             ' Bar type 0 means no bar: the image is removed and the button gets the themed default
             ' back colour.
             If (CCBarType(1) = 0) Then
@@ -528,11 +533,20 @@ Public Class FormXLSCustomConstructs
                     End Select
                 End If
             Next
+            Dim shownImages() As Image = ButtonImages()
+            For Each newImage As Image In newImages
+                If newImage IsNot Nothing AndAlso Array.IndexOf(shownImages, newImage) < 0 Then newImage.Dispose()
+            Next
 
         Catch ex As Exception
             Logerrormessage("Exception: " & ex.Message, "FormXLSCustomConstructs")
         End Try
     End Sub
+    Private Function ButtonImages() As Image()
+        Return {BTNSymbol1.Image, BTNSymbol2.Image, BTNSymbol3.Image, BTNSymbol4.Image, BTNSymbol5.Image,
+                BTNSymbol6.Image, BTNSymbol7.Image, BTNBar1.Image, BTNBar2.Image, BTNBar3.Image,
+                BTNBar4.Image, BTNBar5.Image, BTNBar6.Image}
+    End Function
     Sub CancelCustomConstructsForm()   'close this form and show XLSWizardChooseSymbologyx
         ' In modal use the form is only hidden, so the caller keeps the instance. Otherwise the
         ' chooser form is reused unless it was disposed.
