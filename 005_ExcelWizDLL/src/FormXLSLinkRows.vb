@@ -208,9 +208,13 @@ Public Class FormXLSLinkRows
             MsgBox(sMsg, MsgBoxStyle.Information, "Link to Excel rows")
         Catch ex As Exception
             Logerrormessage("E1 " & ex.Message, "FormXLSLinkRows.WIZFINISHBUTTON_Click")
+            MsgBox("The rows could not be linked: " & ex.Message, MsgBoxStyle.Exclamation, "Link to Excel rows")
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+            Me.Hide()
+            Exit Sub
         End Try
         ' Validation failures leave through Exit Sub and keep the dialog open. An exception in the
-        ' link still reports OK.
+        ' link is shown and reports Cancel.
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub

@@ -124,9 +124,13 @@ Public Class FormXLSLinkSymbol
             MsgBox(XLSLinkRows.DoLinkSymbol(uniqueCol, dateCol, CHK_UpdateDate.Checked, CHK_UpdateText.Checked), MsgBoxStyle.Information, "Link symbol to an Excel row")
         Catch ex As Exception
             Logerrormessage("E1 " & ex.Message, "FormXLSLinkSymbol.WIZFINISHBUTTON_Click")
+            MsgBox("The symbol could not be linked: " & ex.Message, MsgBoxStyle.Exclamation, "Link symbol to an Excel row")
+            DialogResult = System.Windows.Forms.DialogResult.Cancel
+            Me.Hide()
+            Exit Sub
         End Try
-        ' Validation failures exit before this line, so the card stays open. A logged exception
-        ' still reaches here and returns OK.
+        ' Validation failures exit before this line, so the card stays open. An exception is
+        ' shown and returns Cancel.
         DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub
