@@ -245,9 +245,9 @@ Partial Public Class FormXLSMainWindow
         ' the column headers if necessary - so the link has the information it needs.
         Try
             addfieldstoDB()
-            ' Without a loaded profile the mapping is always re-guessed, even if addfieldstoDB has
-            ' just restored a saved one.
-            If Not bProfileLoaded Then
+            ' Without a loaded profile the mapping is re-guessed only when no map has been recorded
+            ' for this sheet, so a saved or hand-made one is kept.
+            If Not bProfileLoaded AndAlso CurrentSheetSignature() <> Getregistrysetting("LastFieldMapSheet", "") Then
                 ' the AddFieldsToDB pass may not have auto-detected the mapping yet
                 ForceAutoDetect()
             End If
