@@ -8,7 +8,6 @@ Partial Public Class FormXLSMainWindow
 			Dim img As Image = TryCast(My.Resources.Resources.ResourceManager.GetObject(resourcename), Image)
 			' A missing or non-image resource keeps the button's text.
 			If img Is Nothing Then Return
-			b.Text = ""
 			If XLSTheme.IsThemed() Then
 				img = XLSTheme.WithoutWhiteSquare(img)
 				Dim hoverColor As Color = XLSTheme.MapBack(Color.White, False)
@@ -30,6 +29,7 @@ Partial Public Class FormXLSMainWindow
 				End Using
 				img = bmp
 			End If
+			b.Text = ""
 			b.Image = img
 			b.ImageAlign = ContentAlignment.MiddleCenter
 		Catch ex As Exception
