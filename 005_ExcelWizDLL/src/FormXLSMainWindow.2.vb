@@ -408,6 +408,8 @@ Partial Public Class FormXLSMainWindow
         If iCoded = 1 Then ApplyCodedProfileSettings(sProfile)
 
         If objMilestonesTemp Is Nothing Then GetMilestones()
+        ' GetMilestones can leave it Nothing. The build then stops quietly.
+        If objMilestonesTemp Is Nothing Then Exit Sub
 
         ' Open exactly the chosen template.
         LoadProfileTemplate()
