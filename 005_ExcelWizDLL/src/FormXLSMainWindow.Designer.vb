@@ -171,7 +171,7 @@ Partial Class FormXLSMainWindow
         '
         Me.LBL_AutoStatus.AutoSize = True
         Me.LBL_AutoStatus.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(215, Byte), Integer))
-        Me.LBL_AutoStatus.Location = New System.Drawing.Point(7, 90)
+        Me.LBL_AutoStatus.Location = New System.Drawing.Point(7, 52)
         Me.LBL_AutoStatus.Name = "LBL_AutoStatus"
         Me.LBL_AutoStatus.Size = New System.Drawing.Size(0, 15)
         Me.LBL_AutoStatus.TabIndex = 6
