@@ -61,7 +61,8 @@ Public Class FormXLSMapFields
         End Try
     End Sub
 
-    Private Sub FormXLSMapFields_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub FormXLSMapFields_Shown(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+        If Not Me.Visible Then Exit Sub
         Try
             ' Records each combo's index so Cancel can put it back.
             mSnapshot.Clear()
