@@ -78,6 +78,8 @@ Public Class FormXLSRefreshOptions
                 Else
                     Sheets.SelectedIndex = 0
                 End If
+                ' PopulateRefreshCombos reads the active sheet, so the picked sheet is activated.
+                WorkingWorkbook().Worksheets(CStr(Sheets.SelectedItem)).Activate()
             End If
         Catch orAnError As Exception
         Finally
