@@ -98,7 +98,8 @@ Public Class FormXLSRefreshTextOptions
         EnableForChoices()
     End Sub
     Private Sub FormXLSRefreshTextOptions_Shown(sender As Object, e As EventArgs) _
-        Handles MyBase.Shown
+        Handles MyBase.VisibleChanged
+        If Not Me.Visible Then Exit Sub
         Try
             ' The snapshot is taken each time the form is shown, after Prepare, so cancel returns
             ' to the state at opening rather than to the last saved settings.
