@@ -150,14 +150,17 @@ Public Class FormXLSWizardAddText
     Private Sub CaptureSelections()
         ' SelectedIndex is -1 when nothing is selected; Math.Max turns that into 0 ("none").
         ' Because "none" sits at index 0, every other index is already the 1-based column number.
-        iStartText1 = Math.Max(0, CBStartSymbolTextLine1.SelectedIndex)
-        iStartText2 = Math.Max(0, CBStartSymbolTextLine2.SelectedIndex)
-        iStartText3 = Math.Max(0, CBStartSymbolTextLine3.SelectedIndex)
-        iStartNote = Math.Max(0, CBStartSymbolNote.SelectedIndex)
-        iFinishText1 = Math.Max(0, CBFinishSymbolTextLine1.SelectedIndex)
-        iFinishText2 = Math.Max(0, CBFinishSymbolTextLine2.SelectedIndex)
-        iFinishText3 = Math.Max(0, CBFinishSymbolTextLine3.SelectedIndex)
-        iFinishNote = Math.Max(0, CBSymbolNoteFinish.SelectedIndex)
+        ' If the headers could not be read, the combos hold only "none" and the mapping is kept.
+        If mHeaders.Count > 0 Then
+            iStartText1 = Math.Max(0, CBStartSymbolTextLine1.SelectedIndex)
+            iStartText2 = Math.Max(0, CBStartSymbolTextLine2.SelectedIndex)
+            iStartText3 = Math.Max(0, CBStartSymbolTextLine3.SelectedIndex)
+            iStartNote = Math.Max(0, CBStartSymbolNote.SelectedIndex)
+            iFinishText1 = Math.Max(0, CBFinishSymbolTextLine1.SelectedIndex)
+            iFinishText2 = Math.Max(0, CBFinishSymbolTextLine2.SelectedIndex)
+            iFinishText3 = Math.Max(0, CBFinishSymbolTextLine3.SelectedIndex)
+            iFinishNote = Math.Max(0, CBSymbolNoteFinish.SelectedIndex)
+        End If
         Saveregistrysetting("swimshownote", If(CHKShowNotesOnSchedule.Checked, "1", "0"))
         ' A disabled stagger box has been forced off, so it is not saved, and the user's stored
         ' preference survives templates that cannot stagger.
