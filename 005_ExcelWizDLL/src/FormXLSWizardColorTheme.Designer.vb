@@ -23,7 +23,8 @@ Partial Class FormXLSWizardColorTheme
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormXLSWizardColorTheme))
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
+        Me.components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.BTN_Cancel = New System.Windows.Forms.Button()
         Me.BTN_Back = New System.Windows.Forms.Button()
         Me.BTN_MakeChart = New System.Windows.Forms.Button()
