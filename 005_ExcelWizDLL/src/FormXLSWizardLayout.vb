@@ -19,7 +19,7 @@ Public Class FormXLSWizardLayout
         New String() {"Legal Size(14 by 8.5 in)", "14.0", "8.5"},
         New String() {"Executive Size(10.75 by 7.25 in)", "10.75", "7.25"},
         New String() {"Ansi B(17 by 11 in)", "17.0", "11.0"},
-        New String() {"Ansi C(22 by 27 in)", "22.0", "27.0"},
+        New String() {"Ansi C(22 by 27 in)", "22.0", "17.0"},
         New String() {"Ansi D(34 by 22 in)", "34.0", "22.0"},
         New String() {"Ansi E(44 by 34 in)", "44.0", "34.0"},
         New String() {"A4(29.7 by 21 cm)", "11.69", "8.27"},
