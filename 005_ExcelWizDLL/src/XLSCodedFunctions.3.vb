@@ -43,8 +43,8 @@ Partial Module XLSCodedFunctions
         If iRollUpSymbol = 1 Then Call objMilestones.setsymbolproperty(AbsoluteRow, baseSym + 2, "RollUpToSummaryBar", "on")
         Call objMilestones.setsymbolproperty(AbsoluteRow, baseSym + 2, "SymbolNotes", FinishNote)
 
-        'If BaselineStart Date set add Baseline Symbols and correct Tags
-        If SmarterIsDate(BaselineStartV, objMilestones) Then
+        'If BaselineStart and BaselineFinish Dates set add Baseline Symbols and correct Tags
+        If SmarterIsDate(BaselineStartV, objMilestones) AndAlso SmarterIsDate(BaselineFinishV, objMilestones) Then
             ' Baseline symbols always use columns 5 and 6 on timebar 3, whatever tb is.
             objMilestones.AddSymbol(AbsoluteRow, FormatTheDateString(objMilestones, CDate(BaselineStartV)), 5, 3, 0, 0, 0, 0, 12, 0, StartTextLine1, StartTextLine2, StartTextLine3, "")
             TagSymbolDate(objMilestones, AbsoluteRow, baseSym + 3, "BaselineStart")

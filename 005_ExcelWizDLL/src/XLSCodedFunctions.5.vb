@@ -123,7 +123,7 @@ Partial Module XLSCodedFunctions
                         objMilestones.setsymbolproperty(NumberOfSymbolsInline, globalPercent + 2, "RollUpToSummaryBar", "on")
                     End If
                     objMilestones.setsymbolproperty(NumberOfSymbolsInline, globalPercent + 2, "SymbolNotes", FinishNote)
-                    If SmarterIsDate(BaselineStartV, objMilestones) Then
+                    If SmarterIsDate(BaselineStartV, objMilestones) AndAlso SmarterIsDate(BaselineFinishV, objMilestones) Then
                         ' Baseline symbols always use slots 5 and 6 on toolbox row 3, whatever
                         ' ToolboxRow was passed.
                         objMilestones.AddSymbol(NumberOfSymbolsInline, FormatTheDateString(objMilestones, BaselineStartV), 5, 3, 0, 0, 0, 0, 12, 0, StartTextLine1, StartTextLine2, StartTextLine3, FinishString)
@@ -175,7 +175,7 @@ Partial Module XLSCodedFunctions
 
             Case 6 'Finish Baseline
                 Try
-                    If SmarterIsDate(BaselineStartV, objMilestones) Then
+                    If SmarterIsDate(BaselineStartV, objMilestones) AndAlso SmarterIsDate(BaselineFinishV, objMilestones) Then
                         ' Linked to the baseline finish added next, at globalPercent + 2, so these
                         ' two AddSymbol calls must stay in this order.
                         objMilestones.AddSymbol(NumberOfSymbolsInline, FormatTheDateString(objMilestones, BaselineStartV), 5, 3, globalPercent + 2, 0, 0, 0, 12, 0, StartTextLine1, StartTextLine2, StartTextLine3, FinishString)
@@ -197,7 +197,7 @@ Partial Module XLSCodedFunctions
                     ' With coding on, the baseline start also gets the 100 override. The baseline
                     ' finish gets it regardless of iCoded.
                     If iCoded = 1 Then
-                        If SmarterIsDate(BaselineStartV, objMilestones) Then
+                        If SmarterIsDate(BaselineStartV, objMilestones) AndAlso SmarterIsDate(BaselineFinishV, objMilestones) Then
                             objMilestones.setsymbolproperty(NumberOfSymbolsInline, globalPercent + 1, "Percent1Override", 100)
                         End If
                     End If
@@ -259,7 +259,7 @@ Partial Module XLSCodedFunctions
                         objMilestones.setsymbolproperty(NumberOfSymbolsInline, globalPercent + 2, "RollUpToSummaryBar", "on")
                     End If
                     objMilestones.setsymbolproperty(NumberOfSymbolsInline, globalPercent + 2, "SymbolNotes", FinishNote)
-                    If SmarterIsDate(BaselineStartV, objMilestones) Then
+                    If SmarterIsDate(BaselineStartV, objMilestones) AndAlso SmarterIsDate(BaselineFinishV, objMilestones) Then
                         objMilestones.AddSymbol(NumberOfSymbolsInline, FormatTheDateString(objMilestones, BaselineStartV), 5, 3, 0, 0, 0, 0, 12, 0, StartTextLine1, StartTextLine2, StartTextLine3, FinishString)
                         TagSymbolDate(objMilestones, NumberOfSymbolsInline, globalPercent + 3, "BaselineStart")
                         objMilestones.setsymbolproperty(NumberOfSymbolsInline, globalPercent + 3, "Percent1Override", 100)
