@@ -63,7 +63,7 @@ Partial Module XLSCodedFunctions
                         CodedFinishPercent(objMilestones, NumberOfSymbolsInline, globalPercent + 1)
                     End If
                 Catch ex As Exception
-                    Logerrormessage("E3", "PutOutTasksCodedSymbolsAndBars2 " & CStr(Percent))
+                    Logerrormessage("E3", "PutOutTasksCodedSymbolsAndBars2 " & ex.Message)
                 End Try
 
             Case 2 'Start
@@ -106,7 +106,7 @@ Partial Module XLSCodedFunctions
                         CodedFinishPercent(objMilestones, NumberOfSymbolsInline, globalPercent + 2)
                     End If
                 Catch ex As Exception
-                    Logerrormessage("E5", "PutOutTasksCodedSymbolsAndBars2 " & CStr(Percent))
+                    Logerrormessage("E5", "PutOutTasksCodedSymbolsAndBars2 " & ex.Message)
                 End Try
 
             Case 4 'Multiple Row Start Finish
@@ -140,7 +140,7 @@ Partial Module XLSCodedFunctions
                         CodedFinishPercent(objMilestones, NumberOfSymbolsInline, globalPercent + 2)
                     End If
                 Catch ex As Exception
-                    Logerrormessage("E6", "PutOutTasksCodedSymbolsAndBars2 " & CStr(Percent))
+                    Logerrormessage("E6", "PutOutTasksCodedSymbolsAndBars2 " & ex.Message)
                 End Try
 
 
@@ -169,7 +169,7 @@ Partial Module XLSCodedFunctions
                         CodedFinishPercent(objMilestones, NumberOfSymbolsInline, globalPercent + 2)
                     End If
                 Catch ex As Exception
-                    Logerrormessage("E7", "PutOutTasksCodedSymbolsAndBars2 " & CStr(Percent))
+                    Logerrormessage("E7", "PutOutTasksCodedSymbolsAndBars2 " & ex.Message)
                 End Try
 
 
@@ -202,7 +202,7 @@ Partial Module XLSCodedFunctions
                         End If
                     End If
                 Catch ex As Exception
-                    Logerrormessage("E8", "PutOutTasksCodedSymbolsAndBars2 " & CStr(Percent))
+                    Logerrormessage("E8", "PutOutTasksCodedSymbolsAndBars2 " & ex.Message)
                 End Try
 
             Case 8
@@ -241,7 +241,7 @@ Partial Module XLSCodedFunctions
                         CodedFinishPercent(objMilestones, NumberOfSymbolsInline, globalPercent + 2)
                     End If
                 Catch ex As Exception
-                    Logerrormessage("E6b", "PutOutTasksCodedSymbolsAndBars2 " & CStr(Percent))
+                    Logerrormessage("E6b", "PutOutTasksCodedSymbolsAndBars2 " & ex.Message)
                 End Try
 
                 'Baseline
@@ -274,7 +274,7 @@ Partial Module XLSCodedFunctions
                         CodedFinishPercent(objMilestones, NumberOfSymbolsInline, globalPercent + 2)
                     End If
                 Catch ex As Exception
-                    Logerrormessage("E6", "PutOutTasksCodedSymbolsAndBars2 " & CStr(Percent))
+                    Logerrormessage("E6", "PutOutTasksCodedSymbolsAndBars2 " & ex.Message)
                 End Try
 
         End Select
