@@ -206,6 +206,7 @@ Deletefilter1:
             For IR = ir2 To 48
                 ListOfCodedSets(IR) = ListOfCodedSets(IR + 1)
             Next IR
+            ListOfCodedSets(49) = ""
         Else
             ListOfCodedSets(ir2) = ""
         End If
