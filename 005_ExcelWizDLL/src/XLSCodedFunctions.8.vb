@@ -27,8 +27,8 @@ Partial Module XLSCodedFunctions
                 tempstr = Split(Getregistrysetting(entryname, defaultstring), ",")
                 numberofcodedcodes = 0
                 ' The count field is converted from text here. If it is not a number, the
-                ' conversion throws and the empty Catch ends the whole read, so the arrays keep
-                ' their earlier contents.
+                ' conversion throws and the Catch logs the error and ends the whole read, so the
+                ' arrays keep their earlier contents.
                 temp = tempstr(0)
                 ' A count of 2 or less is treated as no codes at all. The method exits here, so
                 ' titles, symbols, rows and colours are not read either.
@@ -214,6 +214,7 @@ Partial Module XLSCodedFunctions
 
             End If
         Catch ex As Exception
+            Logerrormessage("E1", "CurrentCodesGetSet")
         End Try
     End Sub
 
