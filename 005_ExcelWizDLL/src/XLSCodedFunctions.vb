@@ -133,7 +133,7 @@ Partial Module XLSCodedFunctions
                     End If
                     ' A result of 0 means the task's group code matched no coded set, so the task
                     ' is skipped.
-                    mCodeToolboxRow = GetCodeIndexforTask(kk, ObjMilestones)
+                    mCodeToolboxRow = GetCodeIndexforTask(kk + 1, ObjMilestones)
                     If mCodeToolboxRow = 0 Then
                         Continue For
                     Else
@@ -157,8 +157,8 @@ Partial Module XLSCodedFunctions
 
                 Dim taskNameString As String = GetTaskValue(kk, mStartTextTag1, "text", ObjMilestones)
                 Dim UniqueIDString As String = GetSymbolTagString(taskNameString, "start", "", "", "", "")
-                Dim BaselineStartString As String = GetSymbolTagString(taskNameString, "baselinefinish", "none", "none", "none", "none")
-                Dim BaselineFinishString As String = GetSymbolTagString(taskNameString, "baselinestart", "none", "none", "none", "none")
+                Dim BaselineStartString As String = GetSymbolTagString(taskNameString, "baselinestart", "none", "none", "none", "none")
+                Dim BaselineFinishString As String = GetSymbolTagString(taskNameString, "baselinefinish", "none", "none", "none", "none")
                 Dim StatusFieldString As String = GetSymbolTagString(taskNameString, codedsymbolsandbarsStatusField, "none", "none", "none", "none")
                 ''---Section that can be inserted in the project to insert coded symbols on the project chart.
                 Dim mRowColumnIndex As Int32 = mRowIndex * 2 - 1
