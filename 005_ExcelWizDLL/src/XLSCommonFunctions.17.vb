@@ -190,10 +190,11 @@ Partial Public Module XLSCommonFunctions
             ' Capture the color theme right after loading the stock template so the
             ' chart template's own colors are the recorded baseline.
             XLSCaptureBaselineColorTheme(objMilestonesTemp)
-        Catch
+        Catch ex As Exception
+            Logerrormessage("E1 " & mlrfilespec & ": " & ex.Message, "LoadChartTemplateForBuild")
         End Try
 
-        ' This runs even when loading or capture failed, because that failure is swallowed.
+        ' This runs even when loading or capture failed, because that failure is only logged.
         ApplyTemplateQuirks(objMilestonesTemp)
     End Sub
 
