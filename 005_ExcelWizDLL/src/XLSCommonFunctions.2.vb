@@ -291,7 +291,7 @@ Partial Public Module XLSCommonFunctions
         Select Case FixedUpText(Trim(t))
             ' These keys decide which templates count as coded. A swim lane key not listed here
             ' returns False.
-            Case "birdsonthewire", "codedfinishdates", "codedganttbars", XLSLaneLoadTemplate, "codedsymbolsandbars", "codedsymbolsandbars2"
+            Case "birdsonthewire", "codedfinishdates", "codedganttbars", XLSLaneLoadTemplate, "codedpresentationtimeline", "codedsymbolsandbars", "codedsymbolsandbars2"
                 Return True
             Case Else
                 Return False
