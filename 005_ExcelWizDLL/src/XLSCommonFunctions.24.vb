@@ -161,10 +161,11 @@ Partial Public Module XLSCommonFunctions
     Function SmarterIsDate(indate As String, ObjMilestones As Object) As Boolean
         Dim isDateReturn As Boolean
 
-        ' IsDate succeeding returns True here without the year range check.
+        ' IsDate succeeding returns True here only when the year is from 1800 to 3333.
         isDateReturn = True
         If IsDate(indate) = True Then
             isDateReturn = True
+            If DatePart("yyyy", indate) < 1800 Or DatePart("yyyy", indate) > 3333 Then isDateReturn = False
         Else
             ' Strings that IsDate rejects still reach the year check below. DatePart throws on a
             ' non-date, which returns False.

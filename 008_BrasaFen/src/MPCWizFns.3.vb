@@ -74,11 +74,12 @@ Partial Public Module MPCWizFns
     End Function
 
     Function SmarterIsDate(indate As String) As Boolean
-        ' Defaults to True; only the checks below clear it, and any string IsDate accepts returns
-        ' True without them.
+        ' Defaults to True; only the checks below clear it. A string IsDate accepts returns True
+        ' only when its year is from 1800 to 3333.
         SmarterIsDate = True
         If IsDate(indate) = True Then
             SmarterIsDate = True
+            If DatePart("yyyy", indate) < 1800 Or DatePart("yyyy", indate) > 3333 Then SmarterIsDate = False
         Else
             Try
                 ' "na", "NA", empty and strings under 7 characters are rejected before any date
