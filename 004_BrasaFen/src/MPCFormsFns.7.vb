@@ -54,7 +54,7 @@ Partial Module MPCFormsFns
                 Case "ganttbars-customsymbology2" : GetFullUpperCaseText = "Gantt bars - custom symbology 2"
                 Case "milestones-condensedfinishdates" : GetFullUpperCaseText = "Milestones - condensed finish dates"
                 Case "milestones-finishdates" : GetFullUpperCaseText = "Milestones - finish dates"
-                Case "milestones-finishAndbaseline" : GetFullUpperCaseText = "Milestones - finish And baseline"
+                Case "milestones-finishandbaseline" : GetFullUpperCaseText = "Milestones - finish And baseline"
                 Case "milestones-finishdatesrolledup" : GetFullUpperCaseText = "Milestones - finish dates rolled up"
                 Case "milestones-finishdatesrolleduptosummarylevel" : GetFullUpperCaseText = "Milestones - finish dates rolled up to summary level"
                 Case "milestones-finishdatesscattered" : GetFullUpperCaseText = "Milestones - finish dates scattered"

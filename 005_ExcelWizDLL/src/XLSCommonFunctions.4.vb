@@ -48,7 +48,7 @@ Partial Public Module XLSCommonFunctions
                 Case "ganttbars-customsymbology2" : GetFullUpperCaseText = "Gantt bars - custom symbology 2"
                 Case "milestones-condensedfinishdates" : GetFullUpperCaseText = "Milestones - condensed finish dates"
                 Case "milestones-finishdates" : GetFullUpperCaseText = "Milestones - finish dates"
-                Case "milestones-finishAndbaseline" : GetFullUpperCaseText = "Milestones - finish And baseline"
+                Case "milestones-finishandbaseline" : GetFullUpperCaseText = "Milestones - finish And baseline"
                 Case "milestones-finishdatesrolleduptosummarylevel" : GetFullUpperCaseText = "Milestones - finish dates rolled up to summary level"
                 Case "toptemplates" : GetFullUpperCaseText = "Top Templates"
                 Case "gantt" : GetFullUpperCaseText = "Gantt"
