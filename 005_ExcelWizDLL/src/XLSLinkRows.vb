@@ -104,7 +104,13 @@ Public Module XLSLinkRows
             ' Read the sheet
             LoadSheetCache()
         Catch ex As Exception
-            Logerrormessage("E2 range", "XLSLinkRows.RunLink")
+            Logerrormessage("E2 range " & ex.Message, "XLSLinkRows.RunLink")
+            MsgBox("Could not read the sheet:" & vbCrLf & ex.Message,
+             MsgBoxStyle.Exclamation, "Link to Excel rows")
+            objMilestonesTemp = objMilestonesLink
+            Try : CloseMilestones(False) : Catch : End Try
+            objMilestonesLink = Nothing
+            Exit Sub
         End Try
         StartupTrace("RunLink: sheet read (" & Lastrow & " rows, " & Lastcol & " columns)")
 
@@ -506,6 +512,12 @@ Public Module XLSLinkRows
 
         Catch ex As Exception
             Logerrormessage("E1 " & ex.Message, "XLSLinkRows.DoLinkRows")
+            Try : objM.refresh : Catch : End Try
+            objMilestonesTemp = objM
+            Try : CloseMilestones(False) : Catch : End Try
+            objMilestonesLink = Nothing
+            Return "The link failed: " & ex.Message & vbCrLf & nrowsLinked & " Excel row" & _
+                If(nrowsLinked = 1, " was", "s were") & " linked before it stopped, and stay on the chart."
         Finally
             If objFormBuildProgress IsNot Nothing Then
                 Try
@@ -634,6 +646,10 @@ Public Module XLSLinkRows
 
         Catch ex As Exception
             Logerrormessage("E1 " & ex.Message, "XLSLinkRows.DoLinkSymbol")
+            Try : objM.refresh : Catch : End Try
+            objMilestonesTemp = objM
+            Try : CloseMilestones(False) : Catch : End Try
+            objMilestonesLink = Nothing
             Return "The link failed: " & ex.Message
         End Try
 
