@@ -114,8 +114,8 @@ EnsureListPresent:
                 ExcelMapGetSet = StringOut
             Else
                 SaveExcelColumns(mapname)
-                StringOut = XLSCommonFunctions.Getregistrysetting("ExcelCurrentMap", " ")
-                XLSCommonFunctions.Saveregistrysetting("mapname", StringOut)
+                StringOut = XLSCommonFunctions.Getregistrysetting("ExcelColumns", " ")
+                XLSCommonFunctions.Saveregistrysetting(mapname, StringOut)
                 XLSCommonFunctions.Saveregistrysetting("ExcelColumns", StringOut)
                 ManageExcelMapList(mapname, 1) ' 1 for adding to the list
                 ExcelMapGetSet = " "
