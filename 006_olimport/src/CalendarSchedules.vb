@@ -371,11 +371,13 @@ Module CalendarSchedules
                         Case "2"
                             cellvalue = "Tentatively Accepted"
                         Case "3"
-                            cellvalue = "Accepted"
+                            cellvalue = "Received"
                         Case "4"
                             cellvalue = "Declined"
                         Case "5"
-                            cellvalue = "Not yet accepted"
+                            cellvalue = "Canceled"
+                        Case "7"
+                            cellvalue = "Received and Canceled"
                         Case Else
                             cellvalue = "None"
                     End Select
@@ -406,6 +408,10 @@ Module CalendarSchedules
                     cellvalue = oappt.Start
                 Case "subject"
                     cellvalue = oappt.Subject
+                Case "mileage"
+                    cellvalue = oappt.Mileage
+                Case "meetingworkspaceurl"
+                    cellvalue = oappt.MeetingWorkspaceURL
                 ' Any other name is looked up among the appointment's user properties.
                 Case Else
                     cellvalue = GetCustomCalendarField(pickedfolder, oappt, fieldname)
@@ -623,6 +629,7 @@ Module CalendarSchedules
                     End If
                     If foundit = False Then
                         typeindex += 1
+                        If typeindex > UBound(typeindexes) Then ReDim Preserve typeindexes(typeindex)
                         typeindexes(typeindex) = thecat
                     End If
                 Next j

@@ -1,7 +1,7 @@
 ' Stand-in for the Outlook interop assembly (Microsoft.Office.Interop.Outlook): calendar items (VEVENT)
 ' and tasks (VTODO) read from and written to the store's iCalendar files. Fields with no iCalendar
 ' property are kept as X-<NAME> (X-BILLINGINFORMATION, X-OWNER, X-ACTUALWORK and X-TOTALWORK in minutes,
-' X-COMPANIES, X-MILEAGE, X-ROLE); user properties are X-USER-<Name>.
+' X-COMPANIES, X-MILEAGE, X-ROLE, X-MEETINGWORKSPACEURL); user properties are X-USER-<Name>.
 Imports System.Globalization
 
 Friend Module ItemFields
@@ -109,6 +109,18 @@ Public Class AppointmentItem
     Public ReadOnly Property BillingInformation As String
         Get
             Return Component.Text("X-BILLINGINFORMATION")
+        End Get
+    End Property
+
+    Public ReadOnly Property Mileage As String
+        Get
+            Return Component.Text("X-MILEAGE")
+        End Get
+    End Property
+
+    Public ReadOnly Property MeetingWorkspaceURL As String
+        Get
+            Return Component.Text("X-MEETINGWORKSPACEURL")
         End Get
     End Property
 
