@@ -45,9 +45,6 @@ Module MPCOlExport
 
         Dodebugmessage("olexport", "c")
 
-        'clear all automation integers
-        clearallautomationintegers()
-
         Dodebugmessage("olexport", "d")
 
         If milestonesobject Is Nothing Then
@@ -61,6 +58,9 @@ Module MPCOlExport
             MsgBox("Trouble creating connection to Milestones. Unable to continue.", MsgBoxStyle.OkOnly, "Message from Milestones Professional")
             End
         End If
+
+        'clear all automation integers
+        clearallautomationintegers()
         ' Checkforescapekey is called for each row and symbol, so ESC can stop the export between
         ' items.
         milestonesobject.DisplayMessageBox("Press OK to begin export.  Once export has started, press ESC to cancel.")
@@ -104,6 +104,7 @@ Module MPCOlExport
                         .setstatusmessage("Exporting row " & CStr(r))
                         Dodebugmessage("olexport", "h")
 
+                        newTask = Nothing
                         Try
                             tsdate = .gettaskstartdate(r)
                             tedate = .gettaskenddate(r)
@@ -182,6 +183,7 @@ not_completed:              'needed because we would never get here normally
                                 Try
 
 
+                                    newTask = Nothing
                                     linetype = .getsymbolproperty(r, sym, "symboltype", 1)
 
 
@@ -272,6 +274,7 @@ skipsymbol:
                                 If getsymbolflag(r, sym) > 0 Then
                                     GoTo skipsym
                                 End If
+                                newTask = Nothing
                                 Try
                                     pctcomplete = .getsymbolproperty(r, sym, "Percent1Override", 1)
 
@@ -294,7 +297,7 @@ skipsymbol:
                                     ' in the same row, or 0 when there is none. A linked pair
                                     ' becomes one task running from this symbol's date to the
                                     ' linked symbol's date.
-                                    If linetype > 0 Then
+                                    If linetype > 0 AndAlso getsymbolflag(r, linetype) = 0 Then
 
                                         tsdate = .getsymbolproperty(r, sym, "date")
                                         tedate = .getsymbolproperty(r, linetype, "date")
