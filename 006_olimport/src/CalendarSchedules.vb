@@ -138,37 +138,37 @@ Module CalendarSchedules
         Call milestonesobject.use20columns() ' remove any current 20 column display
         ' get column settings from registry
 
-        LeftColumn1 = LCase(Getregistrysetting("olCalendarColumn1", ""))
-        ' A missing setting reads as an empty string, not "none". It still counts as a column and
-        ' gets the default 0.9 width with an empty heading.
+        LeftColumn1 = LCase(Getregistrysetting("olCalendarColumn1", "Subject"))
+        ' A setting read as an empty string is not "none". It still counts as a column and gets
+        ' the default 0.9 width with an empty heading.
         If LCase(LeftColumn1) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(LeftColumn1), 1)
             TaskSchedules.totalwidth += cwidth ' total width of all columns
             milestonesobject.setcolumnproperty(1, "width", cwidth)
         End If
-        LeftColumn2 = LCase(Getregistrysetting("olCalendarColumn2", ""))
+        LeftColumn2 = LCase(Getregistrysetting("olCalendarColumn2", "none"))
         If LCase(LeftColumn2) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(LeftColumn2), 2)
             TaskSchedules.totalwidth += cwidth ' total width of all columns
             milestonesobject.setcolumnproperty(2, "width", cwidth)
         End If
-        LeftColumn3 = LCase(Getregistrysetting("olCalendarColumn3", ""))
+        LeftColumn3 = LCase(Getregistrysetting("olCalendarColumn3", "none"))
         If LCase(LeftColumn3) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(LeftColumn3), 3)
             TaskSchedules.totalwidth += cwidth ' total width of all columns
             milestonesobject.setcolumnproperty(3, "width", cwidth)
         End If
-        LeftColumn4 = LCase(Getregistrysetting("olCalendarColumn4", ""))
+        LeftColumn4 = LCase(Getregistrysetting("olCalendarColumn4", "none"))
         If LCase(LeftColumn4) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(LeftColumn4), 4)
             TaskSchedules.totalwidth += cwidth ' total width of all columns
             milestonesobject.setcolumnproperty(4, "width", cwidth)
         End If
-        LeftColumn5 = LCase(Getregistrysetting("olCalendarColumn5", ""))
+        LeftColumn5 = LCase(Getregistrysetting("olCalendarColumn5", "none"))
         If LCase(LeftColumn5) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(LeftColumn5), 5)
@@ -176,35 +176,35 @@ Module CalendarSchedules
             milestonesobject.setcolumnproperty(5, "width", cwidth)
         End If
         ' Settings 6 to 10 fill columns 11 to 15.
-        RightColumn1 = LCase(Getregistrysetting("olCalendarColumn6", ""))
+        RightColumn1 = LCase(Getregistrysetting("olCalendarColumn6", "none"))
         If LCase(RightColumn1) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(RightColumn1), 11)
             TaskSchedules.totalwidth += cwidth ' total width of all columns
             milestonesobject.setcolumnproperty(11, "width", cwidth)
         End If
-        RightColumn2 = LCase(Getregistrysetting("olCalendarColumn7", ""))
+        RightColumn2 = LCase(Getregistrysetting("olCalendarColumn7", "none"))
         If LCase(RightColumn2) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(RightColumn2), 12)
             TaskSchedules.totalwidth += cwidth ' total width of all columns
             milestonesobject.setcolumnproperty(12, "width", cwidth)
         End If
-        RightColumn3 = LCase(Getregistrysetting("olCalendarColumn8", ""))
+        RightColumn3 = LCase(Getregistrysetting("olCalendarColumn8", "none"))
         If LCase(RightColumn3) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(RightColumn3), 13)
             TaskSchedules.totalwidth += cwidth ' total width of all columns
             milestonesobject.setcolumnproperty(13, "width", cwidth)
         End If
-        RightColumn4 = LCase(Getregistrysetting("olCalendarColumn9", ""))
+        RightColumn4 = LCase(Getregistrysetting("olCalendarColumn9", "none"))
         If LCase(RightColumn4) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(RightColumn4), 14)
             TaskSchedules.totalwidth += cwidth ' total width of all columns
             milestonesobject.setcolumnproperty(14, "width", cwidth)
         End If
-        RightColumn5 = LCase(Getregistrysetting("olCalendarColumn10", ""))
+        RightColumn5 = LCase(Getregistrysetting("olCalendarColumn10", "none"))
         If LCase(RightColumn5) <> "none" Then
             TaskSchedules.totalnumberofcolumns += 1
             cwidth = Formatcalendarcolumn(LCase(RightColumn5), 15)

@@ -36,11 +36,16 @@ Module TaskSchedules
     Public itemcountx As Int32
     Public totalnumberofcolumns As Integer
     Public totalwidth As Double
+    ''' <summary>
+    ''' Counts the folder and subfolder heading rows written in the current import.
+    ''' </summary>
+    Dim HeadingRowCount As Int32
 
     ''' <summary>
     ''' Writes the tasks held directly in oFolder, one row each, without visiting its subfolders.
     ''' </summary>
     Public Sub justputouttasks(ByVal oFolder As Outlook.Folder)
+        Dim MilestonesRowNumber2 As Int32
 
         For Each oTaskitem In oFolder.Items
             Call Checkforescapekey()
@@ -53,12 +58,15 @@ Module TaskSchedules
             ' The row number is claimed before the task is added. AddSingleTaskToMilestones hands
             ' it back if the task is dropped.
             MilestonesRowNumber += 1
+            MilestonesRowNumber2 = MilestonesRowNumber
 
             ' The count shown includes items that are later dropped.
             milestonesobject.setstatusmessage("importing row " & itemcountx)
             Call AddSingleTaskToMilestones(oFolder, oTaskitem)
-            milestonesobject.setoutlinelevel(MilestonesRowNumber, OutlineLevel)
-            milestonesobject.refreshtask(MilestonesRowNumber)
+            If MilestonesRowNumber2 = MilestonesRowNumber Then
+                milestonesobject.setoutlinelevel(MilestonesRowNumber, OutlineLevel)
+                milestonesobject.refreshtask(MilestonesRowNumber)
+            End If
 
 
         Next
@@ -95,15 +103,13 @@ Module TaskSchedules
                     Else
                         Dim subfoldercount As Integer
                         subfoldercount = oSubFolder.Items.Count
-                        ' An empty task subfolder gets no row, and its own subfolders are not
-                        ' visited. It lowers the outline level by one, never below 1.
+                        ' An empty task subfolder gets no row, but its own subfolders are still
+                        ' visited at the current outline level.
                         If subfoldercount <= 0 Then
-                            OutlineLevel -= 1
-                            If OutlineLevel < 1 Then
-                                OutlineLevel = 1
-                            End If
+                            EnumerateandDisplayTasks(oSubFolder)
 
                         Else
+                            Dim ParentOutlineLevel As Integer = OutlineLevel
 
                             ' The completed-tasks chart gives subfolders no heading row and does
                             ' not raise the outline level, so all tasks are listed flat.
@@ -114,6 +120,7 @@ Module TaskSchedules
                                 ' tasks, then its subfolders through the recursive call below. So
                                 ' a subtree always follows its heading.
                                 MilestonesRowNumber += 1
+                                HeadingRowCount += 1
                                 milestonesobject.putcell(MilestonesRowNumber, 1, oSubFolder.Name)
 
                                 milestonesobject.SetTaskLineSmartColumnsToBlanks(MilestonesRowNumber, 1)
@@ -154,6 +161,7 @@ Module TaskSchedules
 
                             ' Call this function again
                             EnumerateandDisplayTasks(oSubFolder)
+                            OutlineLevel = ParentOutlineLevel
                         End If
 
                     End If
@@ -289,10 +297,12 @@ Module TaskSchedules
             Call Dodebugmessage("3", "MakeATaskSchedule")
         End Try
         itemcountx = 0
+        HeadingRowCount = 0
 
         If CurrentTemplateName <> "olcompletedtasks" Then
 
             MilestonesRowNumber = 1
+            HeadingRowCount = 1
             OutlineLevel = 1
 
             ' Row 1 holds the picked folder's name as a level-1 heading, and tasks start at level
@@ -331,14 +341,14 @@ Module TaskSchedules
 
 
         Try
-            ' Below 2 means no row was kept beyond the folder heading in row 1.
-            If MilestonesRowNumber < 2 Then
+            ' Below 1 means no row was kept beyond the heading rows.
+            If MilestonesRowNumber - HeadingRowCount < 1 Then
                 milestonesobject.DisplayMessageBox("Task folder selected does not contain any tasks within the specified time frame.")
                 Call AddLogEntry("Task folder selected does not contain any tasks within the specified time frame.")
 
             Else
-                milestonesobject.DisplayMessageBox("Import of tasks complete. " & MilestonesRowNumber & " tasks added to Milestones schedule.")
-                AddLogEntry("Import of tasks complete. " & MilestonesRowNumber & " tasks added to Milestones schedule.")
+                milestonesobject.DisplayMessageBox("Import of tasks complete. " & (MilestonesRowNumber - HeadingRowCount) & " tasks added to Milestones schedule.")
+                AddLogEntry("Import of tasks complete. " & (MilestonesRowNumber - HeadingRowCount) & " tasks added to Milestones schedule.")
 
             End If
             milestonesobject.Refresh()
@@ -465,7 +475,7 @@ Module TaskSchedules
 
         ' A setting read as an empty string is not "none". It is counted as a column and gets the
         ' default width from FormatTaskColumn.
-        tempstring = Getregistrysetting("olTaskColumn1", "")
+        tempstring = Getregistrysetting("olTaskColumn1", "Subject")
         LeftColumn1 = LCase(tempstring)
         If LCase(LeftColumn1) <> "none" Then
             totalnumberofcolumns += 1
@@ -477,7 +487,7 @@ Module TaskSchedules
 
         End If
 
-        tempstring = Getregistrysetting("olTaskColumn2", "")
+        tempstring = Getregistrysetting("olTaskColumn2", "none")
         LeftColumn2 = LCase(tempstring)
         If LCase(LeftColumn2) <> "none" Then
             totalnumberofcolumns += 1
@@ -489,7 +499,7 @@ Module TaskSchedules
 
         End If
 
-        tempstring = Getregistrysetting("olTaskColumn3", "")
+        tempstring = Getregistrysetting("olTaskColumn3", "none")
         LeftColumn3 = LCase(tempstring)
         If LCase(LeftColumn3) <> "none" Then
             totalnumberofcolumns += 1
@@ -501,7 +511,7 @@ Module TaskSchedules
 
         End If
 
-        tempstring = Getregistrysetting("olTaskColumn4", "")
+        tempstring = Getregistrysetting("olTaskColumn4", "none")
         LeftColumn4 = LCase(tempstring)
         If LCase(LeftColumn4) <> "none" Then
             totalnumberofcolumns += 1
@@ -513,7 +523,7 @@ Module TaskSchedules
 
         End If
 
-        tempstring = Getregistrysetting("olTaskColumn5", "")
+        tempstring = Getregistrysetting("olTaskColumn5", "none")
         LeftColumn5 = LCase(tempstring)
         If LCase(LeftColumn5) <> "none" Then
             totalnumberofcolumns += 1
@@ -526,7 +536,7 @@ Module TaskSchedules
         End If
 
         '  RightColumn 1
-        tempstring = Getregistrysetting("olTaskColumn6", "")
+        tempstring = Getregistrysetting("olTaskColumn6", "none")
         RightColumn1 = LCase(tempstring)
         If LCase(RightColumn1) <> "none" Then
             totalnumberofcolumns += 1
@@ -538,7 +548,7 @@ Module TaskSchedules
 
         End If
 
-        tempstring = Getregistrysetting("olTaskColumn7", "")
+        tempstring = Getregistrysetting("olTaskColumn7", "none")
         RightColumn2 = LCase(tempstring)
         If LCase(RightColumn2) <> "none" Then
             totalnumberofcolumns += 1
@@ -549,7 +559,7 @@ Module TaskSchedules
             milestonesobject.setcolumnproperty(12, "width", oThisWidth)
 
         End If
-        tempstring = Getregistrysetting("olTaskColumn8", "")
+        tempstring = Getregistrysetting("olTaskColumn8", "none")
         RightColumn3 = LCase(tempstring)
         If LCase(RightColumn3) <> "none" Then
             totalnumberofcolumns += 1
@@ -561,7 +571,7 @@ Module TaskSchedules
 
 
         End If
-        tempstring = Getregistrysetting("olTaskColumn9", "")
+        tempstring = Getregistrysetting("olTaskColumn9", "none")
         RightColumn4 = LCase(tempstring)
         If LCase(RightColumn4) <> "none" Then
             totalnumberofcolumns += 1
@@ -572,7 +582,7 @@ Module TaskSchedules
             milestonesobject.setcolumnproperty(14, "width", oThisWidth)
 
         End If
-        tempstring = Getregistrysetting("olTaskColumn10", "")
+        tempstring = Getregistrysetting("olTaskColumn10", "none")
         RightColumn5 = LCase(tempstring)
         If LCase(RightColumn5) <> "none" Then
             totalnumberofcolumns += 1
@@ -613,7 +623,7 @@ Module TaskSchedules
         isdatewithinrange = True
         If Not IsDate(datein) Then
             isdatewithinrange = False
-
+            Exit Function
         End If
 
         ' diff is positive when the date is before the schedule start, and diff2 is negative when
