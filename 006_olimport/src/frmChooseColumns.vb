@@ -55,8 +55,8 @@ Public Class frmChooseColumns
 
         Setupcalendarfields()
         Setuptaskfields()
+        Dim foldertype As Integer
         Try
-            Dim foldertype As Integer
             ' A missing setting gives 1, the calendar list. Any other value selects the task list.
             foldertype = Getregistrysettinginteger("outlookfoldertype", "1")
             Column1.Items.Clear()
@@ -114,6 +114,10 @@ Public Class frmChooseColumns
 
 
             End If
+        Catch Ex As Exception
+            Logerrormessage("1", "addcolumnnamestolist: " & Ex.Message)
+        End Try
+        Try
             ' Column1 is always "Subject". Saved values are assigned through Text, so a stored
             ' name not in the list still shows. A missing setting shows "none".
             If foldertype = 1 Then
@@ -142,7 +146,7 @@ Public Class frmChooseColumns
 
             End If
         Catch Ex As Exception
-
+            Logerrormessage("2", "addcolumnnamestolist: " & Ex.Message)
         End Try
 
     End Sub
