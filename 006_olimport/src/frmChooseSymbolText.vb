@@ -202,7 +202,8 @@ Public Class frmChooseSymbolText
                 SymbolNote.Text = Getregistrysetting("OLTaskSymbolNoteField", "none")
             End If
         Catch ex As Exception
-            Logerrormessage("1", "AddSymbolTextFieldsToLists")
+            Logerrormessage("1", "AddSymbolTextFieldsToLists: " & ex.Message)
+            GetSymbolTextFieldsFromRegistry()
         End Try
     End Sub
     Private Sub frmChooseSymbolText_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
