@@ -95,14 +95,14 @@ Public Class frmScheduleType
             ' the folder box blank.
             SelectedFolderIndex = Getregistrysettinginteger("outlookselectedindex", 1)
             OLFolderList.Text = OutlookFolderFullName(SelectedFolderIndex)
+            Call Saveregistrysetting("outlookselectedindex", CStr(SelectedFolderIndex))
+            Call Saveregistrysetting("outlookfoldername", OutlookFolderFullName(SelectedFolderIndex))
+            Call Saveregistrysetting("outlookfoldertype", CStr(outlookfoldertype(SelectedFolderIndex)))
         Catch ex As Exception
             OLFolderList.Text = ""
         End Try
         Call Getregistrysetting("outlookfoldertype", "3")
         Call Saveregistrysetting("outlookfoldertypes", buildlist)
-        Call Saveregistrysetting("outlookselectedindex", CStr(SelectedFolderIndex))
-        Call Saveregistrysetting("outlookfoldername", OutlookFolderFullName(SelectedFolderIndex))
-        Call Saveregistrysetting("outlookfoldertype", CStr(outlookfoldertype(SelectedFolderIndex)))
     End Sub
 
     ''' <summary>
