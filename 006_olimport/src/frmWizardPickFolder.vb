@@ -62,6 +62,7 @@ Public Class frmWizardPickFolder
             OLFolderList.Text = OutlookFolderFullName(SelectedFolderIndex)
         Catch ex As Exception
             OLFolderList.Text = ""
+            SelectedFolderIndex = 1
         End Try
 
         Getregistrysetting("outlookfoldertype", "3")
