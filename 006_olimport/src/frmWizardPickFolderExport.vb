@@ -11,8 +11,8 @@ Public Class frmWizardPickFolderExport
     End Sub
     Private Sub frmPickFolderExport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim UsedColOLExport, OLColumn As Integer
-        saveregistrysetting("OutlookExportColumn", UsedColOLExport)
         usedcolOLExport = getregistrysettinginteger("OutlookExportColumn", "1")
+        saveregistrysetting("OutlookExportColumn", UsedColOLExport)
         ' 0 is one task per row, 1 per symbol and 2 per bar. Any other value leaves no button
         ' checked.
         iTaskDisplay = getregistrysettinginteger("iTaskDisplay", "1")
@@ -94,24 +94,26 @@ Public Class frmWizardPickFolderExport
         Try
             SelectedFolderIndex = getregistrysettinginteger("outlookselectedindex", 1)
             cbFolderListExport.Text = OutlookFolderFullName(SelectedFolderIndex)
+            Saveregistrysetting("outlookselectedindex", SelectedFolderIndex)
+            Saveregistrysetting("outlookfoldername", OutlookFolderFullName(SelectedFolderIndex))
+            Saveregistrysetting("outlookfoldertype", outlookfoldertype(SelectedFolderIndex))
         Catch ex As Exception
             cbFolderListExport.Text = ""
             Logerrormessage("1", "AddFolderNamesToComboBoxexport")
         End Try
         Getregistrysetting("outlookfoldertype", "3")
         Saveregistrysetting("outlookfoldertypes", TempOutlookfolderList)
-        Saveregistrysetting("outlookselectedindex", SelectedFolderIndex)
-        Saveregistrysetting("outlookfoldername", OutlookFolderFullName(SelectedFolderIndex))
-        Saveregistrysetting("outlookfoldertype", outlookfoldertype(SelectedFolderIndex))
     End Sub
 Private Sub Finish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Finish.Click
         Dim usedcolumn As Integer
         Dim selectedindex As Integer
         Try
-            ' With no subject picked, SelectedIndex is -1, so position 0 is looked up.
-            selectedindex = cbColumnForSubject.SelectedIndex + 1
-            usedcolumn = usedcolumnindex(selectedindex)
-            saveregistrysetting("OutlookExportColumn", usedcolumn)
+            ' With no subject picked, SelectedIndex is -1 and the saved column is kept.
+            If cbColumnForSubject.SelectedIndex >= 0 Then
+                selectedindex = cbColumnForSubject.SelectedIndex + 1
+                usedcolumn = usedcolumnindex(selectedindex)
+                saveregistrysetting("OutlookExportColumn", usedcolumn)
+            End If
         Catch ex As Exception
             Logerrormessage("1", "frmWizardPickFolderExport-Finish")
         End Try
