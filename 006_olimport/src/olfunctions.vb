@@ -133,7 +133,7 @@ Module olfunctions
                 fieldcount = pickedfolder.UserDefinedProperties.Count
                 ' UserDefinedProperties is a 1-based Outlook collection. Names go after the fixed
                 ' entries, from index 18 up. At most 33 fit under the bound of 50; after that the
-                ' exception is swallowed and the rest are dropped.
+                ' exception is logged and the rest are dropped.
                 For i = 1 To fieldcount
                     Dim newfieldname As String
                     newfieldname = pickedfolder.UserDefinedProperties.Item(i).Name
@@ -142,6 +142,7 @@ Module olfunctions
                 Next i
             End If
         Catch ex As Exception
+            Logerrormessage("1", "setuptaskfields")
         End Try
     End Sub
     Public Sub BuildTheFolderList()
@@ -456,8 +457,8 @@ Module olfunctions
             If pickedfolder.UserDefinedProperties.Count > 0 Then
                 Dim fieldcount As Integer
                 fieldcount = pickedfolder.UserDefinedProperties.Count
-                ' Custom calendar fields start at index 18. Past index 50 the swallowed exception
-                ' drops the rest silently.
+                ' Custom calendar fields start at index 18. Past index 50 the exception is logged
+                ' and the rest are dropped.
                 For i = 1 To fieldcount
                     Dim newfieldname As String
                     newfieldname = pickedfolder.UserDefinedProperties.Item(i).Name
@@ -466,6 +467,7 @@ Module olfunctions
                 Next i
             End If
         Catch ex As Exception
+            Logerrormessage("2", "setupcalendarfields")
         End Try
 
     End Sub
@@ -735,7 +737,7 @@ Module olfunctions
         Dim sval As String
         Try
             pickedfolder = OutlookFolderList(SelectedFolderIndex)
-            SelectedFolderIndex = outlookfoldertype(SelectedFolderIndex)
+            SelectedFolderDefaultItemType = outlookfoldertype(SelectedFolderIndex)
             stemp = "olScheduleChartType"
             sval = "1"
             ScheduleChartType = Getregistrysetting(stemp, sval)
