@@ -156,7 +156,7 @@ Namespace BrasaFen
         Public Sub DrawImage(ByVal surface As Object, ByVal Name As String, ByVal Position As Point, Optional ByVal size As Point = Nothing)
             Try
                 If Images.ContainsKey(Name) Then
-                    Dim x As Graphics = surface.creategraphics
+                    Using x As Graphics = surface.creategraphics
                     ' An omitted size and an explicit (0,0) are both empty, so the image is drawn
                     ' at its own size.
                     If size.IsEmpty Then
@@ -165,6 +165,7 @@ Namespace BrasaFen
                         x.DrawImage(Images.Item(Name), New Rectangle(Position.X, Position.Y, size.X, size.Y))
 
                     End If
+                    End Using
                 End If
             Catch
             End Try

@@ -181,13 +181,14 @@ Public Class MilesProjMain
         Try
             'if the image has been added draw
             If Images.ContainsKey(Name) Then
-                Dim g As System.Drawing.Graphics = surface.creategraphics
+                Using g As System.Drawing.Graphics = surface.creategraphics
                 'if the size is not nothing use an override to set the size of the image
                 If size.IsEmpty Then
                     g.DrawImage(Images(Name), Position)
                 Else
                     g.DrawImage(Images(Name), New System.Drawing.Rectangle(Position.X, Position.Y, size.X, size.Y))
                 End If
+                End Using
 
             End If
         Catch ex As Exception
