@@ -35,6 +35,8 @@ Public Class FormRefreshReport
             Dim MyPrintDialog As New PrintDialog
             MyPrintDialog.Document = MyPrintDocument
             MyPrintDialog.Document = MyPrintDocument
+            If MyPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+            AddHandler MyPrintDocument.PrintPage, AddressOf PrintReportPage
             streamToPrint = New StreamReader(MPCRefreshMain.refreshfilename)
             Try
                 If printFont IsNot Nothing Then printFont.Dispose()
@@ -46,6 +48,20 @@ Public Class FormRefreshReport
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+    End Sub
+
+    Private Sub PrintReportPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+        Dim lineHeight As Single = printFont.GetHeight(ev.Graphics)
+        Dim linesPerPage As Single = ev.MarginBounds.Height / lineHeight
+        Dim count As Integer = 0
+        Dim line As String = Nothing
+        While count < linesPerPage
+            line = streamToPrint.ReadLine()
+            If line Is Nothing Then Exit While
+            ev.Graphics.DrawString(line, printFont, System.Drawing.Brushes.Black, ev.MarginBounds.Left, ev.MarginBounds.Top + count * lineHeight)
+            count += 1
+        End While
+        ev.HasMorePages = (line IsNot Nothing AndAlso streamToPrint.Peek() >= 0)
     End Sub
 
     Private Sub BTNOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNOK.Click
