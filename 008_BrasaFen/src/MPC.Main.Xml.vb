@@ -68,8 +68,8 @@ Partial Public Module MPCMainXml
     Setfontandsymbolsizes(Nothing, ObjMilestones)
     callingclass.refresh()
     ' If resetting the escape key or the current date throws, the user sees the message, the
-    ' schedule is cleaned up, bcanceltasks is set and the result becomes Aborted. Execution does
-    ' not return here; it continues to the lines that follow.
+    ' schedule is cleaned up, bcanceltasks is set and the result becomes Aborted. The method then
+    ' returns without building the chart.
     Try
       callingclass.resetescapekey()
       SetTheCurrentDate("reset", ObjMilestones)
@@ -78,6 +78,7 @@ Partial Public Module MPCMainXml
       CleanupAndEnd(Nothing, ObjMilestones)
       bcanceltasks = True
       XmlBuildResult = XmlBuildOutcome.Aborted
+      Return
     End Try
     ' The logarithmic view is switched off while the chart is built and is switched back on near
     ' the end only if it was on here.
@@ -104,8 +105,8 @@ Partial Public Module MPCMainXml
     Else
       Xmlreadfile(ObjMilestones)
     End If
-    ' bcanceltasks may come from the failed reset above or from the file read. When it is set,
-    ' nothing is imported and the method ends.
+    ' bcanceltasks may come from the file read. When it is set, nothing is imported and the
+    ' method ends.
     If bcanceltasks Then
       GoTo exitsubxml
     End If
@@ -368,7 +369,7 @@ Partial Public Module MPCMainXml
         icriticaltasksRed = 0
         PutOutTasksCodedXML(ObjMilestones)
         ObjMilestones.setmiscproperty("summaryBarIgnoreFillToStatus", 0)
-        ObjMilestones.SetHideBaselineSummaryBar("0ff")
+        ObjMilestones.SetHideBaselineSummaryBar("Off")
 
       Case "codedpresentationtimeline",
            "birdsonthewire"
@@ -1288,11 +1289,8 @@ stopuntstartedtasksterminator:
           ObjMilestones.settoolboxsymbolproperty(2, "FillColor", RGB(0, 0, 0))
           ObjMilestones.settoolboxsymbolproperty(2, "OutlineColor", RGB(0, 0, 0))
         End If
-        ' P6 files use the zero-duration output and jump straight to the shared finishing steps.
-        If bIsFileP6XML Then
-          ZeroDurationTasksP6(ObjMilestones)
-          GoTo continue_xml_enddate1
-        End If
+        ' P6 and MS Project XML files both use the zero-duration output.
+        ZeroDurationTasksP6(ObjMilestones)
       Case "finishdatesplusstatus"
         setpercentcompleteforindividualbars = 1
         StandardOpts2Xml(ObjMilestones)

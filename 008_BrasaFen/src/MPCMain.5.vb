@@ -70,7 +70,7 @@ Partial Public Module MPCMain
                 ' drawing automatically or coming in by another method,
                 ' which puts it into view
                 bRefreshable = True  ' 30 Jul
-                ObjMilestones.SetHideBaselineSummaryBar("0ff")
+                ObjMilestones.SetHideBaselineSummaryBar("Off")
 
             End If
 

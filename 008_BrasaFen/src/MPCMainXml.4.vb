@@ -229,7 +229,7 @@ Partial Public Module MPCMainXml
                If iShowLegend = 0 Then .SetLegendHeight(0.0)
                PutOutTitle(Nothing, ObjMilestones)
                bRefreshable = True
-               .SetHideBaselineSummaryBar("0ff")  ' unless we take it away
+               .SetHideBaselineSummaryBar("Off")  ' unless we take it away
             End If
 
             If WhichMain = "customtemplate" Then

@@ -129,7 +129,8 @@ Partial Public Module MPCXml
 
     ''' <summary>
     ''' Plots only non-summary activities within the outline level whose P6 type contains
-    ''' "milestone". The activity duration is never checked.
+    ''' "milestone" (for an MS Project XML file, the tasks marked as milestones). The activity
+    ''' duration is never checked.
     ''' </summary>
     Public Sub ZeroDurationTasksP6(ObjMilestones As Object)
         FNname = "ZeroDurationTasksP6"
@@ -150,7 +151,7 @@ Partial Public Module MPCXml
                         tasklev = xmlOutlineLevel(i)
                         If tasklev > useroutlinelevel Then
                         ElseIf xmlISsummary(i) Then
-                        ElseIf Not (IsMilestoneActivity(P6RowActivity(i))) Then
+                        ElseIf Not (If(bIsFileP6XML, IsMilestoneActivity(P6RowActivity(i)), xmlISMilestone(i))) Then
                         Else
                             currenttask += 1
                             PollCancel(ObjMilestones)

@@ -655,7 +655,7 @@ Partial Public Module MPCMain
                     PutOutTasksCoded(ObjProject, tmpObject)
                     bsetupthecolumns = False
                     tmpObject.setmiscproperty("summaryBarIgnoreFillToStatus", 0)
-                    tmpObject.SetHideBaselineSummaryBar("0ff")
+                    tmpObject.SetHideBaselineSummaryBar("Off")
 
                 Case "codedpresentationtimeline", "birdsonthewire"
 
@@ -711,7 +711,7 @@ Partial Public Module MPCMain
 
                     End Try
                     tmpObject.setmiscproperty("summaryBarIgnoreFillToStatus", 0)
-                    tmpObject.SetHideBaselineSummaryBar("0ff")
+                    tmpObject.SetHideBaselineSummaryBar("Off")
                     PutOutTasksCodedSymbols(ObjProject, tmpObject)
                     ' Date ranges are recomputed only once the coded symbols have been written.
                     RecomputeDateRanges(tmpObject)
