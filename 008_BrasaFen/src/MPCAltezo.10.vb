@@ -61,7 +61,7 @@ Partial Public Module MPCAltezo
         End Try
 
         Try
-          If ColumnLeft(2) > "" And ColumnLeft(2) <> "none" Then
+          If ColumnLeft(2) > " " And ColumnLeft(2) <> "none" Then
             If IsNameField(ColumnLeft(2)) = True Then
               lcolumnwidth = 2.5
             Else
