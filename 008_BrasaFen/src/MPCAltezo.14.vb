@@ -119,9 +119,9 @@ Partial Public Module MPCAltezo
                         End If
                     End If
 
-                    If InStr(symboltag, "start") > 0 Then
-                        ' This is overwritten on each match, so it ends on the last symbol whose
-                        ' tag contains "start".
+                    If InStr(symboltag, "start") > 0 And firststartsymbol = 0 Then
+                        ' This is set on the first match only, so it holds the first symbol
+                        ' whose tag contains "start".
                         firststartsymbol = i
                     End If
                 Next
@@ -145,10 +145,10 @@ Partial Public Module MPCAltezo
                             cpcSymbols.setsymbolproperty(currenttask, firstnormalsymbol, "percent1override", 0)
                         End If
                     Else
-                        ' At 100 or more the start-tagged symbol is set even when there are no
-                        ' normal bars.
-                        If firststartsymbol > 0 Then
-                            cpcSymbols.setsymbolproperty(currenttask, firststartsymbol, "percent1override", 100)
+                        ' Below 100 the zero goes to the first normal bar, and at 100 or more the
+                        ' value goes to that same bar.
+                        If firstnormalsymbol > 0 Then
+                            cpcSymbols.setsymbolproperty(currenttask, firstnormalsymbol, "percent1override", 100)
                         End If
                     End If
                 Else
