@@ -17,6 +17,7 @@ Partial Public Module MPCAltezo
 
         If bGettingAssignmentData Then
             If LCase(GetTaskValueAssignmentData(tsk, whichvalue, ObjProject, ObjMilestones)) = "na" Then
+                BGetTaskValueDateValid = False
                 GetTaskValueDate = Nothing
             Else
                 GetTaskValueDate = GetTaskValueAssignmentData(tsk, whichvalue, ObjProject, ObjMilestones)
