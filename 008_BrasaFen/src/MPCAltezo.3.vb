@@ -16,10 +16,11 @@ Partial Public Module MPCAltezo
         Try
 
             Dim heading2old As String = Heading2
-            ' Each call starts from text format and an empty second line, so neither carries over
-            ' from the previous column. Heading1 is not reset here; it is left for the matching
-            ' branch to set.
+            ' Each call starts from text format and empty heading lines, so none of them carries
+            ' over from the previous column. The matching branch sets Heading1 and, where needed,
+            ' Heading2.
             ColumnFormatting = 2
+            Heading1 = ""
             Heading2 = ""
 
             ' The Case labels and substring tests below are written in lower case, so lowercasing
