@@ -186,7 +186,7 @@ Partial Public Module MPCAltezo
             p = p + 1 : If iSetIFvariable < p Then Exit Sub
 
             shadetaskrowpercent = SmartStringToInt(strings(p), 0)
-            p = p + 1
+            p = p + 1 : If iSetIFvariable < p Then Exit Sub
             iAddProjectSummaryBars = SmartStringToInt(strings(p), 0)
             p = p + 1 : If iSetIFvariable < p Then Exit Sub
             ' Codes 1 to 15 take three slots each in 51 to 95, then their symbology fills 96 to
