@@ -55,9 +55,9 @@ Partial Public Module XLSCommonFunctions
         If objM Is Nothing Then Exit Sub
 
         If Not XLSColorThemeChosen() Then
-            ' The template colors are restored only if a theme was applied after the baseline was
-            ' saved; otherwise they are still in place.
-            If mThemeAppliedSinceCapture Then
+            ' The template colors are restored only if a baseline was saved and a theme was
+            ' applied after it; otherwise they are still in place or there is nothing to restore.
+            If mBaselineCaptured AndAlso mThemeAppliedSinceCapture Then
                 Try
                     DebugLogMilestones("applycolorthemeex", XLSBaselineThemeName & " (none: back to the template colors)")
                     objM.applycolorthemeex(XLSBaselineThemeName, 2, "True", "False", "True")

@@ -75,8 +75,8 @@ Partial Public Module MPCAltezo
 		If ObjMilestones Is Nothing Then
 			Return
 		End If
-		' Nothing to restore unless a theme was applied after the baseline was taken.
-		If Not mThemeAppliedSinceCapture Then
+		' Nothing to restore unless a baseline was saved and a theme was applied after it.
+		If Not mBaselineCaptured OrElse Not mThemeAppliedSinceCapture Then
 			Return
 		End If
 
