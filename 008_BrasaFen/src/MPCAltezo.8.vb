@@ -39,7 +39,7 @@ Partial Public Module MPCAltezo
                     ' and nothing is written for this row.
                     Do While symbolCounter <= numberofsymbols
                         Dim taglooked As String = .getsymbolproperty(row, symbolCounter, "symboltag")
-                        If InStr(LCase(taglooked), symboltype) > 0 Then
+                        If InStr("," & LCase(taglooked) & ",", symboltype) > 0 Then
                             scheduleSymbolType = symbolCounter
                             Exit Do
                         End If
