@@ -213,7 +213,7 @@ Deletefilter1:
 
         ' Rewrite reg entry
         For IR = 1 To 49
-            If Len(ListOfCodedSets(IR)) < 2 Then
+            If Len(ListOfCodedSets(IR)) < 1 Then
                 ir3 = IR
                 GoTo Deletefilter2
             End If
@@ -335,9 +335,9 @@ Deletefilter2:
             If ListOfCodedSets(IR) = currentfilter Then
                 GoTo UpdateFilterList1
             End If
-            ' A slot shorter than 2 characters counts as free. The new name takes the first free
+            ' An empty slot counts as free. The new name takes the first free
             ' slot.
-            If Len(ListOfCodedSets(IR)) < 2 Then
+            If Len(ListOfCodedSets(IR)) < 1 Then
                 ir2 = IR
                 Exit For
             End If

@@ -226,11 +226,12 @@ foundfilter:
             For k = kk To 48
                 ListOfCodedSets(k) = ListOfCodedSets(k + 1)
             Next
+            ListOfCodedSets(49) = ""
         Else
             ListOfCodedSets(kk) = ""
         End If
         For k = 1 To 49
-            If Len(ListOfCodedSets(k)) < 2 Then
+            If Len(ListOfCodedSets(k)) < 1 Then
                 kk = k
                 GoTo foundend
             End If
@@ -403,13 +404,13 @@ foundend:
         GetListOfCodedSavedSets()
         Dim k As Integer
         Dim kk As Integer
-        ' Names shorter than two characters count as empty slots, here and in Deletefilter. The
+        ' Empty names count as empty slots, here and in Deletefilter. The
         ' match against existing names is exact and case-sensitive.
         For k = 1 To 49
             If ListOfCodedSets(k) = currentfilter Then
                 GoTo bypass
             End If
-            If Len(ListOfCodedSets(k)) < 2 Then
+            If Len(ListOfCodedSets(k)) < 1 Then
                 kk = k
                 Exit For
             End If
