@@ -299,10 +299,10 @@ Partial Public Module MPCCodedSummary
 				
 				FinishSymbolNoteString = Getformattedsymbolornotetext(MSTask, FinishSymbolNoteField, ObjProject, ObjMilestones)
 				SymText = Getformattedsymbolornotetext(MSTask, FinishSymbolTextLine1, ObjProject, ObjMilestones)
-				' This range check uses 5 as its fallback, not the 20 used in the pre-scan. Here a
-				' length outside 3..20 compares the first 5 characters.
+				' This range check uses 20 as its fallback, the same as the pre-scan. Here a
+				' length outside 3..20 compares the first 20 characters.
 				If CompareCodeLength < 3 Or CompareCodeLength > 20 Then
-					CompareCodeLength = 5
+					CompareCodeLength = 20
 				End If
 				CodeLen = Len(Fullcodetext)
 				
@@ -315,6 +315,9 @@ Partial Public Module MPCCodedSummary
 				Logthis("6", "PutOutTasksCoded", ObjMilestones)
 				
 				msgstringsub = " PutOutTaskscoded-10, task: " & Projtask
+				If IsBlank(CodeText) OrElse CodeText = "" Then
+					GoTo NextTask
+				End If
 				If (Listmax > 0) Then
 					For w = 1 To Listmax
 						
@@ -398,7 +401,7 @@ SetRows:
 					'UPGRADE_WARNING: Couldn't resolve default property of object starttext2(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 					StartSymbolText2(rownumber, NMilestonexx) = starttext2
 					'UPGRADE_WARNING: Couldn't resolve default property of object starttext3(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-					StartSymbolText2(rownumber, NMilestonexx) = starttext3
+					StartSymbolText3(rownumber, NMilestonexx) = starttext3
 					'UPGRADE_WARNING: Couldn't resolve default property of object startnote(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 					StartSymbolNote(rownumber, NMilestonexx) = startnote
 					'UPGRADE_WARNING: Couldn't resolve default property of object finishnote(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -454,17 +457,17 @@ SetRows:
 
 						If Rowbaselinestartdates(rownumber) Is Nothing Or LCase(Rowbaselinestartdates(rownumber)) = "na" Then
 							Rowbaselinestartdates(rownumber) = baselinestartdate
-						ElseIf (baselinestartdate < Rowbaselinestartdates(rownumber)) And (Not baselinestartdate Is Nothing) And (LCase(baselinestartdate) <> "na") Then 
+						ElseIf (Not baselinestartdate Is Nothing) AndAlso (LCase(baselinestartdate) <> "na") AndAlso (CDate(baselinestartdate) < CDate(Rowbaselinestartdates(rownumber))) Then 
 							Rowbaselinestartdates(rownumber) = baselinestartdate
-							If baselinestartdate < projstartdate Then
+							If CDate(baselinestartdate) < CDate(projstartdate) Then
 								projstartdate = baselinestartdate
 							End If
 						End If
 						If Rowbaselinefinishdates(rownumber) Is Nothing Or LCase(Rowbaselinefinishdates(rownumber)) = "na" Then
 							Rowbaselinefinishdates(rownumber) = baselinefinishdate
-						ElseIf (baselinefinishdate > Rowbaselinefinishdates(rownumber)) And (Not baselinefinishdate Is Nothing) And (LCase(baselinefinishdate) <> "na") Then 
+						ElseIf (Not baselinefinishdate Is Nothing) AndAlso (LCase(baselinefinishdate) <> "na") AndAlso (CDate(baselinefinishdate) > CDate(Rowbaselinefinishdates(rownumber))) Then 
 							Rowbaselinefinishdates(rownumber) = baselinefinishdate
-							If baselinefinishdate > projfinishdate Then
+							If CDate(baselinefinishdate) > CDate(projfinishdate) Then
 								projfinishdate = baselinefinishdate
 							End If
 						End If
