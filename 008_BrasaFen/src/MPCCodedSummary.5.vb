@@ -128,6 +128,7 @@ Partial Public Module MPCCodedSummary
                             If Len(CurrentT.Name) < 1 Then Continue For
                         Catch ex As Exception
                             Logerrormessage("E3", "PutOutTasksCodedSymbolsAndBars2 " & msg)
+                            Continue For
                         End Try
 
                         ' These are reset for every task. This stops times from the previous
@@ -513,9 +514,9 @@ Partial Public Module MPCCodedSummary
                                         Try
                                             If SmarterIsDate(CurrentT.BaselineStart) = True Then
 
-                                                .AddSymbol(thetaskrow, FormatTheDateString(ObjMilestones, CurrentT.BaselineStart), RowT, thesymbolrow, Numberofsymbols + 2, 0, 0, 0, BLSEarly, BLSLateMin, tx, "", "", Sstring)
+                                                .AddSymbol(thetaskrow, FormatTheDateString(ObjMilestones, CurrentT.BaselineStart), RowT, thesymbolrow, Numberofsymbols + 2, 0, 0, 0, BLSEarly, BLSLateMin, tx, "", "", BLSstring)
                                                 .setsymbolproperty(thetaskrow, Numberofsymbols + 1, "Percent1Override", 100)
-                                                .AddSymbol(thetaskrow, FormatTheDateString(ObjMilestones, CurrentT.BaselineFinish), RowB, thesymbolrow, 0, 1, 0, 1, BLSEarlyF, BLSLateMinF, "", "", "", Fstring)
+                                                .AddSymbol(thetaskrow, FormatTheDateString(ObjMilestones, CurrentT.BaselineFinish), RowB, thesymbolrow, 0, 1, 0, 1, BLSEarlyF, BLSLateMinF, "", "", "", BLFstring)
                                                 .setsymbolproperty(thetaskrow, Numberofsymbols + 2, "Percent1Override", 100)
                                                 .AddSymbol(thetaskrow, FormatTheDateString(ObjMilestones, CurrentT.Start), RowT + 2, thesymbolrow + 1, 0, 0, 0, 0, Late, LateMin, tx, "", "", Sstring)
 
