@@ -184,10 +184,9 @@ Partial Public Module MPCCodedSummary
                         '       Cycle through each symbol
                         '************************
                         tag = symbolarray(X)
-                        ' A zero anywhere in the list ends this task here. Later symbols, the
-                        ' column values, the outline level and the symbol sort are all skipped,
-                        ' though a non-summary row was already counted.
-                        If tag = 0 Then GoTo nextime
+                        ' A zero anywhere in the list ends the symbols for this task here. Later
+                        ' symbols are skipped.
+                        If tag = 0 Then Exit For
 
                         ' When the timescale list is shorter than the symbol list, the extra
                         ' symbols keep the last timescale assigned. For example, symbols "2,7,9"
