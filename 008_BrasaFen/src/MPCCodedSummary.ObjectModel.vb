@@ -290,6 +290,7 @@ Partial Public Module MPCCodedSummary
         For Each tskx In tasks
             doneks += 1
             CodedStatusUpdate(doneks, totalss, "Scanning task: ", ObjMilestones)
+            If tskx Is Nothing Then Continue For
             ' The per-task selection filter applies only when SelectionFlag is longer than 3
             ' characters.
             If Len(SelectionFlag) > 3 And Not TaskSelectFlag(tskx) Then Continue For
