@@ -241,6 +241,7 @@ Partial Public Module MPCCodedSummaryXML
                     msgstringsub = " PutOutTaskscoded-10, task: " & Projtask
 
 
+                    If IsBlank(CodeText) Then GoTo Nextprojtask
                     If Listmax > 0 Then
                         For cnt = 1 To Listmax
                             j = cnt
@@ -341,22 +342,22 @@ NextCode2:
                             ' taken as it is.
                             If Rowbaselinestartdates(j) Is Nothing Or LCase(Rowbaselinestartdates(j)) = "na" Then
                                 Rowbaselinestartdates(j) = BaselineStartDate
-                            ElseIf BaselineStartDate < Rowbaselinestartdates(j) And BaselineStartDate <> Nothing And LCase(BaselineStartDate) <> "na" Then
+                            ElseIf BaselineStartDate <> Nothing AndAlso LCase(BaselineStartDate) <> "na" AndAlso IsDate(BaselineStartDate) AndAlso IsDate(Rowbaselinestartdates(j)) AndAlso CDate(BaselineStartDate) < CDate(Rowbaselinestartdates(j)) Then
                                 Rowbaselinestartdates(j) = BaselineStartDate
-                                If BaselineStartDate < ASTARTDATE Then ASTARTDATE = BaselineStartDate
+                                If CDate(BaselineStartDate) < CDate(ASTARTDATE) Then ASTARTDATE = BaselineStartDate
                             End If
                             If Rowbaselinefinishdates(j) Is Nothing Or LCase(Rowbaselinefinishdates(j)) = "na" Then
                                 Rowbaselinefinishdates(j) = strBaselineFinishDate
-                            ElseIf strBaselineFinishDate > Rowbaselinefinishdates(j) And strBaselineFinishDate <> Nothing And LCase(strBaselineFinishDate) <> "na" Then
+                            ElseIf strBaselineFinishDate <> Nothing AndAlso LCase(strBaselineFinishDate) <> "na" AndAlso IsDate(strBaselineFinishDate) AndAlso IsDate(Rowbaselinefinishdates(j)) AndAlso CDate(strBaselineFinishDate) > CDate(Rowbaselinefinishdates(j)) Then
                                 Rowbaselinefinishdates(j) = strBaselineFinishDate
-                                If strBaselineFinishDate > afinishdate Then afinishdate = strBaselineFinishDate
+                                If CDate(strBaselineFinishDate) > CDate(afinishdate) Then afinishdate = strBaselineFinishDate
                             End If
                             'SF.5.27.11  B017  orig
                             'fix for "baseline" scheduling 
                             If FixedUpText(ptemplatename) = "dynamicrollup" Then
                                 If FixedUpText(strBaselineFinishDate) <> "na" And FixedUpText(BaselineStartDate) <> "na" Then
-                                    If strBaselineFinishDate <> Nothing And CDate(strBaselineFinishDate) > CDate(Rowfinishdates(j)) Then Rowfinishdates(j) = strBaselineFinishDate
-                                    If BaselineStartDate <> Nothing And CDate(BaselineStartDate) < CDate(Rowstartdates(j)) Then Rowstartdates(j) = BaselineStartDate
+                                    If strBaselineFinishDate <> Nothing AndAlso CDate(strBaselineFinishDate) > CDate(Rowfinishdates(j)) Then Rowfinishdates(j) = strBaselineFinishDate
+                                    If BaselineStartDate <> Nothing AndAlso CDate(BaselineStartDate) < CDate(Rowstartdates(j)) Then Rowstartdates(j) = BaselineStartDate
                                 End If
                             End If
                         End If
