@@ -255,7 +255,7 @@ Partial Public Module MPCCodedSummaryXML
                         .setsymbolproperty(absoluterow, nmilesonrow + 1, "Percent1Override", startpercent)
                         'put the status percent completed onto the first bar
                         'remember that startpercent and finish percent are actually the same thing.
-                        AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, FinishSymbolNoteString)
+                        AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, StartSymbolNoteString)
 
                     ' Start at +1 and finish at +2, with no bar linking them. The percent goes
                     ' on both symbols, but only the finish gets the
