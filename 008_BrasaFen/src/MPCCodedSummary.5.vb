@@ -596,14 +596,18 @@ Partial Public Module MPCCodedSummary
                                                 End If
                                             End If
 
+                                            ' The baseline pair follows the two or three status-based
+                                            ' symbols, at +3 and +4 or at +4 and +5.
+                                            Dim baselineoffset As Integer = 0
+                                            If Isstatusdatefield(codedsymbolsandbarsStatusField) = True Then baselineoffset = 1
                                             If SmarterIsDate(CurrentT.BaselineStart) = True Then
 
 
-                                                .AddSymbol(thetaskrow, FormatTheDateString(ObjMilestones, CurrentT.BaselineStart), RowT + 2, thesymbolrow + 1, Numberofsymbols + 4, 0, 0, 0, BLSEarly, BLSLateMin, tx, "", "", BLSstring)
+                                                .AddSymbol(thetaskrow, FormatTheDateString(ObjMilestones, CurrentT.BaselineStart), RowT + 2, thesymbolrow + 1, Numberofsymbols + 4 + baselineoffset, 0, 0, 0, BLSEarly, BLSLateMin, tx, "", "", BLSstring)
                                                 .AddSymbol(thetaskrow, FormatTheDateString(ObjMilestones, CurrentT.BaselineFinish), RowB + 2, thesymbolrow + 1, 0, 1, 0, 1, BLSEarlyF, BLSLateMinF, "", "", "", BLFstring)
 
-                                                .setsymbolproperty(thetaskrow, Numberofsymbols + 3, "Percent1Override", 100)
-                                                .setsymbolproperty(thetaskrow, Numberofsymbols + 4, "Percent1Override", 100)
+                                                .setsymbolproperty(thetaskrow, Numberofsymbols + 3 + baselineoffset, "Percent1Override", 100)
+                                                .setsymbolproperty(thetaskrow, Numberofsymbols + 4 + baselineoffset, "Percent1Override", 100)
 
                                             End If
                                         Catch ex As Exception

@@ -112,6 +112,7 @@ Partial Public Module MPCCodedSummaryXML
                 Symbolsoneachtask = SectionMilestonestoolboxRow(codeindex)
             Catch ex As Exception
                 Logerrormessage("E3", "PutOutTasksCodedSymbolsAndBars2 " & olddate)
+                Continue For
             End Try
 
             ' These are reset for every task so that a task with a blank date, or any task when
@@ -802,13 +803,15 @@ Partial Public Module MPCCodedSummaryXML
 
                             End If
 
-                            ' Layout 12 adds a baseline pair at +3 and +4 after its three or four
-                            ' status-based symbols.
+                            ' Layout 12 adds a baseline pair after its two or three status-based
+                            ' symbols, at +3 and +4 or at +4 and +5.
+                            Dim baselineoffset As Integer = 0
+                            If Isstatusdatefield(codedsymbolsandbarsStatusField) = True Then baselineoffset = 1
                             If SmarterIsDate(xmlBaselineStartDate(row)) = True Then
 
                                 ObjMilestones.AddSymbol(totalnumberofsymbols, _
                                     FormatTheDateString(ObjMilestones, xmlBaselineStartDate(row)), _
-                                    LateBar + 2, Symbolsoneachtask + 1, Numberofsymbolsusedonthistask + 4, 0, 0, 0, _
+                                    LateBar + 2, Symbolsoneachtask + 1, Numberofsymbolsusedonthistask + 4 + baselineoffset, 0, 0, 0, _
                                     baselinestarthr, baselinestartmin, textline1, "", "", baselinestarttext)
 
                                 ObjMilestones.AddSymbol(totalnumberofsymbols, _
@@ -816,9 +819,9 @@ Partial Public Module MPCCodedSummaryXML
                                     EarlyBar + 2, Symbolsoneachtask + 1, 0, 1, 0, 1, _
                                     baselinefinishhr, baselinefinishmin, "", "", "", baselinefinishtext)
 
-                                ObjMilestones.setsymbolproperty(totalnumberofsymbols, Numberofsymbolsusedonthistask + 3, "Percent1Override", 100)
+                                ObjMilestones.setsymbolproperty(totalnumberofsymbols, Numberofsymbolsusedonthistask + 3 + baselineoffset, "Percent1Override", 100)
 
-                                ObjMilestones.setsymbolproperty(totalnumberofsymbols, Numberofsymbolsusedonthistask + 4, "Percent1Override", 100)
+                                ObjMilestones.setsymbolproperty(totalnumberofsymbols, Numberofsymbolsusedonthistask + 4 + baselineoffset, "Percent1Override", 100)
 
                             End If
                         Catch ex As Exception
