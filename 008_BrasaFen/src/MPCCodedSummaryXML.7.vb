@@ -58,9 +58,7 @@ Partial Public Module MPCCodedSummaryXML
                     End If
 
                     If xmlISsummary(r) Then
-                        ' Advancing the loop counter inside the For moves processing to the next
-                        ' row, and the loop's own step then skips that row.
-                        r += 1
+                        ' Summary rows put out their own column values and cell tags here.
                         PutOutColumnValuesxml(r, r, ObjMilestones)
                         Putouttaskcelltagsxml(r, r, ObjMilestones)
                         currenttask = r
@@ -77,9 +75,7 @@ Partial Public Module MPCCodedSummaryXML
                 End Try
                 FinishSymbolNoteString = GetTaskValuexml(r, FinishSymbolNoteField, ObjMilestones)
                 If nn < 1 Or nn > 12 Then nn = 1
-                ' Non-summary tasks also advance r here, so both paths read symbology and toolbox
-                ' values from the row after the one first checked.
-                If xmlISsummary(r) = False Then r += 1
+                ' Both paths read symbology and toolbox values from the row first checked.
                 temp2 = GetTaskValuexml(r, codedsymbolsandbarsSymbology, ObjMilestones)
                 Dim symbolvals() As String
                 symbolvals = Split(temp2, ",")
@@ -147,6 +143,7 @@ Partial Public Module MPCCodedSummaryXML
                             temp = FixedUpText(projectrefreshvariable)
 
                             PutOutSingleRowUsingNumberedSymbologyforCodedSymbolsAndBarsXML(rowtouse, temp, nn, r, ObjMilestones, r)
+                            ntasks += 1
                         Next
 
                     End If
@@ -170,7 +167,7 @@ skiptask:
                 DoStandardMessageBox(TooltipText)
             End If
 
-            If r < 1 Then
+            If ntasks < 1 Then
                 DoStandardMessageBox(temp2)
             End If
 
