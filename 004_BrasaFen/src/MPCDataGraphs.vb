@@ -199,7 +199,7 @@ Module MPCDataGraphs
                                     .setvaluesetproperty(vscount, "Show", "ShowAverageOff")
                                     .setvaluesetproperty(vscount, "Show", "UnderTasklinesOff")
                                     .setvaluesetproperty(vscount, "Show", "CurrencyOn")
-                                    .setvaluesetproperty(thistext, "Type", 1)  '1=modPDS.AIVsTSum
+                                    .setvaluesetproperty(vscount, "Type", 1)  '1=modPDS.AIVsTSum
                                     DGApplyValueSetLook(objmilestones, vscount, Graph2Type)
                                     .setdatagraphproperty(2, "IncludeValueSet", thistext)
                                     If graphcum(thisdatagraph) = 1 Then

@@ -671,7 +671,7 @@ cleanup:
                                 .setvaluesetproperty(vstartingn, "Show", "UnderTasklinesOff")
                                 .setvaluesetproperty(vstartingn, "Show", "CurrencyOn")
 
-                                .setvaluesetproperty(vname, "Type", 1)
+                                .setvaluesetproperty(vstartingn, "Type", 1)
 
                                 DGApplyValueSetLook(ObjMilestones, vstartingn, Graph2Type)
                                 .setdatagraphproperty(2, "IncludeValueSet", vname)
@@ -715,7 +715,7 @@ cleanup:
                                 .setdatagraphproperty(2,
                                                       "PlotInScheduleArea", "on")
 
-                                .setdatagraphproperty(1, "Height", 0.4)
+                                .setdatagraphproperty(2, "Height", 0.4)
                             End If
                         End If
 
