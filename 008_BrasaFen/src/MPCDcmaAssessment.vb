@@ -1289,7 +1289,7 @@ Public Module MPCDcmaAssessment
                             .putcell(row, COL_TEST, detailindent & detailline)
                             BlankDataColumns(ObjMilestones, row)
                             ShadeRow(ObjMilestones, row, RGB(245, 245, 245))
-                            FontRow(ObjMilestones, row, DetailOutlineLevel())
+                            FontRow(ObjMilestones, row, 2)
                             Try
                                 .setoutlinelevel(row, DetailOutlineLevel())
                                 .refreshtask(row)
@@ -1304,7 +1304,7 @@ Public Module MPCDcmaAssessment
                             .putcell(row, COL_TEST, detailindent & "... and " & CStr(test.Offenders - test.Details.Count) & " more")
                             BlankDataColumns(ObjMilestones, row)
                             ShadeRow(ObjMilestones, row, RGB(245, 245, 245))
-                            FontRow(ObjMilestones, row, DetailOutlineLevel())
+                            FontRow(ObjMilestones, row, 2)
                             Try
                                 .setoutlinelevel(row, DetailOutlineLevel())
                                 .refreshtask(row)
