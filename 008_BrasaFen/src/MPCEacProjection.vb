@@ -727,10 +727,10 @@ Public Module MPCEacProjection
                     Dim d As String = per.EndDate & ""
                     If Not frozen Then
                         Try : MPCEarnedValueGraphs.Setcheckvaluesetvalue(VS_PV, d, per.CumBCWS, Nothing, ObjMilestones) : Catch ex As Exception : End Try
-                        ' Once the cumulative BCWS stops changing it is carrying the final
-                        ' baseline budget forward - freeze it there rather than re-putting
-                        ' the constant value to the project end. (P6 plans are drawn whole.)
-                        If Not p.FromP6 AndAlso lastBcws >= 0 AndAlso per.CumBCWS <= lastBcws + 0.5 Then frozen = True
+                        ' Once the cumulative BCWS has reached its final total and stops changing
+                        ' it is carrying the final baseline budget forward - freeze it there rather
+                        ' than re-putting the constant value to the project end. (P6 plans are drawn whole.)
+                        If Not p.FromP6 AndAlso lastBcws >= 0 AndAlso per.CumBCWS <= lastBcws + 0.5 AndAlso per.CumBCWS >= p.TimephasedBcwsSum - 0.5 Then frozen = True
                         lastBcws = per.CumBCWS
                     End If
                     ' For MS Project data, periods after the last reported BCWP get neither EV nor
