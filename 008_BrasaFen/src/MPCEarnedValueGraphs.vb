@@ -76,7 +76,7 @@ Public Module MPCEarnedValueGraphs
                 End If
                 If whichdays < 6 Then
                     ObjMilestones.setmiscproperty("worksaturday", 1)
-                    If startweekon = 6 Then
+                    If startweekon = 7 Then
                         ObjMilestones.setmiscproperty("Weekstartday", 2)
                     End If
                 End If
@@ -89,7 +89,7 @@ Public Module MPCEarnedValueGraphs
                 End If
                 If whichdays < 6 Then
                     ObjMilestones.setmiscproperty("worksaturday", 0)
-                    If startweekon = 6 Then
+                    If startweekon = 7 Then
                         ObjMilestones.setmiscproperty("Weekstartday", 2)
                     End If
                 End If
@@ -502,6 +502,7 @@ Public Module MPCEarnedValueGraphs
                             CommonFunctions.Refreshstatusform(msgstring, ObjMilestones)
                         End If
                     Catch ex As Exception
+                        Logerrormessage("E1", "SetGlobalValueSets")
                     End Try
                 Next
             End If
@@ -578,7 +579,7 @@ Finished:
                 Exit Sub
             End If
             errnum += 1
-            If errnum > 5 Then
+            If errnum > 0 Then
                 DoStandardMessageBox("An error occurred extracting " & vsname & " timescaled values from Microsoft Project.  Possible solution: Save the project's baseline.")
             End If
             bVSerrorshown = True
