@@ -183,10 +183,11 @@ Partial Public Module MPCMain
             ObjMilestones.AddSymbol(currenttask, FormatTheDateStringShort(ObjMilestones, taskin.BaselineStart), 11, 6, nsymbolnumber + 2, 0, 0,
                                                     0, nhour, nMinute, "", "", "", str)
 
-            ' The test uses the baseline start hour. With a start at 08:00 and a finish at 17:00
-            ' this gives 16. A start at 00:xx leaves 0.
+            ' The test uses the baseline finish hour. With a start at 08:00 and a finish at 17:00
+            ' this gives 16. A finish at 00:xx leaves 0.
+            nhour = Hour(taskin.BaselineFinish)
             If nhour > 0 Then
-                nhour = Hour(taskin.BaselineFinish) - 1
+                nhour = nhour - 1
             End If
 
             nMinute = Minute(taskin.BaselineFinish)
