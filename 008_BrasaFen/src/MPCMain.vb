@@ -162,9 +162,11 @@ Partial Public Module MPCMain
             regname = "projectinterfacetype"
             ' A "pmxml" or "mspdi" XmlSchema value decides this regardless of the saved interface
             ' type. Only an unset or unrecognised schema falls back to the route name. bIsFileXML
-            ' is only ever raised here, never lowered, so a True left from an earlier call
-            ' survives until the check below.
-            bIsFileP6XML = IsP6InterfaceType(Getregistrysetting(regname, ProjectInterfaceType))
+            ' is set from the route name on every call, and also raised when the P6 schema
+            ' applies.
+            temp = Getregistrysetting(regname, ProjectInterfaceType)
+            bIsFileP6XML = IsP6InterfaceType(temp)
+            bIsFileXML = IsAnyXmlRouteType(temp)
             If (bIsFileP6XML = True) Then
                 bIsFileXML = True
             End If
