@@ -189,7 +189,7 @@ Partial Public Module MPCMainXml
         ' This lets "1,250" parse as 1250 and "40%" as 40.
         sVal = Replace(Replace(Trim$(sVal), "%", ""), ",", "")
         Dim d As Double
-        If Double.TryParse(sVal, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, d) Then
+        If Double.TryParse(sVal, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, d) Then
             Return d
         End If
         Return 0R
