@@ -591,6 +591,7 @@ nextone:
                                                                            MPCWizMain.FinishSymbolTextLine3, MPCWizMain.FinishSymbolNoteField)
             Catch exception1 As Exception
                 MPCWizFns.Logerrormessage("E1", "DateComparison")
+                GoTo nextone
             End Try
             If tsk.Summary = True Then
 
@@ -946,9 +947,11 @@ nextone:
                     MPCWizMain.currenttask = MPCWizMain.currentrow
                     GoTo nextone
                 End If
-                ' An outline-level skip does not hand the row back, unlike the checks just before
-                ' and after it.
+                ' An outline-level skip hands the row back, like the checks just before and after
+                ' it.
                 If tsk.OutlineLevel > MPCWizMain.useroutlinelevel Then
+                    MPCWizMain.currentrow = MPCWizMain.currentrow - 1
+                    MPCWizMain.currenttask = MPCWizMain.currentrow
                     GoTo nextone
                 End If
                 ' Only non-summary milestones stay; the row is handed back for every other task.
@@ -1008,10 +1011,9 @@ nextone:
                 CommonFunctions.Refreshstatusform(ScrapColor, ObjMilestones)
                 ' Below 2 lines per page, 12 is used for the page arithmetic and kept.
                 If MPCWizMain.LinesPerPage < 2 Then MPCWizMain.LinesPerPage = 12
-                ' CInt rounds half to even, so the page turns at the middle of a page. With 12
-                ' lines per page: row 7 gives CInt(0.5) = 0, page 1; row 8 gives CInt(0.583) = 1,
-                ' page 2; row 19 gives CInt(1.5) = 2, page 3.
-                state = CInt((MPCWizMain.currentrow - 1) / MPCWizMain.LinesPerPage) + 1
+                ' Integer division keeps each page whole. With 12 lines per page: rows 1 to 12
+                ' give page 1, row 13 gives page 2, row 25 gives page 3.
+                state = (MPCWizMain.currentrow - 1) \ MPCWizMain.LinesPerPage + 1
                 ' The page only ever moves forward.
                 If state > MPCMain.currentpage Then
                     ObjMilestones.setcurrentpage(state)
@@ -1214,9 +1216,9 @@ finished:
                 'passing objmileweek through crashes the program in winws98
                 CommonFunctions.Refreshstatusform(ScrapColor, ObjMilestones)
                 If MPCWizMain.LinesPerPage < 2 Then MPCWizMain.LinesPerPage = 12
-                ' Same page arithmetic as ZeroDurationTasks: CInt rounds half to even, so with 12
-                ' lines row 8 already maps to page 2.
-                state = CInt((MPCWizMain.currentrow - 1) / MPCWizMain.LinesPerPage) + 1
+                ' Same page arithmetic as ZeroDurationTasks: with 12 lines, rows 1 to 12 map to
+                ' page 1 and row 13 to page 2.
+                state = (MPCWizMain.currentrow - 1) \ MPCWizMain.LinesPerPage + 1
                 If state > MPCMain.currentpage Then
                     ObjMilestones.setcurrentpage(state)
                     MPCMain.currentpage = state
