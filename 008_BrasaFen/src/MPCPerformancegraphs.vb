@@ -126,12 +126,12 @@ Module MPCPerformancegraphs
 
         For Each objtask In tasks
 
+            ' A Nothing task is skipped, and the remaining tasks are still imported.
+            If objtask Is Nothing Then Continue For
             outlinelevel = SmartStringToInt(objtask.OutlineLevel, 1)
             ' useroutlinelevel only ever grows, ending at the deepest outline level seen.
             If outlinelevel > useroutlinelevel Then useroutlinelevel = outlinelevel
             filtercount = 0
-            ' A Nothing task ends the whole routine, not just this task.
-            If objtask Is Nothing Then Exit Sub
             If InProjectFilter(objtask) Then
                 projectID = GetTaskValue(objtask,
                 projectrefreshvariable, ObjProject, ObjMilestones)
@@ -632,11 +632,11 @@ Module MPCPerformancegraphs
                 ''''In case the page number changed after this operation, update the current page
                 ''''selected in the project afterward.
                 errortext = "newpage"
-                ' CInt rounds to the nearest whole number, ties to even, rather than truncating.
-                ' With 10 lines per page, rows 1–5 give page 1, rows 6–14 give page 2 and rows
-                ' 15–25 give page 3. The page only ever moves forward. A LinesPerPage of 0 makes
+                ' A page is changed only after the previous page is full.
+                ' With 10 lines per page, rows 1–10 give page 1, rows 11–20 give page 2 and rows
+                ' 21–30 give page 3. The page only ever moves forward. A LinesPerPage of 0 makes
                 ' the division infinite, CInt throws, and the catch logs E3.
-                newpage = CInt(currentrow / LinesPerPage) + 1
+                newpage = CInt(Math.Floor((currentrow - 1) / LinesPerPage)) + 1
                 If newpage > currentpage Then
 
                     ObjMilestones.setcurrentpage(newpage)
