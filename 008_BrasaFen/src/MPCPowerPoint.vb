@@ -271,6 +271,7 @@ copymilestopowerfinished:
                                 iNewslide = insertafterslide + i
 
                                 objpptSlide = Nothing
+                                Try
                                 PptCall(Sub() objpptSlide = mippt.Slides.Add(iNewslide, Microsoft.Office.Interop.PowerPoint.PpSlideLayout.ppLayoutBlank), "add slide " & iNewslide)
                                 ' This is counted as soon as the slide exists, so a slide left
                                 ' without a picture by a failed paste is still included in the
@@ -288,12 +289,15 @@ copymilestopowerfinished:
 
                                 If opts.AddNotes Then AddSlideNotes(objpptSlide, scheduleName & " - page " & i & " of " & numpages)
 
+                                Finally
                                 Try
-                                    ' The delete comes only after AddPicture has read the file,
-                                    ' and a failed delete just leaves the temporary file behind.
+                                    ' The delete comes after AddPicture has read the file, or after
+                                    ' adding the slide or picture failed, and a failed delete just
+                                    ' leaves the temporary file behind.
                                     File.Delete(picpath)
                                 Catch ex2 As Exception
 
+                                End Try
                                 End Try
                             Next
 
