@@ -61,6 +61,7 @@ Module MPCRefreshAux
                                 ' fail TaskSelectFlag are skipped unless IAppendAllTasks is 1.
                                 If Len(SelectionFlag) > 3 And Not TaskSelectFlag(task) And (MPCRefreshMain.IAppendAllTasks <> 1) Then GoTo skiptask
                                 xx = GetTaskValue(task, projectrefreshvariable, ObjProject, ObjMilestones)
+                                foundrefreshData = " "
                                 Try 'find the uniqueid anywhere in tagged symbol
                                     foundrefreshData = .finduniqueidinsymbol(xx)
                                 Catch ex As Exception
@@ -280,6 +281,7 @@ skiptask:
                             ' An empty refresh id is replaced by a single space before the symbol
                             ' lookup.
                             If Len(uniqueiD) < 1 Then uniqueiD = " "
+                            str1 = " "
                             Try 'find the uniqueid anywhere in tagged symbol rather than just leftmost
                                 str1 = .finduniqueidinsymbol(uniqueiD)
                             Catch ex As Exception
