@@ -115,8 +115,8 @@ Partial Public Module MPCRefreshMain
 
                     bUsingGetObject = True
                     ' EmployeeSchedule is cleared first so that a failed open cannot reuse the
-                    ' previous file's project. In that case RefreshASingleMilestonesSchedule is
-                    ' still called, with Nothing.
+                    ' previous file's project. In that case the file is skipped, or the run ends
+                    ' on Cancel.
                     EmployeeSchedule = Nothing
                     Try
 
@@ -127,9 +127,13 @@ Partial Public Module MPCRefreshMain
                         'if the GetObjectForNamedFile function cannot open the file, then the file is no longer available on the Microsoft project computer.
                     Catch
                         Logthis2("File listed on refresh file list is missing: " & refreshfilename, ObjMilestones)
-                        ' The answer to this box is not checked, so the loop moves on to the
-                        ' refresh whichever button is pressed.
-                        MsgBox("File listed on refresh file list is missing: " & refreshfilename, MsgBoxStyle.OkCancel)
+                        ' Cancel ends the whole run; OK skips this file and moves on to the next one.
+                        If MsgBox("File listed on refresh file list is missing: " & refreshfilename, MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
+                            CleanupAndEnd2(ObjMilestones)
+                            GoTo finishrefresh
+                        Else
+                            GoTo skiplocalfile
+                        End If
                     End Try
 
                     CommonFunctions.MilesSetStatusMessage("Waiting for Microsoft Project.", "", "", ObjMilestones)
@@ -138,6 +142,7 @@ Partial Public Module MPCRefreshMain
                     Logthis("calling RefreshASingleMilestonesSchedule", "RefreshfromOneorMoreProjectSchedules", ObjMilestones)
                     RefreshASingleMilestonesSchedule(EmployeeSchedule, ObjMilestones)
                     Logthis2(" ", ObjMilestones)
+skiplocalfile:
                 Next fcount
             Else
                 ' the code below opens the project files in each tower schedule.
@@ -356,7 +361,7 @@ skipschedule:
         Catch ex As Exception
 
         End Try
-' This label is reached after a normal finish and after a Cancel in the server loop.
+' This label is reached after a normal finish and after a Cancel in either refresh loop.
 finishrefresh:
 
         Try
