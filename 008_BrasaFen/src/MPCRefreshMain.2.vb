@@ -352,7 +352,7 @@ zswdefault:
             End Try
 
             If minutestring = oldminutestring Then
-                Setsymbolflag(mlstask, nsym, 5, ObjMilestones)
+                If Not bSymbolchanged Then Setsymbolflag(mlstask, nsym, 5, ObjMilestones)
 
             Else
                 ObjMilestones.SetSymbolProperty(mlstask, nsym, "SymbolMinute", minutestring)
@@ -450,6 +450,8 @@ skiptimes:
             ' The tag builder takes no nickname argument, so the nickname must be placed in
             ' nicknamestringfortag before the call.
             nicknamestringfortag = thissymbolnickname ' 2017-06-27
+
+            If bskiprest Then GoTo skiprest
 
             newSymbolTag = GetSymbolTagString(currentuniqueid, currentrefreshdatetype, _
                                               currentsymtxt1, currentsymtxt2, currentsymtxt3, _
