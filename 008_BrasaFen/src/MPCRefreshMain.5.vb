@@ -2,8 +2,8 @@ Partial Public Module MPCRefreshMain
 
     ''' <summary>
     ''' Compares up to three text lines and the note, built from task fields, against the symbol's
-    ''' current values. Any difference rewrites the text, logs the row and raises
-    ''' numberofSymbolTextChanges.
+    ''' current values. Any text difference rewrites the text, logs the row and raises
+    ''' numberofSymbolTextChanges. With notes refreshed, a note difference writes the note.
     ''' </summary>
     Public Sub RefreshOneSymbolText _
 (ByRef mlstask As Integer,
@@ -73,10 +73,10 @@ Partial Public Module MPCRefreshMain
             If symbolnoteindividualtype <> "none" And symbolnoteindividualtype <> "" Then
                 newsymbolnote = GetTaskValue(tsk, symbolnoteindividualtype, ObjProject, ObjMilestones)
                 newsymbolnote = FormatSymbolText(newsymbolnote, symbolnoteindividualtype)
-                ' A changed note only marks the symbol as changed. The note value itself is not
-                ' passed to UpdateOneSymbolText.
-                If newsymbolnote <> oldsymbolnote Then
-                    bthisSymbolTextChanged = True
+                ' A changed note is written here directly when notes are refreshed
+                ' (refreshsymbolnotes 1). The note value itself is not passed to UpdateOneSymbolText.
+                If newsymbolnote <> oldsymbolnote And refreshsymbolnotes <> 0 Then
+                    ObjMilestones.setsymbolproperty(mlstask, nsym, "SymbolNotes", newsymbolnote)
                 End If
             End If
 
