@@ -262,7 +262,9 @@ Partial Public Module MPCRefreshMain
 
 
             Catch ex As Exception
-
+                LocalString = "Pass 1 stopped at task " & CStr(n1) & ": " & ex.Message
+                Logerrormessage(LocalString, "RefreshASingleMilestonesSchedule")
+                WriteOutRefreshRecord(LocalString, Objmilestones)
             End Try
             Logthis("9.6", "refreshasingle", Objmilestones)
             n1 = 0
