@@ -317,6 +317,7 @@ projectversionsuccess:
 
             For nForCounter = 1 To numberoftasksfound
                 ' we start at the first field and work our way down though them
+                nFieldstart = (nForCounter - 1) * 2
                 Try
                     ' The pair is read as task first, then symbol number.
                     nSituation = SmartStringToInt(Int(tempPiece(nFieldstart + 2)), 1) 'number of the symbol
