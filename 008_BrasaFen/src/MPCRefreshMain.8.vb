@@ -61,6 +61,7 @@ Partial Public Module MPCRefreshMain
                     Catch ex As Exception
                         mess = "3"
                         Logerrormessage(mess, "RefreshFoundTasksBaseline")
+                        pos = pos + 2
                         Continue For
                     End Try
 
