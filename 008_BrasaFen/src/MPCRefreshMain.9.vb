@@ -141,9 +141,8 @@ Partial Public Module MPCRefreshMain
                     End If
                     ' Local list entries are read at indexes 0 to numberofrefreshfiles - 1.
                     For X = 0 To numberofrefreshfiles - 1
-                        ' Reset on every pass so that, if GetObject fails, the refresh still runs
-                        ' against the project passed in; the catch below does not skip the
-                        ' iteration.
+                        ' Reset on every pass; if GetObject fails, the catch below skips this file
+                        ' or, on Cancel, ends the run.
                         ObjProjectTemp = ObjProject
                         Writeoutdebugautomationint("8 - file: " & X, ObjMilestones)
                         ProjectFileName = refreshmultifilenames(X)
@@ -166,9 +165,12 @@ Partial Public Module MPCRefreshMain
                             ObjProjectTemp = GetObject(ProjectFileName)
                         Catch ex As Exception
                             MPCWizFns.Logthis2("File listed on refresh file list is missing: " & ProjectFileName, ObjMilestones)
-                            ' The button chosen here is not checked, so Cancel carries on exactly
-                            ' as OK does.
-                            MsgBox("File listed on refresh file list is missing: " & ProjectFileName, MsgBoxStyle.OkCancel)
+                            ' OK skips this file; Cancel ends the whole run.
+                            If MsgBox("File listed on refresh file list is missing: " & ProjectFileName, MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
+                                MPCWizMain.CleanupAndEnd(ObjProject, ObjMilestones)
+                                GoTo TheEnd
+                            End If
+                            Continue For
                         End Try
                         MilesSetStatusMessage("Waiting for Microsoft Project.", "", "", ObjMilestones)
                         ' Gives Microsoft Project time to finish opening the file before the
@@ -242,9 +244,6 @@ Partial Public Module MPCRefreshMain
                             ' Server schedules are closed without saving unless the user chose to
                             ' leave them open.
                             MPCMain.MicrosoftProjectObject.FileCloseEx(MSProject.PjSaveType.pjDoNotSave, False, True)
-                        End If
-                        If iReportInactiveTasks <> 0 Then
-                            ReportMilestonesNotActive(ObjMilestones)
                         End If
                     Next X
                     If iReportInactiveTasks <> 0 Then
