@@ -104,8 +104,8 @@ Partial Module MPCResourceGraphs
                                 colvalue = GetTaskValue(TS, FinishSymbolTextLine1, ObjProject, ObjMilestones)
                                 ObjMilestones.putcell(output, 3, colvalue)
 
-                                If FinishSymbolTextLine1 <> "none" Then
-                                    colvalue = GetTaskValue(TS, FinishSymbolTextLine1, ObjProject, ObjMilestones)
+                                If FinishSymbolTextLine2 <> "none" Then
+                                    colvalue = GetTaskValue(TS, FinishSymbolTextLine2, ObjProject, ObjMilestones)
                                     ObjMilestones.putcell(output, 4, colvalue)
                                 End If
                             End If
@@ -142,6 +142,7 @@ Partial Module MPCResourceGraphs
         Try
             ObjMilestones.setcolumnproperty(13, "SmartColumn", "Values")
 
+            currentrowvar = output
             SetDateHeadingsR(currentrowvar, ObjMilestones)
             ObjMilestones.setcolumnproperty(2, "ColumnHeadingLine1", "WBS")
             ObjMilestones.setcolumnproperty(2, "ColumnHeadingLine2", "")
