@@ -186,8 +186,9 @@ nextassignment:
                 End Try
 nextresource:
             Next ObjResource
-            ' rrow is the row of the last resource heading, not the last row; it is passed by
+            ' rrow is set to the last row written; it is passed by
             ' reference and gets overwritten with the chart's line count.
+            rrow = i
             SetDateHeadingsR(rrow, ObjMilestones)
             ' This message also shows when overallocated resources exist but none of them has
             ' assignments.
