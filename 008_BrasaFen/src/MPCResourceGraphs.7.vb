@@ -198,7 +198,7 @@ Partial Module MPCResourceGraphs
 
                                         If inttaskuidcolumn > 0 Then
 
-                                            .putcell(introwcounter, inttaskuidcolumn, GetWorkString(tempdoublevar, 1, ObjProject, ObjMilestones))
+                                            .putcell(introwcounter, inttaskuidcolumn, counterstr)
 
                                         End If
 
