@@ -177,9 +177,9 @@ continuerow:
                                     bGettingAssignmentData = True
                                     closeelement = GetTaskValue(TS, FinishSymbolTextLine1, ObjProject, ObjMilestones)
                                     tspotmilestones.putcell(currow, 3, closeelement)
-                                    If FinishSymbolTextLine1 <> "none" Then
+                                    If FinishSymbolTextLine2 <> "none" Then
                                         bGettingAssignmentData = True
-                                        closeelement = GetTaskValue(TS, FinishSymbolTextLine1, ObjProject, ObjMilestones)
+                                        closeelement = GetTaskValue(TS, FinishSymbolTextLine2, ObjProject, ObjMilestones)
                                         tspotmilestones.putcell(currow, 4, closeelement)
                                     End If
 
