@@ -567,11 +567,11 @@ skip69:
         Try
             With Objmilestones2
                 symbolsontaskline = SmartStringToInt(.getnumberofsymbolsinline(milesrow), 1)
-                ' Symbols past the seventh are not addressed. The seventh symbol gets the case 7
-                ' settings.
-                If symbolsontaskline > 7 Then symbolsontaskline = 7
+                ' Symbols past the seventh get the case 7 settings.
+                Dim symbolcase As Integer = symbolsontaskline
+                If symbolcase > 7 Then symbolcase = 7
 
-                Select Case symbolsontaskline 'only 7 symbols now instead of the original 12
+                Select Case symbolcase 'only 7 symbols now instead of the original 12
                     Case 1
                         .setsymbolproperty(milesrow, symbolsontaskline, "SymbolType", 1)
                         .setsymbolproperty(milesrow, symbolsontaskline, "SymbolText", symtext, 1)       '1st line (left)
