@@ -84,7 +84,7 @@ Partial Public Module MPCTasks
         ObjMilestones.SetSummaryBarDisplay(2) 'never allow summary bar display here
         ObjMilestones.SetHideBaselineSummaryBar("off")
         totaltasks = 0
-        Dim taskend As Integer = currenttask  '          Punch in end row value
+        Dim taskend As Integer = ObjProject.Tasks.Count  '          Punch in end row value
         currenttask = 0
         Currentsubprojectname = ObjProject.FullName
         Dim ts As Tasks = ObjProject.Tasks
@@ -274,7 +274,7 @@ Cleanup:
         ObjMilestones.SetSummaryBarDisplay(2) 'never allow summary bar display here
         ObjMilestones.SetHideBaselineSummaryBar("off")
         totaltasks = 0
-        Dim taskend As Integer = currenttask  '          Punch in end row value
+        Dim taskend As Integer = tasks.Count  '          Punch in end row value
         currenttask = 0
 
         Currentsubprojectname = ObjProject.FullName
