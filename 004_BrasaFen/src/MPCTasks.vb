@@ -217,6 +217,7 @@ Public Module MPCTasks
                     symbolcount = symbolcount + 1
                 Catch
                     Logerrormessage("E1", "PutOutSingleRowOfCustomSymbology")
+                    symbolcount = MilestonesObject.getnumberofsymbolsinline(taskno) + 1
                 End Try
             Next
             ' Sorting comes after all adds, because the indices used above refer to insertion

@@ -161,14 +161,15 @@ Partial Public Module MPCTasks
                                 Setsymbolflag(taskno, tempSymno, 2, ObjMilestones)
                             End If
 
-                            ' The index advances only after the whole add succeeds. A field
-                            ' skipped for a missing date leaves no gap.
+                            ' The index advances after the whole add succeeds; after a failure it is
+                            ' recounted from the row. A field skipped for a missing date leaves no gap.
                             tempSymno = tempSymno + 1
 
                         Catch ex As Exception
                             ' A failure on one field is logged and the loop goes on to the next
                             ' field.
                             Logerrormessage("E1", "PutOutSingleRowOfCustomSymbology")
+                            tempSymno = .getnumberofsymbolsinline(taskno) + 1
                         End Try
 
                     End If
