@@ -351,12 +351,12 @@ Public Module MPCTasks
             Next
 
 
-            ' Both strings were cleared at the top, so these lookups always run.
-            If StartSymbolNoteString <> "none" Then
+            ' A note field of none is not looked up, and its note stays empty.
+            If StartSymbolNoteField <> "none" Then
                 StartSymbolNoteString = GetTaskValue(tsk, StartSymbolNoteField)
                 StartSymbolNoteString = FormatSymbolText(StartSymbolNoteString, StartSymbolNoteField)
             End If
-            If FinishSymbolNoteString <> "none" Then
+            If FinishSymbolNoteField <> "none" Then
                 FinishSymbolNoteString = GetTaskValue(tsk, FinishSymbolNoteField)
                 FinishSymbolNoteString = FormatSymbolText(FinishSymbolNoteString, FinishSymbolNoteField)
             End If

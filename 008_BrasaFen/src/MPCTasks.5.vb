@@ -99,11 +99,11 @@ Partial Public Module MPCTasks
                 End If
             Next
             'put out notes on the schedule
-            If StartSymbolNoteString <> "none" Then
+            If StartSymbolNoteField <> "none" Then
                 StartSymbolNoteString = GetTaskValue(tsk, (StartSymbolNoteField), ObjProject, ObjMilestones)
                 StartSymbolNoteString = FormatSymbolText(StartSymbolNoteString, StartSymbolNoteField)
             End If
-            If FinishSymbolNoteString <> "none" Then
+            If FinishSymbolNoteField <> "none" Then
                 FinishSymbolNoteString = GetTaskValue(tsk, FinishSymbolNoteField, ObjProject, ObjMilestones)
                 FinishSymbolNoteString = FormatSymbolText(FinishSymbolNoteString, FinishSymbolNoteField)
             End If
