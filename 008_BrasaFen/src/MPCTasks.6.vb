@@ -107,7 +107,6 @@ Partial Public Module MPCTasks
                     Else
                         ObjMilestones.putcell(currenttask, 3, Format(Math.Abs(tsk.SV), "$#,##0.00;($#,##0.00)"))
                     End If
-                    ObjMilestones.putcell(currenttask, 3, Format(tsk.SV, "$#,##0.00;($#,##0.00)"))
                 Catch ex As Exception
                     Logerrormessage("E2", "putoutsingletask")
                     GoTo FinishUp
