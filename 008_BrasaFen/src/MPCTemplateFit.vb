@@ -425,9 +425,10 @@ Public Module MPCTemplateFit
             Next
         Catch ex As Exception
             Logerrormessage("E2 - task walk", "ProfileLiveProject")
+            Return p
         End Try
-        ' These are set even after a failed walk, so kinds not found before the failure are marked
-        ' absent.
+        ' These are set only after a completed walk. A failed walk leaves them unset, so they
+        ' count as present.
         p.Has("links") = anyLinks
         p.Has("critical") = anyCrit
         p.Has("milestones") = anyMile
