@@ -291,7 +291,7 @@ Partial Public Module MPCWizFns
             Case 11 : If pagesizey = 8.5 Then Getpagedimensionsfromsize = "Letter Size(11 by 8.5 in)"
             Case 14 : If pagesizey = 8.5 Then Getpagedimensionsfromsize = "Legal Size(14 by 8.5 in)"
             Case 17 : If pagesizey = 11 Then Getpagedimensionsfromsize = "Ansi B(17 by 11 in)"
-            Case 22 : If pagesizey = 27 Then Getpagedimensionsfromsize = "Ansi C(22 by 27 in)"
+            Case 22 : If pagesizey = 17 Then Getpagedimensionsfromsize = "Ansi C(22 by 27 in)"
             Case 34 : If pagesizey = 22 Then Getpagedimensionsfromsize = "Ansi D(34 by 22 in)"
             Case 44 : If pagesizey = 34 Then Getpagedimensionsfromsize = "Ansi E(44 by 34 in)"
             Case 11.69 : If pagesizey = 8.27 Then Getpagedimensionsfromsize = "A4(29.7 by 21 cm)"
