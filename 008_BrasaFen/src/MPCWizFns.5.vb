@@ -130,7 +130,7 @@ Partial Public Module MPCWizFns
                     ' when there is more than one line.
                     lincount = SmartStringToInt(.getnumberoflines, 1)
                     If lincount > 1 Then
-                        For counter = 1 To lincount
+                        For counter = lincount To 1 Step -1
                             .deletetaskline(counter)
                         Next counter
                     End If
