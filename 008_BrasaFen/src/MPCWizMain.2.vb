@@ -97,7 +97,7 @@ Partial Public Module MPCWizMain
                 If WhichMain <> "customtemplate" Then
                     temp1 = "pagesizex" : tempvalue = "11"
                     temp2 = Getregistrysetting(temp1, tempvalue)
-                    tempvalue = "pagesizey" : temp1 = "11"
+                    tempvalue = "pagesizey" : temp1 = "8.5"
                     temp3 = Getregistrysetting(tempvalue, temp1)
                     ' Stored sizes always use a period as the decimal separator, because the save
                     ' path converts with CStr and swaps any comma for a period. The same swap is
@@ -282,7 +282,7 @@ Partial Public Module MPCWizMain
                     Saveregistrysetting(temp1, temp3)
                 End If
 
-                temp1 = "shrink"
+                temp1 = "reducerows"
                 tempvalue = CStr(iReduceRows)
                 Saveregistrysetting(temp1, tempvalue)
                 tempvalue = "shadetaskrowpercent"
