@@ -401,7 +401,7 @@ Partial Module MPCFormsFns
                 Case "latefinish" : GetFullUpperCaseText = "Late Finish"
                 Case "latestart" : GetFullUpperCaseText = "Late Start"
                 ' The full and the short key share one label.
-                Case "levelindividualassignments", "levelassignments" : GetFullUpperCaseText = "Level Indivitual Assignments"
+                Case "levelindividualassignments", "levelassignments" : GetFullUpperCaseText = "Level Individual Assignments"
                 Case "levelingcansplit" : GetFullUpperCaseText = "Leveling Can Split"
                 Case "levelingdelay" : GetFullUpperCaseText = "Leveling Delay"
                 Case "linkedfields" : GetFullUpperCaseText = "Linked Fields"

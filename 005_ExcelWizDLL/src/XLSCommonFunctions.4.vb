@@ -375,7 +375,7 @@ Partial Public Module XLSCommonFunctions
                 Case "taskid", "id" : GetFullUpperCaseText = "ID"
                 Case "latefinish" : GetFullUpperCaseText = "Late Finish"
                 Case "latestart" : GetFullUpperCaseText = "Late Start"
-                Case "levelindividualassignments", "levelassignments" : GetFullUpperCaseText = "Level Indivitual Assignments"
+                Case "levelindividualassignments", "levelassignments" : GetFullUpperCaseText = "Level Individual Assignments"
                 Case "levelingcansplit" : GetFullUpperCaseText = "Leveling Can Split"
                 Case "levelingdelay" : GetFullUpperCaseText = "Leveling Delay"
                 Case "linkedfields" : GetFullUpperCaseText = "Linked Fields"

@@ -435,7 +435,7 @@ Partial Public Module MPCWizMain
 
                     Case "latefinish" : retval = "Late Finish"
                     Case "latestart" : retval = "Late Start"
-                    Case "levelindividualassignments", "levelassignments" : retval = "Level Indivitual Assignments"
+                    Case "levelindividualassignments", "levelassignments" : retval = "Level Individual Assignments"
                     Case "levelingcansplit" : retval = "Leveling Can Split"
                     Case "levelingdelay" : retval = "Leveling Delay"
                     Case "linkedfields" : retval = "Linked Fields"
