@@ -146,7 +146,7 @@ Partial Public Module MPCXml
                 Case "predecessorlinkuid" : GetTaskValuexml = xmlPredecessorUniqueID(row) ' changed to xmlpredecessoruniqueid in 4.70
                 Case "predecessorlinktype" : GetTaskValuexml = xmlPredecessorLinkType(row) ' changed to xmlpredecessorlinktype in 4.70 01 dec 06
 
-                Case "remainingduration" : GetTaskValuexml = xmlActualDuration(row) - xmlDuration(row)
+                Case "remainingduration" : GetTaskValuexml = xmlDuration(row) - xmlActualDuration(row)
                 Case "resourceinitials" : GetTaskValuexml = xmlResourceInitials(row)
                 Case "resourcenames" : GetTaskValuexml = xmlResourceNames(row)
                 ' The ratio is computed as a Double and converted to text with the current
