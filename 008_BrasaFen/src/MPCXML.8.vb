@@ -87,8 +87,8 @@ Partial Public Module MPCXml
                 ' This first pass only counts the rows the drawing pass will draw, so
                 ' AllocTaskMemory is sized from it. Its name, critical-path and outline filters
                 ' must stay in step with the second pass.
-                For numTasks = 2 To XMLnumberoftasks
-                    If Len(xmlTaskName(numTasks)) >= 2 Then
+                For numTasks = 1 To XMLnumberoftasks - 1
+                    If Len(xmlTaskName(numTasks)) >= 1 Then
                         If CriticalPathChart() = False OrElse XmlRowOnCriticalPath(numTasks) Then
                             If xmlOutlineLevel(numTasks) <= useroutlinelevel Then
                                 currenttask = currenttask + 1
@@ -97,8 +97,8 @@ Partial Public Module MPCXml
                         End If
                     End If
                 Next numTasks
-                ' The global count drops by one here, so the drawing pass below stops one row
-                ' earlier than this counting pass did.
+                ' The global count drops by one here, to the last row read, where the counting
+                ' pass above stopped and the drawing pass below stops.
                 XMLnumberoftasks = XMLnumberoftasks - 1
                 numberoftaskstodo = currenttask
                 AllocTaskMemory(numberoftaskstodo, ObjMilestones)
@@ -116,7 +116,10 @@ Partial Public Module MPCXml
                             If xmlOutlineLevel(numTasks) <= useroutlinelevel Then
                                 ' Cancelling jumps straight to the label, passing over the link
                                 ' output and the final refresh.
-                                If bcanceltasks = True Then GoTo CleanupAndEnd
+                                If bcanceltasks = True Then
+                                    BulkUpdateEnd(ObjMilestones)
+                                    GoTo CleanupAndEnd
+                                End If
                                 totaltasks = totaltasks + 1
                                 currenttask = currenttask + 1
                                 ' These arrays grow one task at a time, always keeping index

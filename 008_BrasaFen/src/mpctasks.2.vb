@@ -260,6 +260,7 @@ PCTExit:
                 If SingleMSTask IsNot Nothing Then
                     Try
                         If Checkforescapekey(ObjProject, ObjMilestones) = True Then
+                            BulkUpdateEnd(ObjMilestones)
                             Exit Sub
                         End If
                         If CriticalPathChart() = True Then
