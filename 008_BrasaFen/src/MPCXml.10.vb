@@ -218,19 +218,19 @@ Partial Public Module MPCXml
             Logerrormessage(message1, "MPCXml")
         End Try
         ' Preserve keeps entries written by earlier calls. The arrays are sized from the
-        ' drawn-task count.
-        ReDim Preserve successor1(MPCWizMain.currenttask + 1)
-        ReDim Preserve successor2(MPCWizMain.currenttask + 1)
-        ReDim Preserve successor3(MPCWizMain.currenttask + 1)
-        ReDim Preserve successor4(MPCWizMain.currenttask + 1)
-        ReDim Preserve successor5(MPCWizMain.currenttask + 1)
-        ReDim Preserve successor1type(MPCWizMain.currenttask + 1)
-        ReDim Preserve successor2type(MPCWizMain.currenttask + 1)
-        ReDim Preserve successor3type(MPCWizMain.currenttask + 1)
-        ReDim Preserve successor4type(MPCWizMain.currenttask + 1)
-        ReDim Preserve successor5type(MPCWizMain.currenttask + 1)
-        ReDim Preserve nsuccessors(MPCWizMain.currenttask + 1)
-        nsuccessors(MPCWizMain.currenttask) = successornumber
+        ' larger of the drawn-task count and the row index.
+        ReDim Preserve successor1(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve successor2(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve successor3(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve successor4(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve successor5(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve successor1type(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve successor2type(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve successor3type(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve successor4type(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve successor5type(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        ReDim Preserve nsuccessors(Math.Max(MPCWizMain.currenttask, tasknumber) + 1)
+        nsuccessors(tasknumber) = successornumber
         Try
             If successornumber > 0 Then
                 successor1(tasknumber) = taskSuccessors(1)
