@@ -72,8 +72,7 @@ Partial Public Module MPCXml
                 If nsuccessors Is Nothing Then Continue For
                 If nsuccessors(i) > 0 Then
                     tasktwo = TargetTaskxml(i, 1, ObjMilestones)
-                    ' Only the first successor treats 0 as no target. Blocks 2 to 5 test for a
-                    ' negative number, so a target of 0 still reaches AddVerticalConnector there.
+                    ' Every successor block treats a target below 1 as no target.
                     If tasktwo < 1 Then Exit Try
                     percentage2 = SmartStringToInt(oglink.getnumberofsymbolsinline(tasktwo), 0)
                     If percentage2 > 0 Then
@@ -101,7 +100,7 @@ Partial Public Module MPCXml
                 If nsuccessors Is Nothing Then Continue For
                 If nsuccessors(i) > 1 Then
                     tasktwo = TargetTaskxml(i, 2, ObjMilestones)
-                    If tasktwo < 0 Then Exit Try
+                    If tasktwo < 1 Then Exit Try
                     percentage2 = SmartStringToInt(oglink.getnumberofsymbolsinline(tasktwo), 1)
                     If percentage2 > 0 Then
 
@@ -126,7 +125,7 @@ Partial Public Module MPCXml
                 If nsuccessors Is Nothing Then Continue For
                 If nsuccessors(i) > 2 Then
                     tasktwo = TargetTaskxml(i, 3, ObjMilestones)
-                    If tasktwo < 0 Then Exit Try
+                    If tasktwo < 1 Then Exit Try
                     percentage2 = SmartStringToInt(oglink.getnumberofsymbolsinline(tasktwo), 1)
                     If percentage2 > 0 Then
 
@@ -149,7 +148,7 @@ Partial Public Module MPCXml
                 If nsuccessors Is Nothing Then Continue For
                 If nsuccessors(i) > 3 Then
                     tasktwo = TargetTaskxml(i, 4, ObjMilestones)
-                    If tasktwo < 0 Then Exit Try
+                    If tasktwo < 1 Then Exit Try
                     percentage2 = SmartStringToInt(oglink.getnumberofsymbolsinline(tasktwo), 1)
                     If percentage2 > 0 Then
 
@@ -172,7 +171,7 @@ Partial Public Module MPCXml
                 If nsuccessors Is Nothing Then Continue For
                 If nsuccessors(i) > 4 Then
                     tasktwo = TargetTaskxml(i, 5, ObjMilestones)
-                    If tasktwo < 0 Then Exit Try
+                    If tasktwo < 1 Then Exit Try
                     percentage2 = SmartStringToInt(oglink.getnumberofsymbolsinline(tasktwo), 1)
                     If percentage2 > 0 Then
 
