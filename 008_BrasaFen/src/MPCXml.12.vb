@@ -146,11 +146,11 @@ Partial Public Module MPCXml
 
                     MPCWizMain.StartSymbolNoteString = "none"
                     MPCWizMain.FinishSymbolNoteString = "none"
-                    If MPCWizMain.StartSymbolNoteString <> "none" Then
+                    If MPCWizMain.StartSymbolNoteField <> "none" Then
                         MPCWizMain.StartSymbolNoteString = GetTaskValuexml(ntask, MPCWizMain.StartSymbolNoteField, ObjMilestones)
                         MPCWizMain.StartSymbolNoteString = MPCWizFns.FormatSymbolText(MPCWizMain.StartSymbolNoteString, MPCWizMain.StartSymbolNoteField)
                     End If
-                    If MPCWizMain.FinishSymbolNoteString <> "none" Then
+                    If MPCWizMain.FinishSymbolNoteField <> "none" Then
                         MPCWizMain.FinishSymbolNoteString = GetTaskValuexml(ntask, MPCWizMain.FinishSymbolNoteField, ObjMilestones)
                         MPCWizMain.FinishSymbolNoteString = MPCWizFns.FormatSymbolText(MPCWizMain.FinishSymbolNoteString, MPCWizMain.FinishSymbolNoteField)
                     End If
