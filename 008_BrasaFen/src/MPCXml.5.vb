@@ -20,7 +20,7 @@ Partial Public Module MPCXml
         Try
             Dim minutesPerDay As Integer = CInt(xmlGlobalMinutesPerDay)
             ' The input is in minutes. For example, 960 / 480 = 2 days.
-            GetXMLdurationfield = indouble / 480 'based on 480 min per day
+            GetXMLdurationfield = indouble / If(minutesPerDay > 0, minutesPerDay, 480) 'based on the configured minutes per day
         Catch ex As Exception
             ' 60 * 8 = 480 minutes per day, so 960 minutes again gives 2 days.
             GetXMLdurationfield = indouble / 60 / 8 'assume 60 minters per hour and 8 hours per day to get days
