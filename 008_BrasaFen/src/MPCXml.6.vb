@@ -102,10 +102,9 @@ Partial Public Module MPCXml
             If MPCWizMain.LinesPerPage < 3 Then
                 MPCWizMain.LinesPerPage = 12
             End If
-            ' CInt rounds to the nearest whole number, with halves going to the even one. With 12
-            ' lines per page, task 6 gives 0.5, which rounds to 0, so page 1. Task 7 gives 0.58,
-            ' which rounds to 1, so page 2.
-            MPCMain.newPage = CInt(MPCWizMain.currenttask / MPCWizMain.LinesPerPage) + 1
+            ' Math.Floor drops the fraction. With 12 lines per page, tasks 6 and 7 give 0.5 and
+            ' 0.58, which both become 0, so page 1. Task 12 gives 1, so page 2.
+            MPCMain.newPage = CInt(Math.Floor(MPCWizMain.currenttask / MPCWizMain.LinesPerPage)) + 1
             ' Because currentpage is raised to the new value, the blank cell in the next row is
             ' written only once for each page boundary.
             If MPCMain.newPage > MPCMain.currentpage Then
@@ -126,7 +125,7 @@ finishtask:
     End Sub
 
     Public Sub PutOutSpecialIndicatorColumnsXML(ByRef ntask As Integer, ByRef taskno As Integer, ByVal ObjMilestones As Object)
-        Dim costover As Boolean = True
+        Dim costover As Boolean = False
         MPCWizMain.FNname = "PutOutSpecialIndicatorColumnsXML"
         Try
             Dim scheduleahead As Boolean
