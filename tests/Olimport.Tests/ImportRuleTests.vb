@@ -124,4 +124,31 @@ Public Class ImportRuleTests
         EnumerateandDisplayTasks(pickedfolder)
         Assert.Equal(expected, ChartLines(True, firstRow + 1))
     End Sub
+
+    ''' <summary>Sibling task subfolders each get their heading at their parent's level; an empty task
+    ''' subfolder gets no heading, but its subfolders are still listed, at its own level.</summary>
+    <Theory>
+    <InlineData(False, "T0:2|A:2|TA:3|B:2|TB:3")>
+    <InlineData(True, "T0:2|C:2|TC:3|F:2|TF:3")>
+    Public Sub SiblingAndEmptyTaskFoldersKeepTheirParentsLevel(ByVal withEmpty As Boolean, ByVal expected As String)
+        h.Folder("Tasks", TestHome.Todo("T0", "20150105", "20150110", 100))
+        If withEmpty Then
+            h.Folder("Tasks/Empty")
+            h.Folder("Tasks/Empty/C", TestHome.Todo("TC", "20150112", "20150115", 100))
+            h.Folder("Tasks/F", TestHome.Todo("TF", "20150116", "20150120", 100))
+        Else
+            h.Folder("Tasks/A", TestHome.Todo("TA", "20150112", "20150115", 100))
+            h.Folder("Tasks/B", TestHome.Todo("TB", "20150116", "20150120", 100))
+        End If
+        PickFolder(1)
+        ScheduleStartDate = #1/1/2015#
+        ScheduleFinishDate = #1/31/2015#
+        CurrentTemplateName = "olbasicganttchart"
+        symboltextfield1 = "Subject"
+        MilestonesRowNumber = 1
+        OutlineLevel = 2
+        justputouttasks(pickedfolder)
+        EnumerateandDisplayTasks(pickedfolder)
+        Assert.Equal(expected, ChartLines(True, 2))
+    End Sub
 End Class
