@@ -151,4 +151,17 @@ Public Class ImportRuleTests
         EnumerateandDisplayTasks(pickedfolder)
         Assert.Equal(expected, ChartLines(True, 2))
     End Sub
+
+    ''' <summary>A folder whose items carry more than a hundred categories gets a labelled row for each.</summary>
+    <Fact>
+    Public Sub PresentationTimelineTakesMoreThanAHundredCategories()
+        h.Folder("Calendar", Enumerable.Range(1, 101).Select(Function(k) TestHome.Appt("Item " & k, "20150112T090000", "20150112T100000", "CATEGORIES:Cat" & k & vbCrLf)).ToArray())
+        PickFolder(1)
+        ScheduleStartDate = #1/1/2015#
+        ScheduleFinishDate = #3/31/2015#
+        CurrentTemplateName = "olpresentationtimeline"
+        MakeACalendarSchedule()
+        Assert.Equal(101, CInt(milestonesobject.getnumberoflines()))
+        Assert.Equal("Cat101:1/12", ChartLines(False, 101))
+    End Sub
 End Class
