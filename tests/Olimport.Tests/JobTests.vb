@@ -103,4 +103,28 @@ Public Class JobTests
             Assert.Equal(expected, String.Join("|", tasks.Cast(Of Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value & ":" & m.Groups(2).Value & "-" & m.Groups(3).Value)))
         End Using
     End Sub
+
+    ''' <summary>The subject column saved on an earlier run is used when none is picked in the window.</summary>
+    <Fact>
+    Public Sub O4_TheSavedSubjectColumnIsKept()
+        Using h As New TestHome()
+            h.Folder("Tasks")
+            h.Folder("Tasks/Project A")
+            Dim chartFile = Path.Combine(h.Home, "export.mlr")
+            File.WriteAllLines(chartFile, {"# chart host stand-in chart" & vbTab & chartFile,
+                "line" & vbTab & "1", "cell" & vbTab & "1" & vbTab & "1" & vbTab & "Design", "cell" & vbTab & "1" & vbTab & "2" & vbTab & "Design work",
+                "symbol" & vbTab & "1" & vbTab & "1", "symbolprop" & vbTab & "1" & vbTab & "1" & vbTab & "Date" & vbTab & "1/5/2015"})
+            h.Settings("Outlookinterfacetype") = "export"
+            h.Settings("olMilestonesFileName") = chartFile
+            h.Settings("iTaskDisplay") = "0"
+            h.Settings("outlookselectedindex") = "1"
+            h.Settings("OutlookExportColumn") = "2"
+            Using run As New ProgramRun(h)
+                run.Click("Tasks  ( Personal Folders )", "Down Down")
+                run.Click("Finish")
+                run.WaitForEnd()
+            End Using
+            Assert.Matches("SUMMARY:Design work\r\n", h.FolderText("Tasks/Project A"))
+        End Using
+    End Sub
 End Class
