@@ -127,4 +127,33 @@ Public Class JobTests
             Assert.Matches("SUMMARY:Design work\r\n", h.FolderText("Tasks/Project A"))
         End Using
     End Sub
+
+    ''' <summary>Mode 2: a symbol linked to a lower-numbered symbol that was already exported alone is
+    ''' exported alone too, not again in a pair.</summary>
+    <Fact>
+    Public Sub O5_ALinkToAnExportedSymbolMakesNoSecondTask()
+        Using h As New TestHome()
+            h.Folder("Tasks")
+            h.Folder("Tasks/Project A")
+            Dim chartFile = Path.Combine(h.Home, "export.mlr")
+            File.WriteAllLines(chartFile, {"# chart host stand-in chart" & vbTab & chartFile,
+                "line" & vbTab & "1", "cell" & vbTab & "1" & vbTab & "1" & vbTab & "Design",
+                "symbol" & vbTab & "1" & vbTab & "1", "symbolprop" & vbTab & "1" & vbTab & "1" & vbTab & "Date" & vbTab & "1/5/2015",
+                "symbolprop" & vbTab & "1" & vbTab & "1" & vbTab & "SymbolText" & vbTab & "Start",
+                "symbol" & vbTab & "1" & vbTab & "2", "symbolprop" & vbTab & "1" & vbTab & "2" & vbTab & "Date" & vbTab & "1/20/2015",
+                "symbolprop" & vbTab & "1" & vbTab & "2" & vbTab & "SymbolText" & vbTab & "End",
+                "symbolprop" & vbTab & "1" & vbTab & "2" & vbTab & "HorizontalConnection" & vbTab & "1"})
+            h.Settings("Outlookinterfacetype") = "export"
+            h.Settings("olMilestonesFileName") = chartFile
+            h.Settings("iTaskDisplay") = "2"
+            h.Settings("outlookselectedindex") = "1"
+            Using run As New ProgramRun(h)
+                run.Click("Tasks  ( Personal Folders )", "Down Down")
+                run.Click("Finish")
+                run.WaitForEnd()
+            End Using
+            Dim tasks = Text.RegularExpressions.Regex.Matches(h.FolderText("Tasks/Project A"), "SUMMARY:(.*?)\r\n.*?DTSTART;VALUE=DATE:(\d+)\r\nDUE;VALUE=DATE:(\d+)", Text.RegularExpressions.RegexOptions.Singleline)
+            Assert.Equal("Design Start:20150105-20150105|Design End:20150120-20150120", String.Join("|", tasks.Cast(Of Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value & ":" & m.Groups(2).Value & "-" & m.Groups(3).Value)))
+        End Using
+    End Sub
 End Class
