@@ -195,4 +195,27 @@ Public Class JobTests
         Assert.Equal("Yes.", XLSTemplateFit.TemplateFitAnswer("earnedvaluedashboard", "BAC", "Actual Cost", "% Complete"))
     End Sub
 
+    <Fact>
+    Public Sub E3_CodedPresentationTimelinePutsEachCodeOnItsOwnLane()
+        Dim folder As String = NewRun()
+        Dim app = OpenExcel(MakeWorkbook(folder))
+        SetSetting("swimcodedtype", "Coded Presentation Timeline")
+        SetSetting("swimgroupcode", "8")    ' the ninth column, Code
+        Call New CommonClass().ShowTheWizard(app)
+        FormXLSMainWindowx.Show() ' as the start shows it: its Load maps the sheet's fields
+        FormXLSMainWindowx.HandleSwim()
+        Click(FormXLSWizardSwimLanex, "BTN_SetUpCodes_Click")
+        Using New Answerer("Yes", "OK")
+            Click(FormXLSCodeDefinitions3x, "BTNGetFromFile_Click")
+        End Using
+        Click(FormXLSCodeDefinitions3x, "WIZOKBUTTON_Click")
+        Using New Answerer("Yes", "close")
+            Click(FormXLSWizardSwimLanex, "BTN_MakeChart_Click")
+        End Using
+        Dim chart As String = SavedCharts(folder).Last()
+        Assert.Equal({"Design", "Build", "Test"}, Records(chart, "cell").Where(Function(r) r(2) = "1").Select(Function(r) r(3)).ToArray())
+        Assert.Equal(3, Records(chart, "symbol", "1").Count)
+        Assert.Equal(2, Records(chart, "symbol", "3").Count)
+    End Sub
+
 End Class
