@@ -218,4 +218,24 @@ Public Class JobTests
         Assert.Equal(2, Records(chart, "symbol", "3").Count)
     End Sub
 
+    <Fact>
+    Public Sub E6_LinkRowsKeepsTheFieldMapTheUserMade()
+        Dim folder As String = NewRun()
+        Dim chart As String = MakeChartFile(folder)
+        Dim app = OpenExcel(MakeWorkbook(folder))
+        SetSetting("refreshmilestonesfilename", chart)
+        SetSetting("LinkToExcelMilestonesRow", "2")
+        ' The user maps the task name to the Status column in the fields dialog, no profile loaded.
+        Call New CommonClass().ShowTheWizard(app)
+        FormXLSMainWindowx.Show()
+        CType(FormXLSMapFields.Instance.Controls.Find("CB_Name", True)(0), ComboBox).SelectedIndex = 8
+        Click(FormXLSMapFields.Instance, "BTNOK_Click")
+        app.ActiveSheet.Range("A5:K6").Select()
+        Using New Answerer("link", "OK")
+            Call New CommonClass().StartLink(app, "linktoexcelrows")
+        End Using
+        Assert.Equal(8, iTaskName)
+        Assert.Equal("Future", SymbolProp(chart, 2, 3, "SymbolText"))
+    End Sub
+
 End Class
