@@ -238,4 +238,22 @@ Public Class JobTests
         Assert.Equal("Future", SymbolProp(chart, 2, 3, "SymbolText"))
     End Sub
 
+    <Fact>
+    Public Sub E2_AnsiCPaperSizeMakesA22By17InchPage()
+        Dim folder As String = NewRun()
+        Dim app = OpenExcel(MakeWorkbook(folder))
+        Call New CommonClass().ShowTheWizard(app)
+        FormXLSMainWindowx.Show() ' as the start shows it: its Load maps the sheet's fields
+        FormXLSMainWindowx.HandleBuiltin()
+        FormXLSWizardLayoutx = New FormXLSWizardLayout
+        FormXLSWizardLayoutx.Show()
+        Dim sizes = CType(FormXLSWizardLayoutx.Controls.Find("CBPaperSizes", True)(0), ComboBox)
+        sizes.SelectedItem = sizes.Items.Cast(Of String)().First(Function(n) n.StartsWith("Ansi C"))
+        Using New Answerer("Yes", "close")
+            Click(FormXLSWizardLayoutx, "WIZFINISHBUTTON_Click")
+        End Using
+        Dim chart As String = SavedCharts(folder).Last()
+        Assert.Equal({"22", "17"}, {Records(chart, "scope", "page", "Width")(0)(3), Records(chart, "scope", "page", "Height")(0)(3)})
+    End Sub
+
 End Class
