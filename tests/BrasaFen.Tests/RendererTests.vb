@@ -201,4 +201,17 @@ Public Class RendererTests
         Assert.Equal("finish", CStr(chart.getlegendproperty(2, "Text")))
     End Sub
 
+    ' Design review and Handover are the plan's only milestones: each gets a row with its finish.
+    <Fact>
+    Public Sub ZeroDurationTasksDrawsOnlyTheMilestones()
+        Dim chart = BuildFromProject("zerodurationtasks", "builtin")
+        Assert.Equal(2, CInt(chart.getnumberoflines()))
+        Assert.Equal("3@2026-02-13", Symbols(chart, 1))
+        Assert.Equal("3@2026-04-24", Symbols(chart, 2))
+        Dim xmlchart = BuildFromXml("zerodurationtasks", "builtin")
+        Assert.Equal(2, CInt(xmlchart.getnumberoflines()))
+        Assert.Equal("3@2026-02-13", Symbols(xmlchart, 1))
+        Assert.Equal("3@2026-04-24", Symbols(xmlchart, 2))
+    End Sub
+
 End Class
