@@ -214,4 +214,16 @@ Public Class RendererTests
         Assert.Equal("3@2026-04-24", Symbols(xmlchart, 2))
     End Sub
 
+    ' Drawings (symbology 4, toolbox row 2) and Handover (symbology 1, toolbox row 3) carry numbers;
+    ' the chart host's reader takes the file's first task as the project summary, so each task keeps
+    ' the line of its place after it: Drawings 2, Handover 7.
+    <Fact>
+    Public Sub CodedOutlinedFromXmlDrawsEveryNumberedTaskOnItsOwnLine()
+        BrasaFen.MPCCodedFunctions.codedsymbolsandbarsSymbology = "number2"
+        BrasaFen.MPCCodedFunctions.codedsymbolsandbarsToolbox = "number3"
+        Dim chart = BuildFromXml("codedoutlined", "coded")
+        Assert.Equal("3@2026-01-19 5@2026-01-19 6@2026-02-06 4@2026-02-13", Symbols(chart, 2))
+        Assert.Equal("6@2026-04-24", Symbols(chart, 7))
+    End Sub
+
 End Class
