@@ -377,4 +377,24 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>J13: a row tagged with its task and the schedule's nickname keeps the nickname in the tag of
+    ''' the cell it fills, so that a later populate from that schedule still takes the row.</summary>
+    <Fact>
+    Public Sub J13_PopulateColumnKeepsTheNicknameOfTheRowTag()
+        Using h As New TestHome()
+            Dim chartfile = Path.Combine(h.Home, "nick.mlr")
+            File.WriteAllLines(chartfile, File.ReadAllLines(h.Data("rows.mlr")).Select(Function(l) If(l.StartsWith("celltag" & vbTab & "1" & vbTab), l & ",bridge", l)))
+            h.Settings("projectinterfacetype") = "populatecolumn"
+            h.Settings("refreshmilestonesfilename") = chartfile
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            h.Settings("populatecolumnnumber") = "2"
+            Using run As New ProgramRun(h)
+                run.Click("finish", closes:=True)
+                run.WaitForEnd()
+            End Using
+            Assert.Equal("Steel", New SavedChart(chartfile).Cells(1)(2))
+            Assert.Contains(String.Join(vbTab, "celltag", "1", "2", "5,bridge"), File.ReadAllLines(chartfile))
+        End Using
+    End Sub
+
 End Class
