@@ -397,4 +397,22 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>J4 from an MS Project XML file: the category Presentation, whose list for a file starts with
+    ''' Presentation Timeline, picks that type and loads its template from the chart host's folder.</summary>
+    <Fact>
+    Public Sub J4_ChartTypesPagePicksThePresentationTypeOfAnXmlFile()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "buildxml"
+            h.Settings("XMLFilename") = h.Data("plan.xml")
+            Using run As New ProgramRun(h)
+                run.Click("Milestone", "Down")
+                run.WaitFor("Presentation Timeline", 240)
+                run.Click("make chart")
+                run.Click("Close", closes:=True)
+                run.WaitForEnd()
+            End Using
+            Assert.Contains(String.Join(vbTab, "scope", "templates", h.Settings("sysfolder") & "msp\\presentationtimeline.mlr", "loaded"), File.ReadAllLines(Path.Combine(h.ChartFolder, "chart1.mlr")))
+        End Using
+    End Sub
+
 End Class
