@@ -415,4 +415,31 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>J11 with baseline symbols: a row's baseline symbols (their toolbox usage "baseline")
+    ''' become its task's baseline start and finish in the new Project schedule.</summary>
+    <Fact>
+    Public Sub J11_ExportGivesEachTaskItsRowsBaselineDates()
+        Using h As New TestHome()
+            Dim chartfile = Path.Combine(h.Home, "baseline.mlr")
+            File.WriteAllLines(chartfile, File.ReadAllLines(h.Data("bridge.mlr")).Concat({
+                "scope" & vbTab & "toolboxsymbol 4" & vbTab & "usage" & vbTab & "baseline",
+                "symbol" & vbTab & "1" & vbTab & "3", "symbolprop" & vbTab & "1" & vbTab & "3" & vbTab & "Date" & vbTab & "02/13/2026",
+                "symbolprop" & vbTab & "1" & vbTab & "3" & vbTab & "SymbolType" & vbTab & "4",
+                "symbol" & vbTab & "1" & vbTab & "4", "symbolprop" & vbTab & "1" & vbTab & "4" & vbTab & "Date" & vbTab & "02/18/2026",
+                "symbolprop" & vbTab & "1" & vbTab & "4" & vbTab & "SymbolType" & vbTab & "4"}))
+            h.Settings("projectinterfacetype") = "export"
+            h.Settings("ExportmilestonesFileName") = chartfile
+            Using run As New ProgramRun(h)
+                run.Click("create schedule", closes:=True)
+                run.WaitForEnd()
+            End Using
+            Dim ns As Xml.Linq.XNamespace = "http://schemas.microsoft.com/project"
+            Dim survey = Xml.Linq.XDocument.Load(Path.Combine(h.Home, "tmp", "MSProject", "Project1.xml")).Root.Element(ns + "Tasks").Elements(ns + "Task").
+                First(Function(t) t.Element(ns + "Name") IsNot Nothing AndAlso t.Element(ns + "Name").Value = "Survey")
+            Dim baseline = survey.Elements(ns + "Baseline").FirstOrDefault(Function(b) b.Element(ns + "Number").Value = "0")
+            Assert.NotNull(baseline)
+            Assert.Equal("2/13 2/18", String.Join(" ", {"Start", "Finish"}.Select(Function(n) CDate(baseline.Element(ns + n).Value).ToString("M/d", Globalization.CultureInfo.InvariantCulture))))
+        End Using
+    End Sub
+
 End Class
