@@ -76,4 +76,22 @@ Public Class RuleTests
         Assert.Equal({"/plans/a.xml", "/plans/b.xml"}, {refreshmultifilenames(0), refreshmultifilenames(1)})
     End Sub
 
+    ''' <summary>GetTaskValue gives finish slack in the same unit as free slack (Project keeps both in
+    ''' minutes): two working days of each read the same.</summary>
+    <Fact>
+    Public Sub GetTaskValueGivesFinishSlackInTheUnitOfTheOtherSlacks()
+        Dim p = OpenPlan()
+        Dim t = TaskNamed(p, "Replace bearings")
+        Dim open = MPCFormsFns.objproject
+        Try
+            MPCFormsFns.objproject = p
+            t.FinishSlack = 960
+            t.FreeSlack = 960
+            Assert.Equal("2 days", GetTaskValue(t, "Free Slack"))
+            Assert.Equal("2 days", GetTaskValue(t, "Finish Slack"))
+        Finally
+            MPCFormsFns.objproject = open
+        End Try
+    End Sub
+
 End Class
