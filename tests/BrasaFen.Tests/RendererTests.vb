@@ -226,4 +226,13 @@ Public Class RendererTests
         Assert.Equal("6@2026-04-24", Symbols(chart, 7))
     End Sub
 
+    ' Erection is the Welder's assignment: column 3 shows the first finish text line, column 4 the second.
+    <Fact>
+    Public Sub WorkVarianceShowsBothFinishTextLinesOnAnAssignmentRow()
+        Dim chart = BuildFromProject("workvariance", "builtin", "FinishSymbolTextLine1=name", "FinishSymbolTextLine2=uniqueid")
+        Dim erection As Integer = LineNamed(chart, "Erection")
+        Assert.Equal("Erection", CStr(chart.getcelltext(erection, 3)))
+        Assert.Equal("7", CStr(chart.getcelltext(erection, 4)))
+    End Sub
+
 End Class
