@@ -138,4 +138,21 @@ Public Class RuleTests
         Assert.Equal("Yes.", MPCTemplateFit.TemplateFitAnswer("a template with no needs", Nothing, Nothing))
         Setting("P6SelectedProjectObjectIds", "")
     End Sub
+
+    ''' <summary>The reduce-rows choice is saved where it is read, so the wizard finds it on its next load.</summary>
+    <Fact>
+    Public Sub ReduceRowsChoiceSurvivesSaveAndLoad()
+        Setting("reducerows", "0")
+        Try
+            MPCWizMain.Getsetregistrysettings(1)
+            MPCWizMain.iReduceRows = 1
+            MPCWizMain.Getsetregistrysettings(2)
+            MPCWizMain.iReduceRows = 0
+            MPCWizMain.Getsetregistrysettings(1)
+            Assert.Equal(1, MPCWizMain.iReduceRows)
+        Finally
+            Setting("reducerows", "0")
+            MPCWizMain.iReduceRows = 0
+        End Try
+    End Sub
 End Class
