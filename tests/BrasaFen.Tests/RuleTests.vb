@@ -155,4 +155,15 @@ Public Class RuleTests
             MPCWizMain.iReduceRows = 0
         End Try
     End Sub
+
+    ''' <summary>Specification lasts 80 hours, ten 480-minute days, with no actual duration recorded.</summary>
+    <Fact>
+    Public Sub XmlRemainingDurationIsTheDurationNotYetDone()
+        Setting("XMLFilename", Path.Combine(DataFolder, "demo_project.xml"))
+        Dim chart As Object = NewChart()
+        Route(True, False)
+        MPCXml.Xmlreadfile(chart)
+        Assert.Equal("Specification", CStr(MPCXml.GetTaskValuexml(2, "name", chart)))
+        Assert.Equal(10.0, CDbl(MPCXml.GetTaskValuexml(2, "remainingduration", chart)))
+    End Sub
 End Class
