@@ -193,7 +193,9 @@ Partial Public Module MPCXml
                             Symboltextline1 = GetTaskValuexml(xmltaskno, "name", ObjMilestones)
                         End If
 
-                        Symboltextline1 = GetTaskValuexml(xmltaskno, FinishSymbolTextLine1, ObjMilestones)
+                        If ptemplatename <> "projectreport" AndAlso WhichMain <> "customtemplate" Then
+                            Symboltextline1 = GetTaskValuexml(xmltaskno, FinishSymbolTextLine1, ObjMilestones)
+                        End If
                         If Not tasksummary = "False" Then GoTo altsummary
 
 altreportstart:
@@ -210,7 +212,9 @@ altreportstart:
                             End If
                         Else
                             tagstring = GetSymbolTagString(projectsref, "finish", FinishSymbolTextLine1, FinishSymbolTextLine2, FinishSymbolTextLine3, "none")
-                            Symboltextline1 = GetTaskValuexml(xmltaskno, FinishSymbolTextLine1, ObjMilestones)
+                            If ptemplatename <> "projectreport" AndAlso WhichMain <> "customtemplate" Then
+                                Symboltextline1 = GetTaskValuexml(xmltaskno, FinishSymbolTextLine1, ObjMilestones)
+                            End If
 
 
                             If SmarterIsDate(tasksstart) Then
@@ -239,6 +243,7 @@ altsummary:
                                 tagstringstart = GetSymbolTagString(projectsref, "Start", FinishSymbolTextLine1, FinishSymbolTextLine2, FinishSymbolTextLine3, "none")
                             Else
                                 Symboltextline1 = tasklink
+                                tagstringstart = GetSymbolTagString(projectsref, "Start", FinishSymbolTextLine1, FinishSymbolTextLine2, FinishSymbolTextLine3, "none")
                             End If
 
                             If SmarterIsDate(tasksfinish) Then
