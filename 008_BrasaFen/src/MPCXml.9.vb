@@ -172,9 +172,9 @@ Partial Public Module MPCXml
                         outlinelevel = xmlOutlineLevel(i)
 
                         If outlinelevel <= useroutlinelevel Then
-                            currenttask = currenttask + 1
                             PollCancel(ObjMilestones)
                             If bcanceltasks Then Exit For
+                            currenttask = currenttask + 1
                             Dim pfinishcode As String = GetTaskValuexml(i, projectrefreshvariable, ObjMilestones)
 
                             PutOutColumnValuesxml(i, currenttask, ObjMilestones)
