@@ -225,18 +225,26 @@ Partial Public Module MPCXml
 		P6Data = P6Data
 		Dim acts As List(Of P6OutlineRow) = BuildP6OutlineRows(P6Data)
 		Dim n As Integer = acts.Count
+		If n > Maxsections - 1 Then
+			n = Maxsections - 1
+		End If
 		Dim earliest As Date = Date.MaxValue
 		Dim latest As Date = Date.MinValue
 
 		For i As Integer = 1 To n
 			Dim ra As P6OutlineRow = acts(i - 1)
-			' Links and baseline dates are cleared per row so a row from an earlier load cannot
-			' keep them. Rows with no date keep whatever xmlStartDate or xmlFinishDate held
-			' before.
+			' Links, start, finish and baseline dates are cleared per row so a row from an
+			' earlier load cannot keep them.
 			P6RowActivity(i) = Nothing
 			P6RowWbs(i) = Nothing
 			xmlBaselineStartDate(i) = Nothing
 			xmlBaselineFinishDate(i) = Nothing
+			xmlStartDate(i) = Nothing
+			xmlstarthour(i) = 0
+			xmlstartminute(i) = 0
+			xmlFinishDate(i) = Nothing
+			xmlFinishHour(i) = 0
+			xmlFinishMinute(i) = 0
 			If ra.IsWbs Then
 				P6RowWbs(i) = ra
 				xmlTaskName(i) = Trim(ra.Wbs.Code & " " & ra.Wbs.Name)
