@@ -335,7 +335,7 @@ Partial Public Module MPCMainXml
         ObjMilestones.setcolumnproperty(11, "fontsize", 9)
         If (WhichMain = "customtemplate") Then
           ObjMilestones.setcolumnproperty(2, "SmartColumn", "none")
-          If useroutlinelevel > 0 Or useroutlinelevel < 20 Then
+          If useroutlinelevel > 0 And useroutlinelevel < 20 Then
             Call ObjMilestones.RollUpTaskLines(useroutlinelevel)
           End If
         End If
@@ -599,7 +599,7 @@ continue_costvariance:
 
         If WhichMain <> "customtemplate" Then GoTo stopdetailedgantt
 
-        If useroutlinelevel > 0 Or useroutlinelevel < 20 Then
+        If useroutlinelevel > 0 And useroutlinelevel < 20 Then
           Call ObjMilestones.RollUpTaskLines(useroutlinelevel)
         End If
 

@@ -606,7 +606,7 @@ Partial Public Module MPCMain
                     If whichmain = "customtemplate" Then
                         'cancel the percent complete column
                         tmpObject.setcolumnproperty(2, "SmartColumn", CType("none", String))
-                        If useroutlinelevel > 0 Or useroutlinelevel < 20 Then
+                        If useroutlinelevel > 0 And useroutlinelevel < 20 Then
                             tmpObject.RollUpTaskLines(useroutlinelevel)
                         End If
                     End If
@@ -617,7 +617,7 @@ Partial Public Module MPCMain
                         ptemplatename = "workremainingvsmoneyremaining"
                     End If
                     PutOutTasks(ObjProject, tmpObject)
-                    If useroutlinelevel > 0 Or useroutlinelevel < 20 Then
+                    If useroutlinelevel > 0 And useroutlinelevel < 20 Then
                         tmpObject.RollUpTaskLines(useroutlinelevel)
                     End If
 
@@ -977,7 +977,7 @@ Partial Public Module MPCMain
                     PutOutTasks(ObjProject, tmpObject)
 
                     If whichmain = "customtemplate" Then
-                        If (useroutlinelevel > 0 Or useroutlinelevel < 20) Then tmpObject.RollUpTaskLines(useroutlinelevel)
+                        If (useroutlinelevel > 0 And useroutlinelevel < 20) Then tmpObject.RollUpTaskLines(useroutlinelevel)
                     End If
 
 
