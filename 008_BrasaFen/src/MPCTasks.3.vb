@@ -136,7 +136,7 @@ Partial Public Module MPCTasks
                 Currentsubprojectname = ParentPath & "\" & Task.Project & ".mpp"
             Catch ex As Exception
                 If Task Is Nothing Then GoTo BlankRow
-                If Not CBool(Task.Parent) And Task.Subproject = "" Then  'master project
+                If Task.Parent Is Nothing And Task.Subproject = "" Then  'master project
 
                 ElseIf Task.Subproject > "" Then  ' subproject
                     Currentsubprojectname = Task.Subproject
@@ -321,7 +321,7 @@ Cleanup:
                     Logerrormessage(errorstring, "PutOutUnstartedTasks")
                 End Try
                 If Task Is Nothing Then GoTo BlankRow
-                If Not CBool(Task.Parent) And Task.Subproject = "" Then  'master project
+                If Task.Parent Is Nothing And Task.Subproject = "" Then  'master project
                 ElseIf Task.Subproject > "" Then  ' subproject
                     Currentsubprojectname = Task.Subproject
                 Else

@@ -126,6 +126,7 @@ Partial Public Module MPCTasks
             ObjMilestones.ResetEscapeKey()
 
             currenttask = 0
+            totaltasks = 0
             Try
                 ' The GoTo lands inside the If body. When critical tasks are shown red, summary
                 ' bars are forced on without reading the registry. Either way
@@ -145,7 +146,6 @@ BorderCheck:
 
                 ObjMilestones.SetHideBaselineSummaryBar("off")
 
-                totaltasks = 0
             Catch ex As Exception
 
             End Try
@@ -219,7 +219,10 @@ SkipThisTask:
                 Next
             Catch scanError As Exception
                 logerrormessage("E1", "PutOutTasks")
-                GoTo PCTExit
+                Try
+                    currenttask = Math.Max(currenttask, objTasks.Count)
+                Catch
+                End Try
                 'UPGRADE_NOTE: Object objTasks may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
             End Try
             If currenttask < 1 Then
@@ -305,7 +308,7 @@ CheckSubproject:
                     If SingleMSTask Is Nothing Then
                         GoTo AddBlankRow
                     End If
-                    If Not CBool(SingleMSTask.Parent) And SingleMSTask.Subproject = "" Then
+                    If SingleMSTask.Parent Is Nothing And SingleMSTask.Subproject = "" Then
                         i = 1
                     ElseIf SingleMSTask.Subproject > "" Then
                         Currentsubprojectname = SingleMSTask.Subproject
