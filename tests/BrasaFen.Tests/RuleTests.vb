@@ -166,4 +166,26 @@ Public Class RuleTests
         Assert.Equal("Specification", CStr(MPCXml.GetTaskValuexml(2, "name", chart)))
         Assert.Equal(10.0, CDbl(MPCXml.GetTaskValuexml(2, "remainingduration", chart)))
     End Sub
+
+    ''' <summary>A second P6 file of 5001 activities in one WBS, the first with a start and no finish: the rows
+    ''' stop at the arrays' end, and row 2 keeps no finish of Specification, row 2 of the first file.</summary>
+    <Fact>
+    Public Sub P6RowsStopAtTheArraysAndKeepNoDateOfAnEarlierFile()
+        Setting("P6SelectedProjectObjectIds", "")
+        Route(True, True)
+        MPCP6Xml.P6Data = MPCP6Xml.ReadP6Xml(P6File)
+        MPCXml.P6ReadIntoArrays(NewChart())
+        Dim big As String = Path.Combine(WorkFolder, "big_p6.xml")
+        Dim acts As New Text.StringBuilder("<Activity><ObjectId>1</ObjectId><Name>Start only</Name><ProjectObjectId>1</ProjectObjectId><WBSObjectId>11</WBSObjectId><StartDate>2026-02-02T08:00:00</StartDate></Activity>")
+        For n As Integer = 2 To 5001
+            acts.Append("<Activity><ObjectId>" & n & "</ObjectId><Name>A" & n & "</Name><ProjectObjectId>1</ProjectObjectId><WBSObjectId>11</WBSObjectId><StartDate>2026-02-02T08:00:00</StartDate><FinishDate>2026-02-13T17:00:00</FinishDate></Activity>")
+        Next
+        File.WriteAllText(big, "<APIBusinessObjects><Project><ObjectId>1</ObjectId><Id>N</Id><Name>North</Name>" &
+            "<WBS><ObjectId>11</ObjectId><ParentObjectId>1</ParentObjectId><Code>N1</Code><Name>Civil</Name></WBS>" & acts.ToString() & "</Project></APIBusinessObjects>")
+        MPCP6Xml.P6Data = MPCP6Xml.ReadP6Xml(big)
+        MPCXml.P6ReadIntoArrays(NewChart())
+        Assert.Equal("Start only", MPCXml.xmlTaskName(2))
+        Assert.Equal(Nothing, MPCXml.xmlFinishDate(2))
+        Assert.Equal(5000, MPCXml.XMLnumberoftasks)
+    End Sub
 End Class
