@@ -235,4 +235,13 @@ Public Class RendererTests
         Assert.Equal("7", CStr(chart.getcelltext(erection, 4)))
     End Sub
 
+    ' With no finish text line chosen, the project report names each task on its finish (Erection, line 6),
+    ' and the start of Build (UID 5, line 4), the only summary the host's reader leaves, is tagged with its own ID.
+    <Fact>
+    Public Sub XmlProjectReportNamesEachTaskAndTagsEachSummaryWithItsOwnId()
+        Dim chart = BuildFromXml("projectreport", "builtin", "FinishSymbolTextLine1=none")
+        Assert.Equal("Erection", CStr(chart.getsymbolproperty(6, 1, "SymbolText")))
+        Assert.StartsWith("5,", CStr(chart.getsymbolproperty(4, 1, "SymbolTag")))
+    End Sub
+
 End Class
