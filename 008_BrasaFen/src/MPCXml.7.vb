@@ -212,9 +212,6 @@ altreportstart:
                             End If
                         Else
                             tagstring = GetSymbolTagString(projectsref, "finish", FinishSymbolTextLine1, FinishSymbolTextLine2, FinishSymbolTextLine3, "none")
-                            If ptemplatename <> "projectreport" AndAlso WhichMain <> "customtemplate" Then
-                                Symboltextline1 = GetTaskValuexml(xmltaskno, FinishSymbolTextLine1, ObjMilestones)
-                            End If
 
 
                             If SmarterIsDate(tasksstart) Then
