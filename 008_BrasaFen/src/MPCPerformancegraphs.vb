@@ -635,8 +635,8 @@ Module MPCPerformancegraphs
                 ' A page is changed only after the previous page is full.
                 ' With 10 lines per page, rows 1–10 give page 1, rows 11–20 give page 2 and rows
                 ' 21–30 give page 3. The page only ever moves forward. A LinesPerPage of 0 makes
-                ' the division infinite, CInt throws, and the catch logs E3.
-                newpage = CInt(Math.Floor((currentrow - 1) / LinesPerPage)) + 1
+                ' the integer division throw, and the catch logs E3.
+                newpage = (currentrow - 1) \ LinesPerPage + 1
                 If newpage > currentpage Then
 
                     ObjMilestones.setcurrentpage(newpage)
