@@ -1,7 +1,7 @@
 // Stand-in for the Java annotation interfaces that the attribute classes of 002 implement, with the
 // accessors those files implement and the enum classes their members return.
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     public interface JacksonAnnotation { }
 

@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonPropertyOrder; the string array holds property names in the order they
     /// are listed.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonPropertyOrder" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonPropertyOrder" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Constructor | AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonPropertyOrder", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonPropertyOrder", Modifiers.Final)]
     public sealed class JsonPropertyOrderAttribute : ikvm.@internal.AnnotationAttributeBase, JsonPropertyOrder
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -25,7 +25,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonPropertyOrderAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonPropertyOrder>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonPropertyOrder>.Value)
         {
         }
         
@@ -38,12 +38,12 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        string[] com.renrerix.jackson.annotation.JsonPropertyOrder.value()
+        string[] com.fasterxml.jackson.annotation.JsonPropertyOrder.value()
         {
             return (string[])this.getValue("value");
         }
 
-        bool com.renrerix.jackson.annotation.JsonPropertyOrder.alphabetic()
+        bool com.fasterxml.jackson.annotation.JsonPropertyOrder.alphabetic()
         {
             // Read as a primitive bool through getBooleanValue.
             return this.getBooleanValue("alphabetic");

@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonIgnoreType for types; the bool argument explicitly sets whether the
     /// type is ignored.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonIgnoreType" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonIgnoreType" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Interface | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonIgnoreType", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonIgnoreType", Modifiers.Final)]
     public sealed class JsonIgnoreTypeAttribute : ikvm.@internal.AnnotationAttributeBase, JsonIgnoreType
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -25,7 +25,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonIgnoreTypeAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonIgnoreType>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonIgnoreType>.Value)
         {
         }
         
@@ -36,7 +36,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        bool com.renrerix.jackson.annotation.JsonIgnoreType.value()
+        bool com.fasterxml.jackson.annotation.JsonIgnoreType.value()
         {
             // Returns the stored flag as a primitive bool.
             return this.getBooleanValue("value");

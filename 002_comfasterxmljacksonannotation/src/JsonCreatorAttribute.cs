@@ -5,15 +5,15 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonCreator for constructors and factory methods; it has one member, mode.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonCreator" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonCreator" })]
     [AttributeUsage(AttributeTargets.Constructor | AttributeTargets.Method | AttributeTargets.Interface)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonCreator", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonCreator", Modifiers.Final)]
     public sealed class JsonCreatorAttribute : ikvm.@internal.AnnotationAttributeBase, JsonCreator
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -24,11 +24,11 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonCreatorAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonCreator>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonCreator>.Value)
         {
         }
 
-        JsonCreator.Mode com.renrerix.jackson.annotation.JsonCreator.mode()
+        JsonCreator.Mode com.fasterxml.jackson.annotation.JsonCreator.mode()
         {
             return (JsonCreator.Mode)this.getValue("mode");
         }

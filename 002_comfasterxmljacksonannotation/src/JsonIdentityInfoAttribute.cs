@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonIdentityInfo; the private parameterless constructor makes a generator
     /// type required.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonIdentityInfo" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonIdentityInfo" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface | AttributeTargets.Parameter | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonIdentityInfo", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonIdentityInfo", Modifiers.Final)]
     public sealed class JsonIdentityInfoAttribute : ikvm.@internal.AnnotationAttributeBase, JsonIdentityInfo
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -26,7 +26,7 @@ namespace com.renrerix.jackson.annotation
         
         // Private so that every instance is given a generator through the public constructor.
         private JsonIdentityInfoAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonIdentityInfo>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonIdentityInfo>.Value)
         {
         }
         
@@ -39,7 +39,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("generator", generator);
         }
 
-        string com.renrerix.jackson.annotation.JsonIdentityInfo.property()
+        string com.fasterxml.jackson.annotation.JsonIdentityInfo.property()
         {
             return (string)this.getValue("property");
         }
@@ -59,12 +59,12 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        java.lang.Class com.renrerix.jackson.annotation.JsonIdentityInfo.generator()
+        java.lang.Class com.fasterxml.jackson.annotation.JsonIdentityInfo.generator()
         {
             return (java.lang.Class)this.getValue("generator");
         }
 
-        java.lang.Class com.renrerix.jackson.annotation.JsonIdentityInfo.resolver()
+        java.lang.Class com.fasterxml.jackson.annotation.JsonIdentityInfo.resolver()
         {
             return (java.lang.Class)this.getValue("resolver");
         }
@@ -86,7 +86,7 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        java.lang.Class com.renrerix.jackson.annotation.JsonIdentityInfo.scope()
+        java.lang.Class com.fasterxml.jackson.annotation.JsonIdentityInfo.scope()
         {
             return (java.lang.Class)this.getValue("scope");
         }

@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonIgnore; the bool constructor sets the value explicitly, while the
     /// parameterless one keeps the default.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonIgnore" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonIgnore" })]
     [AttributeUsage(AttributeTargets.Constructor | AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonIgnore", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonIgnore", Modifiers.Final)]
     public sealed class JsonIgnoreAttribute : ikvm.@internal.AnnotationAttributeBase, JsonIgnore
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -25,7 +25,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonIgnoreAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonIgnore>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonIgnore>.Value)
         {
         }
         
@@ -36,7 +36,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        bool com.renrerix.jackson.annotation.JsonIgnore.value()
+        bool com.fasterxml.jackson.annotation.JsonIgnore.value()
         {
             // Read as a primitive bool, so no null is ever returned.
             return this.getBooleanValue("value");

@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonFormat; every member has a Java accessor and a hidden .NET property
     /// over the same stored key.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonFormat" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonFormat" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface | AttributeTargets.Parameter | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonFormat", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonFormat", Modifiers.Final)]
     public sealed class JsonFormatAttribute : ikvm.@internal.AnnotationAttributeBase, JsonFormat
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -25,11 +25,11 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonFormatAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonFormat>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonFormat>.Value)
         {
         }
 
-        string com.renrerix.jackson.annotation.JsonFormat.pattern()
+        string com.fasterxml.jackson.annotation.JsonFormat.pattern()
         {
             return (string)this.getValue("pattern");
         }
@@ -49,7 +49,7 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        JsonFormat.Shape com.renrerix.jackson.annotation.JsonFormat.shape()
+        JsonFormat.Shape com.fasterxml.jackson.annotation.JsonFormat.shape()
         {
             // The stored object must be a Java Shape instance; the cast fails if it was stored as
             // anything else.
@@ -74,7 +74,7 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        string com.renrerix.jackson.annotation.JsonFormat.locale()
+        string com.fasterxml.jackson.annotation.JsonFormat.locale()
         {
             return (string)this.getValue("locale");
         }
@@ -94,7 +94,7 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        string com.renrerix.jackson.annotation.JsonFormat.timezone()
+        string com.fasterxml.jackson.annotation.JsonFormat.timezone()
         {
             return (string)this.getValue("timezone");
         }
@@ -114,7 +114,7 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        OptBoolean com.renrerix.jackson.annotation.JsonFormat.lenient()
+        OptBoolean com.fasterxml.jackson.annotation.JsonFormat.lenient()
         {
             return (OptBoolean)this.getValue("lenient");
         }
@@ -136,7 +136,7 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        int com.renrerix.jackson.annotation.JsonFormat.radix()
+        int com.fasterxml.jackson.annotation.JsonFormat.radix()
         {
             // Read through getIntValue because the stored value is an int rather than an object
             // reference.
@@ -158,7 +158,7 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        JsonFormat.Feature[] com.renrerix.jackson.annotation.JsonFormat.with()
+        JsonFormat.Feature[] com.fasterxml.jackson.annotation.JsonFormat.with()
         {
             return (JsonFormat.Feature[])this.getValue("with");
         }
@@ -180,7 +180,7 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        JsonFormat.Feature[] com.renrerix.jackson.annotation.JsonFormat.without()
+        JsonFormat.Feature[] com.fasterxml.jackson.annotation.JsonFormat.without()
         {
             return (JsonFormat.Feature[])this.getValue("without");
         }

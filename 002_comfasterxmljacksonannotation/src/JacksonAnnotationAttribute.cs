@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Marker attribute with no members; it is allowed on interfaces only, so it tags other
     /// annotation types rather than user members.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JacksonAnnotation" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JacksonAnnotation" })]
     [AttributeUsage(AttributeTargets.Interface)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJacksonAnnotation", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJacksonAnnotation", Modifiers.Final)]
     public sealed class JacksonAnnotationAttribute : ikvm.@internal.AnnotationAttributeBase, JacksonAnnotation
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -25,7 +25,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JacksonAnnotationAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JacksonAnnotation>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JacksonAnnotation>.Value)
         {
         }
     }

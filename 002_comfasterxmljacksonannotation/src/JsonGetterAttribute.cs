@@ -5,15 +5,15 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonGetter for methods, carrying an optional property name as its value.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonGetter" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonGetter" })]
     [AttributeUsage(AttributeTargets.Method | AttributeTargets.Interface)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonGetter", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonGetter", Modifiers.Final)]
     public sealed class JsonGetterAttribute : ikvm.@internal.AnnotationAttributeBase, JsonGetter
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -24,7 +24,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonGetterAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonGetter>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonGetter>.Value)
         {
         }
         
@@ -36,7 +36,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        string com.renrerix.jackson.annotation.JsonGetter.value()
+        string com.fasterxml.jackson.annotation.JsonGetter.value()
         {
             return (string)this.getValue("value");
         }

@@ -5,15 +5,15 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonRawValue on methods and fields, carrying one bool value.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonRawValue" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonRawValue" })]
     [AttributeUsage(AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonRawValue", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonRawValue", Modifiers.Final)]
     public sealed class JsonRawValueAttribute : ikvm.@internal.AnnotationAttributeBase, JsonRawValue
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -24,7 +24,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonRawValueAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonRawValue>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonRawValue>.Value)
         {
         }
         
@@ -35,7 +35,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        bool com.renrerix.jackson.annotation.JsonRawValue.value()
+        bool com.fasterxml.jackson.annotation.JsonRawValue.value()
         {
             // Returned as a primitive bool from the stored value.
             return this.getBooleanValue("value");

@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonApplyView; the private parameterless constructor makes a view type
     /// required.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonApplyView" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonApplyView" })]
     [AttributeUsage(AttributeTargets.Constructor | AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonApplyView", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonApplyView", Modifiers.Final)]
     public sealed class JsonApplyViewAttribute : ikvm.@internal.AnnotationAttributeBase, JsonApplyView
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -25,7 +25,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         private JsonApplyViewAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonApplyView>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonApplyView>.Value)
         {
         }
         
@@ -37,7 +37,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        java.lang.Class com.renrerix.jackson.annotation.JsonApplyView.value()
+        java.lang.Class com.fasterxml.jackson.annotation.JsonApplyView.value()
         {
             return (java.lang.Class)this.getValue("value");
         }

@@ -5,15 +5,15 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonIdentityReference, which exposes only the alwaysAsId flag.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonIdentityReference" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonIdentityReference" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface | AttributeTargets.Parameter | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonIdentityReference", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonIdentityReference", Modifiers.Final)]
     public sealed class JsonIdentityReferenceAttribute : ikvm.@internal.AnnotationAttributeBase, JsonIdentityReference
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -24,11 +24,11 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonIdentityReferenceAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonIdentityReference>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonIdentityReference>.Value)
         {
         }
 
-        bool com.renrerix.jackson.annotation.JsonIdentityReference.alwaysAsId()
+        bool com.fasterxml.jackson.annotation.JsonIdentityReference.alwaysAsId()
         {
             // Read as a primitive bool from the stored value.
             return this.getBooleanValue("alwaysAsId");

@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonFilter; the private parameterless constructor makes a filter id
     /// required.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonFilter" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonFilter" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface | AttributeTargets.Parameter | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonFilter", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonFilter", Modifiers.Final)]
     public sealed class JsonFilterAttribute : ikvm.@internal.AnnotationAttributeBase, JsonFilter
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -26,7 +26,7 @@ namespace com.renrerix.jackson.annotation
         
         // Private so that every filter attribute is given its id string.
         private JsonFilterAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonFilter>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonFilter>.Value)
         {
         }
         
@@ -37,7 +37,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        string com.renrerix.jackson.annotation.JsonFilter.value()
+        string com.fasterxml.jackson.annotation.JsonFilter.value()
         {
             return (string)this.getValue("value");
         }

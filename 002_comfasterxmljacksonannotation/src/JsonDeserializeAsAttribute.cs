@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of the JsonDeserializeAs annotation; Java code reads it through the
     /// implemented interface, .NET code sets it through the constructor and properties.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonDeserializeAs" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonDeserializeAs" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface | AttributeTargets.Parameter | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonDeserializeAs", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonDeserializeAs", Modifiers.Final)]
     public sealed class JsonDeserializeAsAttribute : ikvm.@internal.AnnotationAttributeBase, JsonDeserializeAs
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -27,7 +27,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonDeserializeAsAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonDeserializeAs>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonDeserializeAs>.Value)
         {
         }
         
@@ -40,12 +40,12 @@ namespace com.renrerix.jackson.annotation
 
         // Returns the stored value as a Java class; the cast fails if a member was stored as
         // anything else.
-        java.lang.Class com.renrerix.jackson.annotation.JsonDeserializeAs.value()
+        java.lang.Class com.fasterxml.jackson.annotation.JsonDeserializeAs.value()
         {
             return (java.lang.Class)this.getValue("value");
         }
 
-        java.lang.Class com.renrerix.jackson.annotation.JsonDeserializeAs.content()
+        java.lang.Class com.fasterxml.jackson.annotation.JsonDeserializeAs.content()
         {
             return (java.lang.Class)this.getValue("content");
         }
@@ -67,7 +67,7 @@ namespace com.renrerix.jackson.annotation
             }
         }
 
-        java.lang.Class com.renrerix.jackson.annotation.JsonDeserializeAs.keys()
+        java.lang.Class com.fasterxml.jackson.annotation.JsonDeserializeAs.keys()
         {
             return (java.lang.Class)this.getValue("keys");
         }

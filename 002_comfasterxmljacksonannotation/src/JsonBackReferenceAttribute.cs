@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonBackReference on methods and fields; the string value names the
     /// reference.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonBackReference" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonBackReference" })]
     [AttributeUsage(AttributeTargets.Method | AttributeTargets.Field | AttributeTargets.Interface)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonBackReference", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonBackReference", Modifiers.Final)]
     public sealed class JsonBackReferenceAttribute : ikvm.@internal.AnnotationAttributeBase, JsonBackReference
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -25,7 +25,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonBackReferenceAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonBackReference>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonBackReference>.Value)
         {
         }
         
@@ -37,7 +37,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        string com.renrerix.jackson.annotation.JsonBackReference.value()
+        string com.fasterxml.jackson.annotation.JsonBackReference.value()
         {
             return (string)this.getValue("value");
         }

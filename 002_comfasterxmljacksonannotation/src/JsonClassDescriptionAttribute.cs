@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonClassDescription, limited to type targets, carrying a single string
     /// value.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonClassDescription" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonClassDescription" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Interface | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonClassDescription", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonClassDescription", Modifiers.Final)]
     public sealed class JsonClassDescriptionAttribute : ikvm.@internal.AnnotationAttributeBase, JsonClassDescription
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -25,7 +25,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonClassDescriptionAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonClassDescription>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonClassDescription>.Value)
         {
         }
         
@@ -38,7 +38,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        string com.renrerix.jackson.annotation.JsonClassDescription.value()
+        string com.fasterxml.jackson.annotation.JsonClassDescription.value()
         {
             return (string)this.getValue("value");
         }

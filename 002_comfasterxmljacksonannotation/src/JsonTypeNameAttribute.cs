@@ -5,15 +5,15 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonTypeName for types, carrying one string value.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonTypeName" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonTypeName" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Interface | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonTypeName", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonTypeName", Modifiers.Final)]
     public sealed class JsonTypeNameAttribute : ikvm.@internal.AnnotationAttributeBase, JsonTypeName
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -24,7 +24,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         public JsonTypeNameAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonTypeName>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonTypeName>.Value)
         {
         }
         
@@ -36,7 +36,7 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        string com.renrerix.jackson.annotation.JsonTypeName.value()
+        string com.fasterxml.jackson.annotation.JsonTypeName.value()
         {
             return (string)this.getValue("value");
         }

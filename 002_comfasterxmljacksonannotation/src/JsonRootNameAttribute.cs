@@ -5,16 +5,16 @@ using IKVM.Runtime;
 
 #pragma warning disable 1591
 
-namespace com.renrerix.jackson.annotation
+namespace com.fasterxml.jackson.annotation
 {
     /// <summary>
     /// Attribute form of JsonRootName; the private parameterless constructor makes the root name
     /// required.
     /// </summary>
-    [Implements(new string[] { "com.renrerix.jackson.annotation.JsonRootName" })]
+    [Implements(new string[] { "com.fasterxml.jackson.annotation.JsonRootName" })]
     [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct | AttributeTargets.Enum | AttributeTargets.Interface | AttributeTargets.Delegate)]
     [Modifiers(Modifiers.Final)]
-    [InnerClass("com.renrerix.jackson.annotation.$ProxyJsonRootName", Modifiers.Final)]
+    [InnerClass("com.fasterxml.jackson.annotation.$ProxyJsonRootName", Modifiers.Final)]
     public sealed class JsonRootNameAttribute : ikvm.@internal.AnnotationAttributeBase, JsonRootName
     {
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -25,7 +25,7 @@ namespace com.renrerix.jackson.annotation
         }
         
         private JsonRootNameAttribute()
-            : base(ClassLiteral<com.renrerix.jackson.annotation.JsonRootName>.Value)
+            : base(ClassLiteral<com.fasterxml.jackson.annotation.JsonRootName>.Value)
         {
         }
         
@@ -36,12 +36,12 @@ namespace com.renrerix.jackson.annotation
             base.setValue("value", value);
         }
 
-        string com.renrerix.jackson.annotation.JsonRootName.value()
+        string com.fasterxml.jackson.annotation.JsonRootName.value()
         {
             return (string)this.getValue("value");
         }
 
-        string com.renrerix.jackson.annotation.JsonRootName.@namespace()
+        string com.fasterxml.jackson.annotation.JsonRootName.@namespace()
         {
             // The Java member is called "namespace", which is why the C# member name is escaped
             // with @.
