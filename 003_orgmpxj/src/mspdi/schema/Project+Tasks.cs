@@ -5,7 +5,7 @@ using java.math;
 using java.time;
 using java.util;
 
-namespace org.selvavex.mspdi.schema
+namespace org.mpxj.mspdi.schema
 {
     public partial class Project : java.lang.Object
     {
