@@ -19,7 +19,6 @@ internal static class Program
         catch (Exception exception1)
         {
             ProjectData.SetProjectError(exception1);
-            Exception exception = exception1;
             // Shows the description of the error just registered by SetProjectError.
             Interaction.MsgBox(Information.Err().Description, MsgBoxStyle.OkOnly, null);
             ProjectData.ClearProjectError();
@@ -53,7 +52,6 @@ internal static class Program
             // throws, so xerOut and xerProjId stay 0 and the PMXML path runs with no project
             // filter.
             ProjectData.SetProjectError(exception1);
-            Exception exception = exception1;
             ProjectData.ClearProjectError();
         }
 
