@@ -190,7 +190,7 @@ Partial Public Module MPCAltezo
             ' Font size is set in its own Try so that failing here does not mark the whole set of
             ' defaults as failed.
             Try
-                mNote.SetScheduleSymbolNoteDefault("ScheduleNoteFontSize", 6)
+                mNote.SetScheduleSymbolNoteDefault("ScheduleNoteFontSize", NoteFontSize)
             Catch
             End Try
 
@@ -217,7 +217,7 @@ Partial Public Module MPCAltezo
 
 	Public Sub SetNoteFontSize(ByVal ObjMilestones As Object, ByVal row As Integer, ByVal symbolno As Integer)
 		Try
-			ObjMilestones.setsymbolproperty(row, symbolno, "SymbolNoteFontSize", 6)
+			ObjMilestones.setsymbolproperty(row, symbolno, "SymbolNoteFontSize", NoteFontSize)
 		Catch ex As Exception
 		End Try
 	End Sub

@@ -90,9 +90,9 @@ Partial Public Module MPCXml
         If CriticalColoringSuppressed() = True Then Exit Sub
         Try
             With ObjMilestones
-                .SetToolboxVerticalConnectorProperty(7, "Type", 1)
-                .SetToolboxVerticalConnectorProperty(7, "LinePattern", 8)
-                .SetToolboxVerticalConnectorProperty(7, "Color", RGB(255, 0, 0))
+                .SetToolboxVerticalConnectorProperty(XmlCriticalConnector, "Type", 1)
+                .SetToolboxVerticalConnectorProperty(XmlCriticalConnector, "LinePattern", 8)
+                .SetToolboxVerticalConnectorProperty(XmlCriticalConnector, "Color", RGB(255, 0, 0))
             End With
         Catch ex As Exception
             logerrormessage("E1", "SetUpCriticalConnectorXML")
