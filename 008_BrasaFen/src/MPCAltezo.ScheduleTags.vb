@@ -400,13 +400,13 @@ RecountValueSets:
                 If ganttoptionalSymbolText(item) = Nothing Then
                     strings(iSetIFvariable) = "none"
                 Else
-                    strings(iSetIFvariable) = CStr(ganttoptionalSymbolText(item))
+                    strings(iSetIFvariable) = ganttoptionalSymbolText(item)
                 End If
                 iSetIFvariable = iSetIFvariable + 1
                 If ganttoptionalsymbolsField(item) = Nothing Then
                     strings(iSetIFvariable) = "none"
                 Else
-                    strings(iSetIFvariable) = CStr(ganttoptionalsymbolsField(item))
+                    strings(iSetIFvariable) = ganttoptionalsymbolsField(item)
                 End If
 
 
@@ -500,34 +500,34 @@ RecountValueSets:
             iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(iAddProjectSummaryBars)
             For icost = 1 To 15
                 iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedcolor(icost))
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedcode(icost))
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedtitle(icost))
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedcode(icost)
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedtitle(icost)
             Next icost
             For icost = 1 To 15
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedsymbology(icost))
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedsymbology(icost)
             Next icost
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(ganttoptionalsymbolsdatestatusfield)
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(ganttoptionalsymbolsnumericstatusfield)
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedsymbolsandbarsStatusField)
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedsymbolsandbarsRowNumber)
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedsymbolsandbarsSymbology)
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedsymbolsandbarsToolbox)
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = ganttoptionalsymbolsdatestatusfield
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = ganttoptionalsymbolsnumericstatusfield
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedsymbolsandbarsStatusField
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedsymbolsandbarsRowNumber
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedsymbolsandbarsSymbology
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedsymbolsandbarsToolbox
             iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(setpercentcompleteforindividualbars)
 
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(StartSymbolTextLine2)
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(StartSymbolTextLine3)
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = StartSymbolTextLine2
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = StartSymbolTextLine3
 
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(FinishSymbolTextLine2)
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(FinishSymbolTextLine3)
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = FinishSymbolTextLine2
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = FinishSymbolTextLine3
             iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(iShowNotesOnSchedule)
 
             For i = 1 To 7
                 iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCSymShape(i))
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCDateField(i))
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCSymText1(i))
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCSymText2(i))
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCSymText3(i))
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCSymbolNote(i))
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CCDateField(i)
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CCSymText1(i)
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CCSymText2(i)
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CCSymText3(i)
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CCSymbolNote(i)
                 iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCBarType(i))
                 iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCLevel(i))
                 iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCPercentComplete(i))
@@ -535,16 +535,16 @@ RecountValueSets:
             For i = 1 To 7
                 iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CCSymShowNote(i))
             Next i
-            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CodeFieldforDynamicRollup)
+            iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CodeFieldforDynamicRollup
             iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(CompareCodeLength)
 
             For i = 16 To 30
                 iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedcolor(i))
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedcode(i))
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedtitle(i))
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedcode(i)
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedtitle(i)
             Next i
             For i = 16 To 30
-                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = CStr(codedsymbology(i))
+                iSetIFvariable = iSetIFvariable + 1 : strings(iSetIFvariable) = codedsymbology(i)
             Next i
 
             ' This is the last field, written as "iconfield=" plus the value and passed through

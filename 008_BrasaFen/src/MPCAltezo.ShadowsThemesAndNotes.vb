@@ -131,7 +131,7 @@ Partial Public Module MPCAltezo
             refreshstatusform("Allocating memory, ESC to cancel", ObjMilestones)
             obj.SetMaxAllocatedTask(numberoftasks)
 
-            Waitloop(CInt(2))
+            Waitloop(2)
             obj.PutCell(numberoftasks, 15," . ")
 
             obj.setcurrentpage(1)

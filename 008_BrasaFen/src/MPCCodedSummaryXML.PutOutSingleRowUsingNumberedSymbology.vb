@@ -233,7 +233,7 @@ Partial Public Module MPCCodedSummaryXML
                     Case Is = 1
                         'Milestone only (no bar) from finish
 
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
                         AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, FinishSymbolNoteString)
@@ -248,7 +248,7 @@ Partial Public Module MPCCodedSummaryXML
                     Case Is = 2
                         'Milestone only (no bar) from start
 
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, 0, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, 0, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -262,7 +262,7 @@ Partial Public Module MPCCodedSummaryXML
                     ' 100PercentNeededToFillMilestones flag.
                     Case Is = 3
                         'Milestones from start and finish
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, 0, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, 0, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -274,7 +274,7 @@ Partial Public Module MPCCodedSummaryXML
                         'remember that startpercent and finish percent are actually the same thing.
 
 
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -287,7 +287,7 @@ Partial Public Module MPCCodedSummaryXML
 
                     Case Is = 4
                         'Bar from start and milestone from finish
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, 0, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, 0, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -300,7 +300,7 @@ Partial Public Module MPCCodedSummaryXML
 
                         ' The start added above is +1, so this finish is +2. The optional
                         ' baselines that follow are +3 and +4.
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -312,14 +312,14 @@ Partial Public Module MPCCodedSummaryXML
                         If SmarterIsDate(xmlBaselineStartDate(ntask)) = True Then
 
                             'Got a baseline start
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineStartDate(ntask))), Colstart + 2, Toolbox_Row + 1, 0, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineStartDate(ntask)), Colstart + 2, Toolbox_Row + 1, 0, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
                             ' The baseline start is +3, shown complete, on the next toolbox
                             ' row's column pair. Both baselines depend only on the baseline
                             ' start date being present.
                             .setsymbolproperty(absoluterow, nmilesonrow + 3, "Percent1Override", 100)
                             'baselines are shown as 100% complete
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineFinishDate(ntask))), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineFinishDate(ntask)), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
 
                             ' The baseline finish is +4 and is also shown complete. It has no
                             ' note attached.
@@ -333,7 +333,7 @@ Partial Public Module MPCCodedSummaryXML
                     Case Is = 5
                         'Bar from start and milestone from finish
                         'put a start milestone on the date and the task milestones
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -348,7 +348,7 @@ Partial Public Module MPCCodedSummaryXML
 
 
                         'Add the finish milestone
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -364,13 +364,13 @@ Partial Public Module MPCCodedSummaryXML
                             ' Nothing is drawn without a baseline start date. The baseline
                             ' start at +1 is linked to the baseline finish at +2. Both show
                             ' 100 whatever the task percent is.
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
                             AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, StartSymbolNoteString)
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineFinishDate(ntask))), Colfinish, Toolbox_Row, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineFinishDate(ntask)), Colfinish, Toolbox_Row, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -388,7 +388,7 @@ Partial Public Module MPCCodedSummaryXML
                         If SmarterIsDate(xmlBaselineStartDate(ntask)) = True Then
                             'Bar from start and milestone from finish
                             'put a finish milestone on the date
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -396,7 +396,7 @@ Partial Public Module MPCCodedSummaryXML
                             'put the note field value into ther firstsymbol
 
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineFinishDate(ntask))), Colfinish, Toolbox_Row, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineFinishDate(ntask)), Colfinish, Toolbox_Row, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -414,7 +414,7 @@ Partial Public Module MPCCodedSummaryXML
                     Case Is = 8
                         'Bar from start and milestone from finish
                         'put a start milestone on the date and the task milestones
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -427,7 +427,7 @@ Partial Public Module MPCCodedSummaryXML
 
 
                         'Add the finish milestone
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -441,11 +441,11 @@ Partial Public Module MPCCodedSummaryXML
                             'Add the baseline start and baseline finish milestones.
                             'Got a baseline start - only show the baseline milestones if there's a baselinestart date
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineStartDate(ntask))), Colstart + 2, Toolbox_Row + 1, nmilesonrow + 4, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineStartDate(ntask)), Colstart + 2, Toolbox_Row + 1, nmilesonrow + 4, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineFinishDate(ntask))), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineFinishDate(ntask)), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -474,7 +474,7 @@ Partial Public Module MPCCodedSummaryXML
 
                                 'Put the bar in position
 
-                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlActualStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, 0, 0, lefttext, lefttext2, lefttext3, Taskstartmark)
+                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlActualStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, 0, 0, lefttext, lefttext2, lefttext3, Taskstartmark)
                                 'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                                 'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -487,7 +487,7 @@ Partial Public Module MPCCodedSummaryXML
                                 .setsymbolproperty(absoluterow, nmilesonrow + 1, "Percent1Override", 100)
 
                                 'make the milestone at the status 0% complete
-                                If CInt(DateDiff("d", FormatTheDateString(ObjMilestones, CDate(xmlActualStartDate(ntask))), FormatTheDateString(ObjMilestones, CDate(exceldatevalue)))) > 0 Then
+                                If CInt(DateDiff("d", FormatTheDateString(ObjMilestones, xmlActualStartDate(ntask)), FormatTheDateString(ObjMilestones, CDate(exceldatevalue)))) > 0 Then
                                     'The actual start is before the status date.  Have to put the milestone at the StatusDate value -- not the actual start value
                                     .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(exceldatevalue)), Colfinish, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, 0, 0, "", "", "", NoteColumn)
                                     ' This branch is reached when DateDiff counts at least one
@@ -501,14 +501,14 @@ Partial Public Module MPCCodedSummaryXML
                                     ' A status date on or before the actual start day gives 0
                                     ' or less. The status milestone then sits on the actual
                                     ' start date in Colstart.
-                                    .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlActualStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, 0, 0, "", "", "", NoteColumn)
+                                    .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlActualStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, 0, 0, "", "", "", NoteColumn)
                                     .setsymbolproperty(absoluterow, nmilesonrow + 2, "Percent1Override", 0)
                                 End If
 
 
                                 'Now put the finish milestone on
                                 'the bar is independent of the statusmilestone -- go ahead and put whatever is there
-                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                                 'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                                 'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -518,7 +518,7 @@ Partial Public Module MPCCodedSummaryXML
                             Else
                                 'No actual start with a status date -- put the bar in from the start
 
-                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                                 AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, StartSymbolNoteString)
                                 .setsymbolproperty(absoluterow, nmilesonrow + 1, "Percent1Override", 100)
 
@@ -531,14 +531,14 @@ Partial Public Module MPCCodedSummaryXML
                                     'The value in the status field HAS to be put at the status point
                                     .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(exceldatevalue)), Colfinish, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, 0, 0, "", "", "", NoteColumn)
                                 Else
-                                    .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colfinish, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, StartHour, startmin, "", "", "", GetSymbolTagString(tasksstatusvalue, "start", "none", "none", "none", "none"))
+                                    .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colfinish, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, StartHour, startmin, "", "", "", GetSymbolTagString(tasksstatusvalue, "start", "none", "none", "none", "none"))
                                 End If
                                 'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                                 'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
                                 .setsymbolproperty(absoluterow, nmilesonrow + 2, "Percent1Override", 0)
 
-                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                                 'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                                 'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -547,7 +547,7 @@ Partial Public Module MPCCodedSummaryXML
 
                         Else
                             'Just add in the bar from early
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -563,7 +563,7 @@ Partial Public Module MPCCodedSummaryXML
                                 End If
                             End If
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -578,7 +578,7 @@ Partial Public Module MPCCodedSummaryXML
                         'Done
                         'Bar from start with finish offset end upwards
 
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                         'put the start bar on
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
@@ -590,7 +590,7 @@ Partial Public Module MPCCodedSummaryXML
 
 
                         'Add the finish milestone
-                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                        .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colfinish, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                         'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                         'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -604,7 +604,7 @@ Partial Public Module MPCCodedSummaryXML
 
                             'Got a baseline start - only show the baseline milestones if there's a baselinestart date
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineStartDate(ntask))), Colstart + 2, Toolbox_Row + 1, 0, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineStartDate(ntask)), Colstart + 2, Toolbox_Row + 1, 0, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -620,7 +620,7 @@ Partial Public Module MPCCodedSummaryXML
                             .setsymbolproperty(absoluterow, nmilesonrow + 3, "HorizontalConnection", nmilesonrow + 1, 2)
                             .setsymbolproperty(absoluterow, nmilesonrow + 3, "HorizontalConnectorType", Toolbox_Row + 1, 2)
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineFinishDate(ntask))), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineFinishDate(ntask)), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -647,7 +647,7 @@ Partial Public Module MPCCodedSummaryXML
 
                         If SmarterIsDate(xmlBaselineStartDate(ntask)) = True Then
                             'Only show the symbols if there's a baselinestart date
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -657,7 +657,7 @@ Partial Public Module MPCCodedSummaryXML
 
                             .setsymbolproperty(absoluterow, nmilesonrow + 1, "Percent1Override", 100)
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineFinishDate(ntask))), Colfinish, Toolbox_Row, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineFinishDate(ntask)), Colfinish, Toolbox_Row, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -668,7 +668,7 @@ Partial Public Module MPCCodedSummaryXML
                             AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, FinishSymbolNoteString)
 
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart + 2, Toolbox_Row + 1, 0, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart + 2, Toolbox_Row + 1, 0, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -683,7 +683,7 @@ Partial Public Module MPCCodedSummaryXML
 
 
                             'Add the finish milestone
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -712,7 +712,7 @@ Partial Public Module MPCCodedSummaryXML
                             If SmarterIsDate(xmlActualStartDate(ntask)) And SmarterIsDate(exceldatevalue) Then
                                 'Got an actual start with a bar and a schedule milestone
 
-                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlActualStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, 0, 0, lefttext, lefttext2, lefttext3, Taskstartmark)
+                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlActualStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, 0, 0, lefttext, lefttext2, lefttext3, Taskstartmark)
                                 'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                                 'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -722,16 +722,16 @@ Partial Public Module MPCCodedSummaryXML
 
                                 .setsymbolproperty(absoluterow, nmilesonrow + 1, "Percent1Override", 100)
 
-                                If CInt(DateDiff("d", FormatTheDateString(ObjMilestones, CDate(xmlActualStartDate(ntask))), FormatTheDateString(ObjMilestones, CDate(exceldatevalue)))) > 0 Then
+                                If CInt(DateDiff("d", FormatTheDateString(ObjMilestones, xmlActualStartDate(ntask)), FormatTheDateString(ObjMilestones, CDate(exceldatevalue)))) > 0 Then
                                     'The actual start is before the status date.  Have to put the milestone at the StatusDate value -- not the actual start value
                                     .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(exceldatevalue)), Colfinish, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, 0, 0, "", "", "", NoteColumn)
                                     .setsymbolproperty(absoluterow, nmilesonrow + 2, "Percent1Override", 0)
                                 Else
-                                    .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlActualStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, 0, 0, "", "", "", NoteColumn)
+                                    .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlActualStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, 0, 0, "", "", "", NoteColumn)
                                     .setsymbolproperty(absoluterow, nmilesonrow + 2, "Percent1Override", 0)
                                 End If
 
-                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                                 'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                                 'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -740,7 +740,7 @@ Partial Public Module MPCCodedSummaryXML
                             Else
                                 'No actual start with a status date -- put the bar in from the start
 
-                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                                 AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, StartSymbolNoteString)
                                 .setsymbolproperty(absoluterow, nmilesonrow + 1, "Percent1Override", 100)
 
@@ -748,14 +748,14 @@ Partial Public Module MPCCodedSummaryXML
                                     'The value in the status field HAS to be put at the status point
                                     .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(exceldatevalue)), Colfinish, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, 0, 0, "", "", "", NoteColumn)
                                 Else
-                                    .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colfinish, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, StartHour, startmin, "", "", "", GetSymbolTagString(tasksstatusvalue, "start", "none", "none", "none", "none"))
+                                    .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colfinish, Toolbox_Row, nmilesonrow + 3, 1, 0, 1, StartHour, startmin, "", "", "", GetSymbolTagString(tasksstatusvalue, "start", "none", "none", "none", "none"))
                                 End If
                                 'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                                 'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
                                 .setsymbolproperty(absoluterow, nmilesonrow + 2, "Percent1Override", 0)
 
-                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                                .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                                 'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                                 'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -766,7 +766,7 @@ Partial Public Module MPCCodedSummaryXML
                         Else
                             'Just add in the bar from early
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlStartDate(ntask))), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlStartDate(ntask)), Colstart, Toolbox_Row, nmilesonrow + 2, 0, 0, 0, StartHour, startmin, lefttext, lefttext2, lefttext3, Taskstartmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -782,7 +782,7 @@ Partial Public Module MPCCodedSummaryXML
                                 End If
                             End If
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask))), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlFinishDate(ntask)), Colstart, Toolbox_Row, 0, 1, 0, 1, finishhour, finishmin, righttext, righttext2, righttext3, Taskfinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -797,7 +797,7 @@ Partial Public Module MPCCodedSummaryXML
                             'Add the baseline start and baseline finish milestones.
                             'Got a baseline start - only show the baseline milestones if there's a baselinestart date
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineStartDate(ntask))), Colstart + 2, Toolbox_Row + 1, nmilesonrow + 4, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineStartDate(ntask)), Colstart + 2, Toolbox_Row + 1, nmilesonrow + 4, 0, 0, 0, Baselinestarthour, Baselinestartmin, lefttext, lefttext2, lefttext3, Taskbaselinestartmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 
@@ -805,7 +805,7 @@ Partial Public Module MPCCodedSummaryXML
                             AddNoteToLastSymbolOnRow(ObjMilestones, absoluterow, StartSymbolNoteString)
 
 
-                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, CDate(xmlBaselineFinishDate(ntask))), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
+                            .AddSymbol(absoluterow, FormatTheDateString(ObjMilestones, xmlBaselineFinishDate(ntask)), Colfinish + 2, Toolbox_Row + 1, 0, 1, 0, 1, Baselinefinishhour, Baselinefinishmin, righttext, righttext2, righttext3, Taskbaselinefinishmark)
                             'adjust the milestone icon so that the icon's immediate left hand edge is located at cel 5 (between 4 and 6)
                             'this means that when cels 1 2 3 are filled in the milestone will appear to be exactly next to cel 4
 

@@ -599,7 +599,7 @@ Partial Public Module MPCMain
 
                     PutOutTasks(ObjProject, tmpObject)
                     ' put names and finish dates in column
-                    tmpObject.setcolumnproperty(1, "indent", CType(0.15, Double))
+                    tmpObject.setcolumnproperty(1, "indent", 0.15)
                     tmpObject.setcolumnproperty(11, "textalign", 1)
                     tmpObject.setcolumnproperty(11, "fontstyle", 2)
                     tmpObject.setcolumnproperty(11, "fontsize", 9)
@@ -806,7 +806,7 @@ Partial Public Module MPCMain
 
                     If whichmain <> "customtemplate" Then
                         tmpObject.setglobalsymbolsize(1.15)
-                        tmpObject.setcolumnproperty(1, "Indent", CType(0.15, Double))
+                        tmpObject.setcolumnproperty(1, "Indent", 0.15)
                     End If
 
                 Case "costaccountplan"
@@ -845,7 +845,7 @@ Partial Public Module MPCMain
                     If whichmain = "customtemplate" Then
                         tmpObject.settoolboxsymbolproperty(1, "Special", CType("Baseline", String))
                         tmpObject.SetSummaryBarDisplay(0)
-                        tmpObject.setcolumnproperty(3, "Indent", CType(0.15, Double))
+                        tmpObject.setcolumnproperty(3, "Indent", 0.15)
                         tmpObject.setcolumnproperty(2, "TextAlign", 0)
 
                     End If
@@ -877,7 +877,7 @@ Partial Public Module MPCMain
                         tmpObject.setcolumnproperty(2, "NumberDecimals", 0)
                         'format as bar charts
 
-                        tmpObject.setcolumnproperty(1, "Indent", CType(0.15, Double))
+                        tmpObject.setcolumnproperty(1, "Indent", 0.15)
 
                     End If
 
@@ -1671,7 +1671,7 @@ Partial Public Module MPCMain
                 Case "stoplightindicators"
                     Standardopts2(ObjProject, tmpObject)
                     bRefreshable = True
-                    tmpObject.setcolumnproperty(1, "Indent", CType(0.1, Double))
+                    tmpObject.setcolumnproperty(1, "Indent", 0.1)
                     If whichmain = "customtemplate" Then
                         tmpObject.settoolboxsymbolproperty(2, "TextBack", CType("Transparent", String))
                         tmpObject.settoolboxsymbolproperty(4, "TextBack", CType("Transparent", String))
@@ -1889,7 +1889,7 @@ getoutofselectcase:
                             dblIndentAmount = Smartstringtodouble(tmpObject.getcolumnproperty(jtemp, "Indentamount"))
                             'there is no need to set the indent amount  if it's the same as it already is
                             If dblIndentAmount = 0 Then
-                                tmpObject.setcolumnproperty(jtemp, "Indent", CType(0.15, Double))
+                                tmpObject.setcolumnproperty(jtemp, "Indent", 0.15)
                             End If
                         End If
                     Next

@@ -272,7 +272,7 @@ Partial Public Module MPCMain
                             ' spiscale 40 gives 0.5.
                             spiy = (spix / spiscale)
                             Dim i As Integer = InStr(1, CStr(spi), "&")
-                            If i > 0 Then spi = Smartstringtodouble(CStr(Left(CStr(spi), i - 1)))
+                            If i > 0 Then spi = Smartstringtodouble(Left(CStr(spi), i - 1))
                             Dim vcomplete = spiy * spi
                             If vcomplete > 100 Then vcomplete = 100
                             If vcomplete < 0 Then vcomplete = 0

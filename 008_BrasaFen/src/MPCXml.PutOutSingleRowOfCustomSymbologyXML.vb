@@ -61,13 +61,13 @@ Partial Public Module MPCXml
                         ' is left unchanged.
                         If (SmarterIsDate(taskvaluestring)) Then
                             byrefstartdate = CDate(taskvaluestring)
-                            milesdatestring = FormatTheDateStringShort(ObjMilestones, CDate(byrefstartdate))
+                            milesdatestring = FormatTheDateStringShort(ObjMilestones, byrefstartdate)
                             GetTaskValuexml(ntask, projectrefreshvariable, ObjMilestones)
-                            milesdatestring = FormatTheDateStringShort(ObjMilestones, CDate(byrefstartdate))
+                            milesdatestring = FormatTheDateStringShort(ObjMilestones, byrefstartdate)
                             Dim startSymTagstring As String = GetSymbolTagString(GetTaskValuexml(ntask, projectrefreshvariable, ObjMilestones), nextdatefield, GetSymText1, GetSymText2, GetSymText3, GetSymNote)
 
-                            nhour = Hour(CDate(byrefstartdate))
-                            nMinute = Minute(CDate(byrefstartdate))
+                            nhour = Hour(byrefstartdate)
+                            nMinute = Minute(byrefstartdate)
                             Try
                                 'add the new symbol
                                 .AddSymbol(taskno, milesdatestring, nshape, Barno, ncreate, 1, 0, 1, nhour, nMinute, TempStartSymText1, TempStartSymtext2, TempStartSymtext3, startSymTagstring)
@@ -159,14 +159,14 @@ Partial Public Module MPCXml
                         ' Nothing compares equal to the default DateTime, so a task with no finish
                         ' date gets no finish marker.
                         If xmlFinishDate(ntask) <> Nothing Then
-                            milesdatestring = FormatTheDateString(ObjMilestones, CDate(xmlFinishDate(ntask)))
+                            milesdatestring = FormatTheDateString(ObjMilestones, xmlFinishDate(ntask))
                             .AddSymbol(currenttask, milesdatestring, 2, 1, 0, 0, 0, 1, nhour, nMinute, "", "", "")
 
                         End If
                         nhour = xmlBaselineFinishHour(ntask)
                         nMinute = xmlBaselineFinishMinute(ntask)
                         If xmlBaselineFinishDate(ntask) <> Nothing Then
-                            milesdatestring = FormatTheDateString(ObjMilestones, CDate(xmlBaselineFinishDate(ntask)))
+                            milesdatestring = FormatTheDateString(ObjMilestones, xmlBaselineFinishDate(ntask))
                             .AddSymbol(currenttask, milesdatestring, 1, 1, 0, 0, 0, 1, nhour, nMinute, "", "", "")
 
                         End If
