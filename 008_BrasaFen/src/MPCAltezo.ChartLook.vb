@@ -108,25 +108,17 @@ senderror:
         Dim magnificationFactor As Integer
         Dim walkingDate As Date
         Dim magnifiedMonthsCount As Integer
-        Dim thisKey As String
-        Dim thisDefault As String
 
         Try
             If objM Is Nothing Then Return
 
-            thisKey = "magnifyon"
-            thisDefault = "0"
-            If Getregistrysettinginteger(thisKey, thisDefault) <> 1 Then
+            If Getregistrysettinginteger("magnifyon", "0") <> 1 Then
                 ' no magnification requested
                 Return
             End If
 
-            thisKey = "magnifyfrom"
-            thisDefault = ""
-            datesString1 = Getregistrysetting(thisKey, thisDefault)
-            thisKey = "magnifyto"
-            thisDefault = ""
-            datesString2 = Getregistrysetting(thisKey, thisDefault)
+            datesString1 = Getregistrysetting("magnifyfrom", "")
+            datesString2 = Getregistrysetting("magnifyto", "")
 
             If Not IsDate(datesString1) OrElse Not IsDate(datesString2) Then Return
 
@@ -139,9 +131,7 @@ senderror:
                 lastMonth = t
             End If
 
-            thisKey = "magnifyfactor"
-            thisDefault = "2"
-            magnificationFactor = Getregistrysettinginteger(thisKey, thisDefault)
+            magnificationFactor = Getregistrysettinginteger("magnifyfactor", "2")
             ' The factor is clamped to 2 through 4 whatever the registry holds.
             If magnificationFactor < 2 Then magnificationFactor = 2
             If magnificationFactor > 4 Then magnificationFactor = 4

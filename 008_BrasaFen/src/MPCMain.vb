@@ -560,8 +560,7 @@ Partial Public Module MPCMain
 
         Logthis("1", "taggedvalue", ObjMilestones)
 
-        Dim Temp = GetTaskValue(taskin, ValueX, ObjProject, ObjMilestones)
-        Return Temp
+        Return GetTaskValue(taskin, ValueX, ObjProject, ObjMilestones)
     End Function
     ''' <summary>
     ''' The match ignores case and surrounding spaces. The dashboard and condensed names have no

@@ -230,28 +230,19 @@ Partial Public Module MPCXml
     '    PERT chart
     Public Sub ClearFileConverterKeys()
         ' All keys are saved inside one Try, so a failing save leaves every later key uncleared.
-        ' The swapped Dummystring and Dummystringb roles still always pass the key name first and
-        ' the value second.
         Try
-            Dim Dummystring, Dummystringb As String
             'set XmlSchema to null
-            Dummystring = "XmlSchema" : Dummystringb = ""
-            Call Saveregistrysetting(Dummystring, Dummystringb)
+            Call Saveregistrysetting("XmlSchema", "")
             'set FileConverterIn to null
-            Dummystringb = "FileConverterIn" : Dummystring = ""
-            Call Saveregistrysetting(Dummystringb, Dummystring)
+            Call Saveregistrysetting("FileConverterIn", "")
             'set FileConverterOut to null
-            Dummystring = "FileConverterOut" : Dummystringb = ""
-            Call Saveregistrysetting(Dummystring, Dummystringb)
+            Call Saveregistrysetting("FileConverterOut", "")
             'set FileConverterInFileType to null
-            Dummystringb = "FileConverterInFileType" : Dummystring = ""
-            Call Saveregistrysetting(Dummystringb, Dummystring)
+            Call Saveregistrysetting("FileConverterInFileType", "")
             'set FileConverterInXERProjID to null
-            Dummystring = "FileConverterInXERProjID" : Dummystringb = ""
-            Call Saveregistrysetting(Dummystring, Dummystringb)
+            Call Saveregistrysetting("FileConverterInXERProjID", "")
             'set FileConverterDone to null for new project for simulation
-            Dummystringb = "FileConverterDone" : Dummystring = "0"
-            Call Saveregistrysetting(Dummystringb, Dummystring)
+            Call Saveregistrysetting("FileConverterDone", "0")
         Catch
         End Try
     End Sub

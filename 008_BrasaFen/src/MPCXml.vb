@@ -480,17 +480,12 @@ Partial Public Module MPCXml
 				XMLGetFields(task, ObjMilestones)
 				MilesSetStatusMessage("ESC to Cancel Task - " & CStr(task), "", "", ObjMilestones)
 
-				Dim ttt As Integer
-
-				ttt = DateDiff("d", ProjectStartDate, xmlStartDate(task - 1))
-
 				' DateDiff in days ignores the time of day. A task starting earlier on the
 				' project's first day does not move the start.
 				If DateDiff("d", ProjectStartDate, xmlStartDate(task - 1)) < 0 Then
 					ProjectStartDate = xmlStartDate(task - 1)
 				End If
 
-				ttt = DateDiff("d", ProjectFinishDate, xmlFinishDate(task - 1))
 				If DateDiff("d", ProjectFinishDate, xmlFinishDate(task - 1)) > 0 Then
 					ProjectFinishDate = xmlFinishDate(task - 1)
 				End If
