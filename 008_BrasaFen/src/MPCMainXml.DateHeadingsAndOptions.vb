@@ -98,11 +98,11 @@ L900:
 
     End Sub
     Public Sub StandardOpts2Xml(ByVal ObjMilestones As Object)
-        Dim zzcm As Double
+        Dim pageheight As Double
         Dim XMilestones As Object
         XMilestones = ObjMilestones
 
-        Dim zzcompute As Double
+        Dim pagewidth As Double
         ' Custom templates keep their own headings and formatting and only have their page size
         ' read.
         If WhichMain = "customtemplate" Then GoTo L1000
@@ -122,10 +122,10 @@ L1000:
             ' The page size is read only for custom templates; for other templates pagesizex and
             ' pagesizey are left unchanged.
             If WhichMain = "customtemplate" Then
-                zzcompute = Smartstringtodouble(XMilestones.getpagewidth)
-                zzcm = Smartstringtodouble(XMilestones.getpageheight)
-                pagesizex = zzcompute
-                pagesizey = zzcm
+                pagewidth = Smartstringtodouble(XMilestones.getpagewidth)
+                pageheight = Smartstringtodouble(XMilestones.getpageheight)
+                pagesizex = pagewidth
+                pagesizey = pageheight
             End If
         Catch ex As Exception
             Logerrormessage("E1", "StandardOpts2")
