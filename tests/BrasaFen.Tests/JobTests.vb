@@ -23,7 +23,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub J3_P6BuildDrawsTheWbsAndActivities()
+    Public Sub P6BuildDrawsTheWbsAndActivities()
         Dim chart As Object = BuildP6("")
         Assert.Equal(MPCMainXml.XmlBuildOutcome.Completed, MPCMainXml.XmlBuildResult)
         Assert.Equal({"D Design", "Specification", "Design review", "B Build", "Fabrication", "Installation", "Handover"}, LineNames(chart))
@@ -33,7 +33,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J2_MspdiBuildDrawsTheTasks()
+    Public Sub MspdiBuildDrawsTheTasks()
         XmlBuildSettings("buildxml")
         Setting("XMLFilename", MspdiFile)
         Dim chart As Object = NewChart()
@@ -46,7 +46,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J4_DcmaScorecardFromP6()
+    Public Sub DcmaScorecardFromP6()
         Dim chart As Object = BuildP6("dcma14-pointscorecard")
         ' Each test is a row: its name in column 7, the result in 3 and the hits over the population in 4.
         Dim rows = Enumerable.Range(1, CInt(chart.getnumberoflines())).ToDictionary(Function(i) CStr(chart.getcelltext(i, 7)) & "#" & i, Function(i) i)
@@ -58,7 +58,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J4_EacProjectionConeFromP6()
+    Public Sub EacProjectionConeFromP6()
         Dim chart As Object = BuildP6("eacprojectioncone(timephased)")
         ' The cumulative earned value and actual cost of the two financial periods, as the cone draws them.
         Assert.Equal(8000.0, CDbl(chart.GetGlobalValueSetValue("EV", "01/31/2026")))
@@ -68,7 +68,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J4_TemplateFitForP6Data()
+    Public Sub TemplateFitForP6Data()
         Route(True, True)
         Setting("P6XMLFileName", P6File)
         MPCP6Xml.P6Data = MPCP6Xml.ReadP6Xml(P6File)
@@ -79,7 +79,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J8_P6RefreshReadsTheActivitiesIntoTheRows()
+    Public Sub P6RefreshReadsTheActivitiesIntoTheRows()
         XmlBuildSettings("refreshp6xml")
         Setting("P6XMLFileName", P6File)
         Route(True, True)
@@ -94,7 +94,7 @@ Public Class JobTests
     ''' <summary>The chart host's part: a chart whose tag names the template, MS Project with the file open,
     ''' Makeschedule, then a changed finish in Project and Refreshmulti.</summary>
     <Fact>
-    Public Sub J15_HostMakesAndRefreshesTheChart()
+    Public Sub HostMakesAndRefreshesTheChart()
         Dim file As String = Path.Combine(WorkFolder, "host_project.xml")
         Directory.CreateDirectory(WorkFolder)
         IO.File.Copy(MspdiFile, file, True)

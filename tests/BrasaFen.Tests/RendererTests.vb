@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' The chart renderers behind the Project and MS Project XML builds (J1, J4): each test builds a chart
+''' The chart renderers behind the Project and MS Project XML builds: each test builds a chart
 ''' from data/renderers.xml (two summary tasks, six tasks coded ENG, MGT or CON in Text1, baselines, two
 ''' resources) through the library's own entry points, MilesProjMain.Makeschedule2 or MPCMainXml.MakeMPchart,
 ''' and reads the rows and symbols the template's rules give from the chart host stand-in.

@@ -16,10 +16,10 @@ Public Class JobTests
         Return File.ReadAllLines(Path.Combine(h.Home, "tmp", "PowerPoint", "Presentation1.txt"))
     End Function
 
-    ''' <summary>J1: a Project file (opened by the MS Project stand-in) through the wizard's first window and
+    ''' <summary>A Project file (opened by the MS Project stand-in) through the wizard's first window and
     ''' its built-in chart types page: one row per top-level task, each finish tagged with its UniqueID.</summary>
     <Fact>
-    Public Sub J1_BuildFromProjectThroughTheWizardWindows()
+    Public Sub BuildFromProjectThroughTheWizardWindows()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "build"
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
@@ -34,11 +34,11 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J1 swim lane: the coded chart type kept in the settings (Coded Finish Dates), its lanes set up
+    ''' <summary>Swim lane: the coded chart type kept in the settings (Coded Finish Dates), its lanes set up
     ''' from the codes of the file's code field (Text1): one lane per code, in task order, with its task's
     ''' baseline finish and finish.</summary>
     <Fact>
-    Public Sub J1_SwimLaneMakesALanePerCode()
+    Public Sub SwimLaneMakesALanePerCode()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "build"
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
@@ -60,10 +60,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J1 wizard: the whole wizard from its symbology page (Gantt bars - current): a row per task
+    ''' <summary>Wizard: the whole wizard from its symbology page (Gantt bars - current): a row per task
     ''' under its outline level, a start and a finish symbol per bar, one symbol per milestone.</summary>
     <Fact>
-    Public Sub J1_WizardMakesGanttBarsFromTheChosenSymbology()
+    Public Sub WizardMakesGanttBarsFromTheChosenSymbology()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "build"
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
@@ -80,11 +80,11 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J2: an MS Project XML file through the built-in chart types page (Finish Dates
+    ''' <summary>An MS Project XML file through the built-in chart types page (Finish Dates
     ''' Scattered): one lane per top-level task, each finish tagged with its task's UniqueID; the creation
     ''' report counts them.</summary>
     <Fact>
-    Public Sub J2_BuildXmlMakesTheChartFromTheXmlFile()
+    Public Sub BuildXmlMakesTheChartFromTheXmlFile()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "buildxml"
             h.Settings("XMLFilename") = h.Data("plan.xml")
@@ -100,10 +100,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J3: a P6 file with two projects: the picker keeps the first one ticked, and only its
+    ''' <summary>A P6 file with two projects: the picker keeps the first one ticked, and only its
     ''' activities come onto the chart, tagged with their ObjectIds; the choice is kept in the settings.</summary>
     <Fact>
-    Public Sub J3_BuildP6XmlBuildsThePickedProject()
+    Public Sub BuildP6XmlBuildsThePickedProject()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "buildp6xml"
             h.Settings("P6XMLFileName") = h.Data("p6.xml")
@@ -118,11 +118,11 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J4: a chart type picked on the built-in chart types page (the category Presentation, whose
+    ''' <summary>A chart type picked on the built-in chart types page (the category Presentation, whose
     ''' first type is Presentation Timeline) loads its template from the chart host's folder and builds that
     ''' type: a row per top-level task with its bar and its tasks' finishes.</summary>
     <Fact>
-    Public Sub J4_ChartTypesPageBuildsThePickedType()
+    Public Sub ChartTypesPageBuildsThePickedType()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "build"
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
@@ -138,10 +138,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J5 buildppt: a build with the PowerPoint setting on copies the finished chart to a slide
+    ''' <summary>buildppt: a build with the PowerPoint setting on copies the finished chart to a slide
     ''' (the PowerPoint options window, then the PowerPoint stand-in's listing), its picture made in TEMP.</summary>
     <Fact>
-    Public Sub J5_BuildWithPowerPointCopiesTheChartToASlide()
+    Public Sub BuildWithPowerPointCopiesTheChartToASlide()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "build"
             h.Settings("PowerPoint") = "yes"
@@ -158,10 +158,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J5: copytopowerpointfrommilestones puts each page of the named chart on a slide of a new
+    ''' <summary>copytopowerpointfrommilestones puts each page of the named chart on a slide of a new
     ''' presentation (the PowerPoint stand-in's listing in the temp folder), the pictures made there too.</summary>
     <Fact>
-    Public Sub J5_CopyToPowerPointMakesASlidePerPage()
+    Public Sub CopyToPowerPointMakesASlidePerPage()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "copytopowerpointfrommilestones"
             h.Settings("milestonesfilename") = h.Data("bridge.mlr")
@@ -175,12 +175,12 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J6: refresh opens the chart's Project file in MS Project (its stand-in reads the MS Project
+    ''' <summary>refresh opens the chart's Project file in MS Project (its stand-in reads the MS Project
     ''' XML file) and moves each tagged symbol to its task's finish; the report is kept in a file. Refreshed
     ''' again (Handle slips on), the symbols differ from their tasks only in the time of day, which "Ignore
     ''' times", ticked as the refresh screen opens, leaves out: no date counts as changed.</summary>
     <Fact>
-    Public Sub J6_RefreshMovesTaggedSymbolsToTheProjectDates()
+    Public Sub RefreshMovesTaggedSymbolsToTheProjectDates()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "refresh"
             h.Settings("refreshmilestonesfilename") = h.Data("bridge.mlr")
@@ -206,10 +206,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J7: refreshmulti refreshes the chart from each Project file of its refresh list, the symbols
+    ''' <summary>refreshmulti refreshes the chart from each Project file of its refresh list, the symbols
     ''' of a file being those whose tag carries its nickname.</summary>
     <Fact>
-    Public Sub J7_RefreshMultiRefreshesFromTheChartsList()
+    Public Sub RefreshMultiRefreshesFromTheChartsList()
         Using h As New TestHome()
             Dim chartfile = Path.Combine(h.Home, "multi.mlr")
             File.WriteAllLines(chartfile, File.ReadAllLines(h.Data("bridge.mlr")).Select(Function(l) If(l.EndsWith(",finish,,,,,"), l & "p1", l)).
@@ -226,10 +226,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J8: refreshxml moves each tagged symbol of a chart to the finish of its task in the XML file
+    ''' <summary>refreshxml moves each tagged symbol of a chart to the finish of its task in the XML file
     ''' (refresh screen, then the refresh report).</summary>
     <Fact>
-    Public Sub J8_RefreshXmlMovesTaggedSymbolsToTheFileDates()
+    Public Sub RefreshXmlMovesTaggedSymbolsToTheFileDates()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "refreshxml"
             h.Settings("XMLFilename") = h.Data("plan.xml")
@@ -244,10 +244,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J9: linksymbol tags the chart's selected symbol (milestonesrow, milestonessymbol) with the
+    ''' <summary>linksymbol tags the chart's selected symbol (milestonesrow, milestonessymbol) with the
     ''' active task of the Project schedule the user has open, and gives it that task's finish.</summary>
     <Fact>
-    Public Sub J9_LinkSymbolTagsTheSymbolWithTheActiveTask()
+    Public Sub LinkSymbolTagsTheSymbolWithTheActiveTask()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "linksymbol"
             h.Settings("refreshmilestonesfilename") = h.Data("link.mlr")
@@ -261,11 +261,11 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J10: linktaskrow puts the selected Project tasks on new rows at the top of the chart, each
+    ''' <summary>linktaskrow puts the selected Project tasks on new rows at the top of the chart, each
     ''' row tagged with its task, outlined as in Project and given its task's symbols; the chart's own row
     ''' follows.</summary>
     <Fact>
-    Public Sub J10_LinkTaskRowAddsTaggedRowsForTheTasks()
+    Public Sub LinkTaskRowAddsTaggedRowsForTheTasks()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "linktaskrow"
             h.Settings("refreshmilestonesfilename") = h.Data("link.mlr")
@@ -291,10 +291,10 @@ Public Class JobTests
             Select(Function(t) t.Element(ns + "Name").Value & ":" & CDate(t.Element(ns + "Finish").Value).ToString("M/d", Globalization.CultureInfo.InvariantCulture)))
     End Function
 
-    ''' <summary>J11: export makes a new Project schedule from the chart, a task per row ending at the row's
+    ''' <summary>export makes a new Project schedule from the chart, a task per row ending at the row's
     ''' last symbol; the stand-in writes the project left open to the temp folder when the program ends.</summary>
     <Fact>
-    Public Sub J11_ExportMakesAProjectFromTheChartRows()
+    Public Sub ExportMakesAProjectFromTheChartRows()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "export"
             h.Settings("ExportmilestonesFileName") = h.Data("bridge.mlr")
@@ -308,10 +308,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J12: updateprojectfrommilestones sets each tagged task of the Project file to its symbol's
+    ''' <summary>updateprojectfrommilestones sets each tagged task of the Project file to its symbol's
     ''' date on the chart (the stand-in writes the open project beside the file as .open.xml).</summary>
     <Fact>
-    Public Sub J12_UpdateProjectTakesTheChartDates()
+    Public Sub UpdateProjectTakesTheChartDates()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "updateprojectfrommilestones"
             h.Settings("ExportmilestonesFileName") = h.Data("bridge.mlr")
@@ -330,10 +330,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J13: populatecolumn fills the chosen column of each row tagged with a task from that task's
+    ''' <summary>populatecolumn fills the chosen column of each row tagged with a task from that task's
     ''' field (the column's tag names it), in the Project schedule the user has open.</summary>
     <Fact>
-    Public Sub J13_PopulateColumnFillsTheColumnFromTheTasks()
+    Public Sub PopulateColumnFillsTheColumnFromTheTasks()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "populatecolumn"
             h.Settings("refreshmilestonesfilename") = h.Data("rows.mlr")
@@ -348,10 +348,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J14: checkforproject records whether MS Project is installed (here: its stand-in is beside
+    ''' <summary>checkforproject records whether MS Project is installed (here: its stand-in is beside
     ''' the program) and ends.</summary>
     <Fact>
-    Public Sub J14_CheckForProjectRecordsThatProjectIsThere()
+    Public Sub CheckForProjectRecordsThatProjectIsThere()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "checkforproject"
             Using run As New ProgramRun(h)
@@ -361,10 +361,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J14: getmsprojectserverfile has the user pick a schedule in Project's Open dialog (the MS
+    ''' <summary>getmsprojectserverfile has the user pick a schedule in Project's Open dialog (the MS
     ''' Project stand-in takes its setting openfile as the pick) and records its name for the chart host.</summary>
     <Fact>
-    Public Sub J14_GetProjectServerFileRecordsThePickedSchedule()
+    Public Sub GetProjectServerFileRecordsThePickedSchedule()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "getmsprojectserverfile"
             h.Settings("currentmilestonesfilename") = h.Data("bridge.mlr")
@@ -377,10 +377,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J13: a row tagged with its task and the schedule's nickname keeps the nickname in the tag of
+    ''' <summary>A row tagged with its task and the schedule's nickname keeps the nickname in the tag of
     ''' the cell it fills, so that a later populate from that schedule still takes the row.</summary>
     <Fact>
-    Public Sub J13_PopulateColumnKeepsTheNicknameOfTheRowTag()
+    Public Sub PopulateColumnKeepsTheNicknameOfTheRowTag()
         Using h As New TestHome()
             Dim chartfile = Path.Combine(h.Home, "nick.mlr")
             File.WriteAllLines(chartfile, File.ReadAllLines(h.Data("rows.mlr")).Select(Function(l) If(l.StartsWith("celltag" & vbTab & "1" & vbTab), l & ",bridge", l)))
@@ -397,10 +397,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J4 from an MS Project XML file: the category Presentation, whose list for a file starts with
+    ''' <summary>From an MS Project XML file: the category Presentation, whose list for a file starts with
     ''' Presentation Timeline, picks that type and loads its template from the chart host's folder.</summary>
     <Fact>
-    Public Sub J4_ChartTypesPagePicksThePresentationTypeOfAnXmlFile()
+    Public Sub ChartTypesPagePicksThePresentationTypeOfAnXmlFile()
         Using h As New TestHome()
             h.Settings("projectinterfacetype") = "buildxml"
             h.Settings("XMLFilename") = h.Data("plan.xml")
@@ -415,10 +415,10 @@ Public Class JobTests
         End Using
     End Sub
 
-    ''' <summary>J11 with baseline symbols: a row's baseline symbols (their toolbox usage "baseline")
+    ''' <summary>Export with baseline symbols: a row's baseline symbols (their toolbox usage "baseline")
     ''' become its task's baseline start and finish in the new Project schedule.</summary>
     <Fact>
-    Public Sub J11_ExportGivesEachTaskItsRowsBaselineDates()
+    Public Sub ExportGivesEachTaskItsRowsBaselineDates()
         Using h As New TestHome()
             Dim chartfile = Path.Combine(h.Home, "baseline.mlr")
             File.WriteAllLines(chartfile, File.ReadAllLines(h.Data("bridge.mlr")).Concat({

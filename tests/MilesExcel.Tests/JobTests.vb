@@ -23,7 +23,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub E1_WizardBuildDrawsAGanttChartOfTheSheet()
+    Public Sub WizardBuildDrawsAGanttChartOfTheSheet()
         Dim folder As String = NewRun()
         Dim app = OpenExcel(MakeWorkbook(folder))
         ' As the data graph and stoplight pages save them: graph 1 = BAC, finish vs baseline finish.
@@ -58,7 +58,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E2_BuiltInEarnedValueTemplateFillsItsColumnsAndStatusDate()
+    Public Sub BuiltInEarnedValueTemplateFillsItsColumnsAndStatusDate()
         Dim folder As String = NewRun()
         Dim app = OpenExcel(MakeWorkbook(folder))
         SetSetting("xlslastbuiltintemplate", "earnedvaluedashboard")
@@ -81,7 +81,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E3_SwimLaneBuildPutsEachCodeOnItsOwnLane()
+    Public Sub SwimLaneBuildPutsEachCodeOnItsOwnLane()
         Dim folder As String = NewRun()
         Dim app = OpenExcel(MakeWorkbook(folder))
         SetSetting("swimcodedtype", "Coded Finish Dates")
@@ -103,7 +103,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E4_ProfileIsSavedMakesTheChartAndIsDeleted()
+    Public Sub ProfileIsSavedMakesTheChartAndIsDeleted()
         Dim folder As String = NewRun()
         Dim app = OpenExcel(MakeWorkbook(folder))
         Call New CommonClass().ShowTheWizard(app)
@@ -129,7 +129,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E5_RefreshMovesTaggedDatesAndAnchorsTheSlips()
+    Public Sub RefreshMovesTaggedDatesAndAnchorsTheSlips()
         Dim folder As String = NewRun()
         Dim chart As String = MakeChartFile(folder)
         Dim app = OpenExcel(MakeWorkbook(folder, 7))
@@ -147,7 +147,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E6_LinkRowsAddsTheSelectedRowsOntoTheChosenLine()
+    Public Sub LinkRowsAddsTheSelectedRowsOntoTheChosenLine()
         Dim folder As String = NewRun()
         Dim chart As String = MakeChartFile(folder)
         Dim app = OpenExcel(MakeWorkbook(folder))
@@ -162,7 +162,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E7_LinkSymbolRetagsTheSymbolToTheSelectedRow()
+    Public Sub LinkSymbolRetagsTheSymbolToTheSelectedRow()
         Dim folder As String = NewRun()
         Dim chart As String = MakeChartFile(folder)
         Dim app = OpenExcel(MakeWorkbook(folder, 3))
@@ -177,7 +177,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E8_AutoDetectMapsTheSheetsColumns()
+    Public Sub AutoDetectMapsTheSheetsColumns()
         Dim folder As String = NewRun()
         Dim app = OpenExcel(MakeWorkbook(folder))
         Call New CommonClass().ShowTheWizard(app)
@@ -186,7 +186,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E9_TemplateFitAnswersFromTheMapAndThePicks()
+    Public Sub TemplateFitAnswersFromTheMapAndThePicks()
         Dim folder As String = NewRun()
         Dim app = OpenExcel(MakeWorkbook(folder))
         Call New CommonClass().ShowTheWizard(app)
@@ -196,7 +196,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E3_CodedPresentationTimelinePutsEachCodeOnItsOwnLane()
+    Public Sub CodedPresentationTimelinePutsEachCodeOnItsOwnLane()
         Dim folder As String = NewRun()
         Dim app = OpenExcel(MakeWorkbook(folder))
         SetSetting("swimcodedtype", "Coded Presentation Timeline")
@@ -219,7 +219,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E6_LinkRowsKeepsTheFieldMapTheUserMade()
+    Public Sub LinkRowsKeepsTheFieldMapTheUserMade()
         Dim folder As String = NewRun()
         Dim chart As String = MakeChartFile(folder)
         Dim app = OpenExcel(MakeWorkbook(folder))
@@ -239,7 +239,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub E2_AnsiCPaperSizeMakesA22By17InchPage()
+    Public Sub AnsiCPaperSizeMakesA22By17InchPage()
         Dim folder As String = NewRun()
         Dim app = OpenExcel(MakeWorkbook(folder))
         Call New CommonClass().ShowTheWizard(app)

@@ -18,7 +18,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub O1_CalendarItemsBecomeAMilestoneChart()
+    Public Sub CalendarItemsBecomeAMilestoneChart()
         Using h As New TestHome()
             h.Folder("Calendar",
                      TestHome.Appt("Kickoff", "20150112T090000", "20150112T100000", "LOCATION:Room 1" & vbCrLf & "RRULE:FREQ=WEEKLY;COUNT=2" & vbCrLf),
@@ -45,7 +45,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub O2_TasksBecomeAGanttChartWithFolderOutline()
+    Public Sub TasksBecomeAGanttChartWithFolderOutline()
         Using h As New TestHome()
             ' A task out of the date range is dropped: the last before a subfolder and the last of all.
             h.Folder("Tasks", TestHome.Todo("Write plan", "20150105", "20150120", 100), TestHome.Todo("Old", "20140105", "20140120", 40))
@@ -74,7 +74,7 @@ Public Class JobTests
     <InlineData(0, "Design:20150105-20150120|Review:20150210-20150210")>
     <InlineData(1, "Design Start:20150105-20150105|Design End:20150120-20150120|Review Sign-off:20150210-20150210")>
     <InlineData(2, "Design Start:20150105-20150120|Review Sign-off:20150210-20150210")>
-    Public Sub O3_AChartIsExportedAsTasks(ByVal mode As Integer, ByVal expected As String)
+    Public Sub AChartIsExportedAsTasks(ByVal mode As Integer, ByVal expected As String)
         Using h As New TestHome()
             h.Folder("Tasks")
             h.Folder("Tasks/Project A")
@@ -106,7 +106,7 @@ Public Class JobTests
 
     ''' <summary>The subject column saved on an earlier run is used when none is picked in the window.</summary>
     <Fact>
-    Public Sub O4_TheSavedSubjectColumnIsKept()
+    Public Sub TheSavedSubjectColumnIsKept()
         Using h As New TestHome()
             h.Folder("Tasks")
             h.Folder("Tasks/Project A")
@@ -131,7 +131,7 @@ Public Class JobTests
     ''' <summary>Mode 2: a symbol linked to a lower-numbered symbol that was already exported alone is
     ''' exported alone too, not again in a pair.</summary>
     <Fact>
-    Public Sub O5_ALinkToAnExportedSymbolMakesNoSecondTask()
+    Public Sub ALinkToAnExportedSymbolMakesNoSecondTask()
         Using h As New TestHome()
             h.Folder("Tasks")
             h.Folder("Tasks/Project A")
