@@ -1,4 +1,4 @@
-' Example of the chart host's calls into the library (job J15): the host writes its settings, has a chart
+' Example of the chart host's calls into the library: the host writes its settings, has a chart
 ' open (the chart host stand-in) and MS Project running with a project opened from an MS Project XML file
 ' (the MS Project stand-in), builds the chart with MilesProjMain.Makeschedule, then refreshes it from the
 ' changed project with MilesProjMain.Refreshmulti. The chart file is written to the folder given as the
