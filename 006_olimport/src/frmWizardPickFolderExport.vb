@@ -62,9 +62,9 @@ Public Class frmWizardPickFolderExport
 
         Milesxpos = getregistrysettinginteger("Milesxpos", 0)
         Milesypos = getregistrysettinginteger("Milesypos", 0)
-        Me.SetBounds(CInt(Milesxpos), CInt(Milesypos), 0, 0, BoundsSpecified.Location)
+        Me.SetBounds(Milesxpos, Milesypos, 0, 0, BoundsSpecified.Location)
         ' The form opens 20 pixels right of and below the saved position.
-        Me.SetBounds((CInt(Milesxpos) + 20), CInt(Milesypos) + 20, Me.Width, Me.Height)
+        Me.SetBounds(Milesxpos + 20, Milesypos + 20, Me.Width, Me.Height)
         AddFolderNamesToComboBoxexport()
         Me.cbFolderListExport.SelectedItem = 1
     End Sub
