@@ -365,44 +365,20 @@ Module TaskSchedules
 
 
     Public Sub putoutcolumns(ByRef oFolder As Outlook.Folder, ByRef oTaskitem As Outlook.TaskItem, ByVal MilestonesRowNumber As Int32)
-        Dim strLeftColumn1 As String
-        Dim strLeftColumn2 As String
-        Dim strLeftColumn3 As String
-        Dim strLeftColumn4 As String
-        Dim strLeftColumn5 As String
-
-        Dim strRightColumn1 As String
-        Dim strRightColumn2 As String
-        Dim strRightColumn3 As String
-        Dim strRightColumn4 As String
-        Dim strRightColumn5 As String
-
         Try
-            strLeftColumn1 = LeftColumn1
-            strLeftColumn2 = LeftColumn2
-            strLeftColumn3 = LeftColumn3
-            strLeftColumn4 = LeftColumn4
-            strLeftColumn5 = LeftColumn5
-            strRightColumn1 = RightColumn1
-            strRightColumn2 = RightColumn2
-            strRightColumn3 = RightColumn3
-            strRightColumn4 = RightColumn4
-            strRightColumn5 = RightColumn5
-
-
             ' Left fields go to chart columns 1..5 and right fields to 11..15. Columns 6..10 are
             ' not written here.
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 1, strLeftColumn1)
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 2, strLeftColumn2)
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 3, strLeftColumn3)
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 4, strLeftColumn4)
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 5, strLeftColumn5)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 1, LeftColumn1)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 2, LeftColumn2)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 3, LeftColumn3)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 4, LeftColumn4)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 5, LeftColumn5)
 
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 11, strRightColumn1)
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 12, strRightColumn2)
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 13, strRightColumn3)
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 14, strRightColumn4)
-            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 15, strRightColumn5)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 11, RightColumn1)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 12, RightColumn2)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 13, RightColumn3)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 14, RightColumn4)
+            Call PutOutTaskvalue(oFolder, oTaskitem, MilestonesRowNumber, 15, RightColumn5)
             Call Logthis("1", "putoutcolumns ")
         Catch ex As Exception
         End Try
@@ -479,9 +455,7 @@ Module TaskSchedules
         LeftColumn1 = LCase(tempstring)
         If LCase(LeftColumn1) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(LeftColumn1)
-            oThisWidth = FormatTaskColumn(tempvar, 1)
+            oThisWidth = FormatTaskColumn(LCase(LeftColumn1), 1)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(1, "width", oThisWidth)
 
@@ -491,9 +465,7 @@ Module TaskSchedules
         LeftColumn2 = LCase(tempstring)
         If LCase(LeftColumn2) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(LeftColumn2)
-            oThisWidth = FormatTaskColumn(tempvar, 2)
+            oThisWidth = FormatTaskColumn(LCase(LeftColumn2), 2)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(2, "width", oThisWidth)
 
@@ -503,9 +475,7 @@ Module TaskSchedules
         LeftColumn3 = LCase(tempstring)
         If LCase(LeftColumn3) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(LeftColumn3)
-            oThisWidth = FormatTaskColumn(tempvar, 3)
+            oThisWidth = FormatTaskColumn(LCase(LeftColumn3), 3)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(3, "width", oThisWidth)
 
@@ -515,9 +485,7 @@ Module TaskSchedules
         LeftColumn4 = LCase(tempstring)
         If LCase(LeftColumn4) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(LeftColumn4)
-            oThisWidth = FormatTaskColumn(tempvar, 4)
+            oThisWidth = FormatTaskColumn(LCase(LeftColumn4), 4)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(4, "width", oThisWidth)
 
@@ -527,9 +495,7 @@ Module TaskSchedules
         LeftColumn5 = LCase(tempstring)
         If LCase(LeftColumn5) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(LeftColumn5)
-            oThisWidth = FormatTaskColumn(tempvar, 5)
+            oThisWidth = FormatTaskColumn(LCase(LeftColumn5), 5)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(5, "width", oThisWidth)
 
@@ -540,9 +506,7 @@ Module TaskSchedules
         RightColumn1 = LCase(tempstring)
         If LCase(RightColumn1) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(RightColumn1)
-            oThisWidth = FormatTaskColumn(tempvar, 11)
+            oThisWidth = FormatTaskColumn(LCase(RightColumn1), 11)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(11, "width", oThisWidth)
 
@@ -552,9 +516,7 @@ Module TaskSchedules
         RightColumn2 = LCase(tempstring)
         If LCase(RightColumn2) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(RightColumn2)
-            oThisWidth = FormatTaskColumn(tempvar, 12)
+            oThisWidth = FormatTaskColumn(LCase(RightColumn2), 12)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(12, "width", oThisWidth)
 
@@ -563,9 +525,7 @@ Module TaskSchedules
         RightColumn3 = LCase(tempstring)
         If LCase(RightColumn3) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(RightColumn3)
-            oThisWidth = FormatTaskColumn(tempvar, 13)
+            oThisWidth = FormatTaskColumn(LCase(RightColumn3), 13)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(13, "width", oThisWidth)
 
@@ -575,9 +535,7 @@ Module TaskSchedules
         RightColumn4 = LCase(tempstring)
         If LCase(RightColumn4) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(RightColumn4)
-            oThisWidth = FormatTaskColumn(tempvar, 14)
+            oThisWidth = FormatTaskColumn(LCase(RightColumn4), 14)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(14, "width", oThisWidth)
 
@@ -586,9 +544,7 @@ Module TaskSchedules
         RightColumn5 = LCase(tempstring)
         If LCase(RightColumn5) <> "none" Then
             totalnumberofcolumns += 1
-            Dim tempvar As String
-            tempvar = LCase(RightColumn5)
-            oThisWidth = FormatTaskColumn(tempvar, 15)
+            oThisWidth = FormatTaskColumn(LCase(RightColumn5), 15)
             totalwidth = totalwidth + oThisWidth
             milestonesobject.setcolumnproperty(15, "width", oThisWidth)
 
