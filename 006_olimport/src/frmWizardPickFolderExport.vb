@@ -72,7 +72,7 @@ Public Class frmWizardPickFolderExport
         Dim FolderNumber As Integer
         Dim SingleOutlookFolderName As String
         Dim TempOutlookfolderList As String
-        CurrentFolderType = 3
+        CurrentFolderType = Microsoft.Office.Interop.Outlook.OlItemType.olTaskItem
         BuildTheFolderList()
 
         TempOutlookfolderList = ""

@@ -170,16 +170,16 @@ Module olfunctions
         Dodebugmessage("BuildTheFolderList", "2")
         Try
             newcounter = 0
-            ' Value 3 is OlItemType.olTaskItem. In task mode the master arrays are compacted in
+            ' In task mode the master arrays are compacted in
             ' place to task folders only, keeping 1-based order.
-            If CurrentFolderType = 3 Then
+            If CurrentFolderType = Outlook.OlItemType.olTaskItem Then
                 ' The filtered copy goes through temp arrays with slots 0 to 300. More than 300
                 ' matches throws in this first loop, before any master array is overwritten, so
                 ' the unfiltered list stays.
                 For holdercounter = 1 To masterfoldercount
                     Dodebugmessage("BuildTheFolderList", "3")
-                    If CurrentFolderType = 3 Then
-                        If outlookfoldertype(holdercounter) = 3 Then
+                    If CurrentFolderType = Outlook.OlItemType.olTaskItem Then
+                        If outlookfoldertype(holdercounter) = Outlook.OlItemType.olTaskItem Then
                             newcounter += 1
                             tempfolderlist(newcounter) = masterfolderlist(holdercounter)
                             tempfoldertype(newcounter) = outlookfoldertype(holdercounter)
