@@ -17,25 +17,24 @@ Public Class frmChooseSymbolText
     End Sub
     ''' <summary>
     ''' Writes the four chosen field names under setting names that depend on the folder type, so
-    ''' calendar and task choices are kept apart. In the first and third blocks the variable named
-    ''' value holds the setting name and key holds the chosen text. Every call passes the setting
+    ''' calendar and task choices are kept apart. Every call passes the setting
     ''' name first.
     ''' </summary>
     Public Sub SaveSymbolTextFieldsToRegistry()
-        Dim sign As Integer
+        Dim foldertype As Integer
         Dim key As String
         Dim value As String
 
         key = "outlookfoldertype"
         value = "1"
-        sign = Getregistrysettinginteger(key, value)
+        foldertype = Getregistrysettinginteger(key, value)
 
-        If sign = 1 Then
+        If foldertype = 1 Then
             'Outlook calendars
-            value = "OLCalendarSymbolTextField1"
-            key = SymbolText1.Text
-            Saveregistrysetting(value, key)
-            SymbolText1.Text = key
+            key = "OLCalendarSymbolTextField1"
+            value = SymbolText1.Text
+            Saveregistrysetting(key, value)
+            SymbolText1.Text = value
 
 
             key = "OLCalendarSymbolTextField2"
@@ -43,10 +42,10 @@ Public Class frmChooseSymbolText
             Saveregistrysetting(key, value)
             SymbolText2.Text = value
 
-            value = "OLCalendarSymbolTextField3"
-            key = SymbolText3.Text
-            Saveregistrysetting(value, key)
-            SymbolText3.Text = key
+            key = "OLCalendarSymbolTextField3"
+            value = SymbolText3.Text
+            Saveregistrysetting(key, value)
+            SymbolText3.Text = value
 
             key = "OLCalendarSymbolNoteField"
             value = SymbolNote.Text
@@ -57,10 +56,10 @@ Public Class frmChooseSymbolText
 
             'Outlook tasks
 
-            value = "OLTaskSymbolTextField1"
-            key = SymbolText1.Text
-            Saveregistrysetting(value, key)
-            SymbolText1.Text = key
+            key = "OLTaskSymbolTextField1"
+            value = SymbolText1.Text
+            Saveregistrysetting(key, value)
+            SymbolText1.Text = value
 
 
             key = "OLTaskSymbolTextField2"
@@ -68,10 +67,10 @@ Public Class frmChooseSymbolText
             Saveregistrysetting(key, value)
             SymbolText2.Text = value
 
-            value = "OLTaskSymbolTextField3"
-            key = SymbolText3.Text
-            Saveregistrysetting(value, key)
-            SymbolText3.Text = key
+            key = "OLTaskSymbolTextField3"
+            value = SymbolText3.Text
+            Saveregistrysetting(key, value)
+            SymbolText3.Text = value
 
             key = "OLTaskSymbolNoteField"
             value = SymbolNote.Text
@@ -86,15 +85,15 @@ Public Class frmChooseSymbolText
     ''' so keep the two in step.
     ''' </summary>
     Public Sub GetSymbolTextFieldsFromRegistry()
-        Dim sign As Integer
+        Dim foldertype As Integer
         Dim key As String
         Dim value As String
 
         key = "outlookfoldertype"
         value = "1"
-        sign = Getregistrysettinginteger(key, value)
+        foldertype = Getregistrysettinginteger(key, value)
 
-        If sign = 1 Then
+        If foldertype = 1 Then
             'Outlook calendar
 
             SymbolText1.Text = Getregistrysetting("OLCalendarSymbolTextField1", "Subject")
@@ -127,7 +126,7 @@ Public Class frmChooseSymbolText
         ' update symbol text menus with list of available fields for this templaet
         Dim i As Integer
         Dim jitem As String
-        Dim sign As Integer
+        Dim foldertype As Integer
         Dim folderindex As Integer
         Dim key As String
         Dim value As String
@@ -136,7 +135,7 @@ Public Class frmChooseSymbolText
 
             key = "outlookfoldertype"
             value = "1"
-            sign = Getregistrysettinginteger(key, value)
+            foldertype = Getregistrysettinginteger(key, value)
 
             SymbolText1.Items.Clear()
             SymbolText2.Items.Clear()
@@ -148,7 +147,7 @@ Public Class frmChooseSymbolText
             SymbolText3.Items.Add("none")
             SymbolNote.Items.Add("none")
 
-            If sign = 1 Then
+            If foldertype = 1 Then
                 'Calendar fields
                 For i = 0 To ncalendarfields
                     jitem = calendarfields(i)
@@ -185,7 +184,7 @@ Public Class frmChooseSymbolText
 
             ' Restored only after the lists are filled, so a saved name that is in the list
             ' matches its entry.
-            If sign = 1 Then
+            If foldertype = 1 Then
                 'Refresh last used symbol text1 for calendar
                 SymbolText1.Text = Getregistrysetting("OLCalendarSymbolTextField1", "Subject")
                 SymbolText2.Text = Getregistrysetting("OLCalendarSymbolTextField2", "none")
