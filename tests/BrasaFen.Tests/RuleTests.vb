@@ -163,7 +163,7 @@ Public Class RuleTests
         Dim chart As Object = NewChart()
         Route(True, False)
         MPCXml.Xmlreadfile(chart)
-        Assert.Equal("Specification", CStr(MPCXml.GetTaskValuexml(2, "name", chart)))
+        Assert.Equal("Specification", MPCXml.GetTaskValuexml(2, "name", chart))
         Assert.Equal(10.0, CDbl(MPCXml.GetTaskValuexml(2, "remainingduration", chart)))
     End Sub
 
