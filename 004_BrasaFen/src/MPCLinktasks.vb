@@ -24,17 +24,17 @@ Module MPCLinktasks
     Private mLinkToolboxRow As Integer = 0
     Private mLinkColumnTags As String()
 
-    ' Cumulative timing for the three phases of the per-task work (MPCLINK-896).
+    ' Cumulative timing for the three phases of the per-task work.
     ' Logged once at the end so large linkage runs show where the time goes.
     Private ReadOnly mSwLink As New Stopwatch()
     Private ReadOnly mSwLinkInsert As New Stopwatch()
     Private ReadOnly mSwLinkCells As New Stopwatch()
     Private ReadOnly mSwLinkSymbols As New Stopwatch()
 
-    ' Time spent in sortsymbols (MPCLINK-896).
+    ' Time spent in sortsymbols.
     Private ReadOnly mSwLinkSort As New Stopwatch()
 
-    ' "....." row-marker work in the insert-as-new-rows path (MPCLINK-896).
+    ' "....." row-marker work in the insert-as-new-rows path.
     Private ReadOnly mSwLinkMarker As New Stopwatch()
 
     Public Sub Linksymbol()
@@ -197,7 +197,7 @@ Module MPCLinktasks
     End Function
 
     ' Open the status dialog so an operator can tell which tasks are under way.
-    ' Called only for runs above LinkStatusFormFrom tasks (MPCLINK-896).
+    ' Called only for runs above LinkStatusFormFrom tasks.
     Private Sub ShowLinkStatus()
         Try
             ' The flag is cleared before the dialog opens so that a cancel left over from an
@@ -228,7 +228,7 @@ Module MPCLinktasks
     End Sub
 
     ' Refresh the status dialog for one task, pick up an Escape press, and report
-    ' whether the operator asked to cancel (MPCLINK-896).
+    ' whether the operator asked to cancel.
     Private Function LinkCanceled(n As Integer, total As Integer) As Boolean
         ' Failures to update the status or to poll the key are swallowed, so the progress display
         ' can never abort a link. Once set, bcanceltasks stays True until Linktaskrow2 or
@@ -249,7 +249,7 @@ Module MPCLinktasks
     End Function
 
     ' Remember a linked task's name so the completion message can name the tasks
-    ' that were linked (MPCLINK-896). Only the first few names are kept.
+    ' that were linked. Only the first few names are kept.
     Private Sub NoteLinkedName(names As List(Of String), t As MSProject.Task)
         ' Names are capped at five to keep the completion message short. The caller's linked count
         ' still rises for every task.
@@ -272,7 +272,7 @@ Module MPCLinktasks
         Dim tasks As MSProject.Tasks
         ' MPCMILES 46 variables
         Dim bcanceledrun As Boolean = False
-        Dim bshowstatus As Boolean = False 'MPCLINK-896 open the status dialog for large runs
+        Dim bshowstatus As Boolean = False 'open the status dialog for large runs
         Dim linkedtasks As Integer = 0
         Dim lastrownumber As Integer
         Dim linkedtasknames As New List(Of String)
@@ -301,14 +301,14 @@ Module MPCLinktasks
             tasks = Nothing
         End Try
 
-        'MPCLINK-896 reset the per-run caches so a fresh run resolves its
+        'reset the per-run caches so a fresh run resolves its
         'thresholds and columns once, then each task only repeats the cheap
         'per-task work
         mLinkOnceDone = False
         mLinkToolboxRow = 0
         mLinkColumnTags = Nothing
 
-        'MPCLINK-896 reset the phase stopwatches and start the whole-link clock
+        'reset the phase stopwatches and start the whole-link clock
         mSwLinkInsert.Reset()
         mSwLinkCells.Reset()
         mSwLinkSymbols.Reset()
@@ -316,7 +316,7 @@ Module MPCLinktasks
         mSwLinkMarker.Reset()
         mSwLink.Restart()
 
-        'MPCLINK-896 open the status dialog only for runs above LinkStatusFormFrom tasks
+        'open the status dialog only for runs above LinkStatusFormFrom tasks
         bshowstatus = totaltasks > LinkStatusFormFrom
         ' The check is strictly greater than, so 100 tasks run without the dialog and 101 tasks
         ' open it.
@@ -326,7 +326,7 @@ Module MPCLinktasks
 
         Dim i As Integer = 0
 
-        'MPCLINK-896 wrap the whole linking run in BulkUpdateBegin/BulkUpdateEnd
+        'wrap the whole linking run in BulkUpdateBegin/BulkUpdateEnd
         BulkUpdateBegin(objMilestonesLinking)
         If tasks Is Nothing Then
             'selection could not be read, nothing to link
@@ -337,13 +337,13 @@ Module MPCLinktasks
                 'add check on nothing
                 i = i + 1
                 If Not tsk Is Nothing Then
-                    'MPCLINK-896  check for cancel between task rows
+                    'check for cancel between task rows
                     If bshowstatus AndAlso LinkCanceled(i, totaltasks) Then
                         bcanceledrun = True
                         Exit For
                     End If
 
-                    'MPCLINK-896  timing instrumentation
+                    'timing instrumentation
                     mSwLinkInsert.Start()
                     ' Each task gets its own new row at milestonesrow, and the row then advances
                     ' by one. For example, a start row of 5 and three tasks give rows 5, 6 and 7,
@@ -365,7 +365,7 @@ Module MPCLinktasks
                     milestonesrow = milestonesrow + 1
                 End If
             Next tsk
-            'MPCLINK-896 realign the '@' page markers once for the whole run instead
+            'realign the '@' page markers once for the whole run instead
             'of once per inserted row
             If lastrownumber > 0 Then
                 Setcorrectpagenumber(lastrownumber, objMilestonesLinking)
@@ -378,7 +378,7 @@ Module MPCLinktasks
             For Each tsk In tasks
                 i = i + 1
                 If Not tsk Is Nothing Then
-                    'MPCLINK-896  check for cancel between task rows
+                    'check for cancel between task rows
                     If bshowstatus AndAlso LinkCanceled(i, totaltasks) Then
                         bcanceledrun = True
                         Exit For
@@ -430,7 +430,7 @@ Module MPCLinktasks
         End If
 
         'MPCTASKMRG System message
-        'MPCLINK-896 name the linked tasks so an operator can confirm the right tasks went in
+        'name the linked tasks so an operator can confirm the right tasks went in
         If linkedtasknames.Count > 0 Then
             ' At most five names are kept, so ", ..." marks that more tasks were linked than are
             ' listed.
@@ -501,7 +501,7 @@ Module MPCLinktasks
         If Not bnotaskselected Then
             Try
 
-                'MPCLINK-896 resolve the project once per run (used by SetLastUsedMPPFile)
+                'resolve the project once per run (used by SetLastUsedMPPFile)
                 'and the column-by-column read below instead of once per task
                 If Not mLinkOnceDone Then
                     If iUseKeyedUniqueID = 0 Then
@@ -597,7 +597,7 @@ Module MPCLinktasks
                     Cleanupandend()
                 End If
                 Logthis("point 3", "linktaskrow3", objmilestones)
-                'MPCLINK-896 this call runs once per run, not once per linked task
+                'this call runs once per run, not once per linked task
                 If Not mLinkOnceDone Then
                     objMilestonesLinking.Use20Columns()
                 End If
@@ -612,7 +612,7 @@ Module MPCLinktasks
                     If iTagTaskRows = 1 Then
                         Logthis("point 6", "linktaskrow3", objmilestones)
                         If bupdatecolumns Then
-                            mSwLinkCells.Start() 'MPCLINK-896
+                            mSwLinkCells.Start()
                             columnstring = actualuniqueid
                             ' The nickname is appended only when it is longer than two characters
                             ' and isn't "none". For example, ID "1234" with nickname "Plan" gives
@@ -622,7 +622,7 @@ Module MPCLinktasks
                             End If
                             Logthis("tagging row" & milestonesrow & "with realuid:" & columnstring, "linktaskrow3", objmilestones)
                             TagRowCells(objMilestonesLinking, milestonesrow, Trim(columnstring))
-                            'MPCLINK-896 the column tags are read for the first task only;
+                            'the column tags are read for the first task only;
                             'every later task reuses the cached set
                             If mLinkColumnTags Is Nothing Then
                                 ' Cache the 20 column tags.
@@ -653,8 +653,8 @@ Module MPCLinktasks
                             If iOutlineTasks = 1 Then
                                 objMilestonesLinking.setoutlinelevel(milestonesrow, actualsummarylevel)
                             End If
-                            mSwLinkCells.Stop() 'MPCLINK-896
-                        End If 'MPCLINK-896 bupdatecolumns
+                            mSwLinkCells.Stop()
+                        End If 'bupdatecolumns
                     End If
                 End If
             Catch ex As Exception
@@ -664,7 +664,7 @@ Module MPCLinktasks
             End Try
         End If
 
-        'MPCLINK-896 reached when no task is selected
+        'reached when no task is selected
         If bnotaskselected Then
             DoStandardMessageBox("No task selected")
             objMilestonesLinking.keepscheduleopen()
@@ -723,11 +723,11 @@ Module MPCLinktasks
 
                 End If
 
-                mSwLinkSymbols.Start() 'MPCLINK-896
+                mSwLinkSymbols.Start()
                 ' The toolbox is built once per run, and its start row then replaces the registry
                 ' Toolbox_Row for every task in the run.
                 If iOptimizeSymbology = 1 Then
-                    'MPCLINK-896 resolve the optimization toolbox once per run
+                    'resolve the optimization toolbox once per run
                     If mLinkToolboxRow < 1 Then
                         mLinkToolboxRow = Settoolboxoptimized()
                     End If
@@ -762,12 +762,12 @@ Module MPCLinktasks
                     ' False and refreshes once at the end.
                     If bRefresh Then objMilestonesLinking.refreshtask(startSymbolnumber)
                 End With
-                mSwLinkSymbols.Stop() 'MPCLINK-896
+                mSwLinkSymbols.Stop()
                 ' The sort runs only on the insert path with standard symbology. The overwrite
                 ' path does not sort the shared row per task.
                 If bupdatecolumns Then
                     If UseStandardSymbology = 1 Then
-                        'MPCLINK-896 time the sort separately
+                        'time the sort separately
                         mSwLinkSort.Start()
                         objMilestonesLinking.sortsymbols(milestonesrow)
                         mSwLinkSort.Stop()

@@ -30,7 +30,7 @@ Partial Public Module MPCaltezo
             Try
                 i = SmartStringToInt(objmilestones.getnumberofsymbolsinline(currenttask), 1)
                 ' Note that normally, a task only has 1 pc% symbol.
-                ' Fix for Tasker 4079 crash - protection against failure (during getsymbolproperty)
+                ' Protection against failure (during getsymbolproperty)
                 Try
                     For y = 1 To i
                         tbsymbol = SmartStringToInt(objmilestones.getsymbolproperty(currenttask, y, "symboltype"), 1)
