@@ -135,12 +135,12 @@ Module MPCLinktasks
             tempstring2 = "uniqueid"
             ' The ID field name is copied to projectrefreshvariable and passed to
             ' Setcommonuniqueid. Gettherealuid and Gettherealuid2 repeat this on every call.
-            TaskIDField_Linking = Getregistrysetting(tempstring, tempstring2) ' MPCEDIT build 49
+            TaskIDField_Linking = Getregistrysetting(tempstring, tempstring2)
             projectrefreshvariable = TaskIDField_Linking
             Setcommonuniqueid(projectrefreshvariable)
             tempstring2 = "Toolbox_Row"
             tempstring = "1"
-            Toolbox_Row = Getregistrysettinginteger(tempstring2, tempstring) ' MPCMILES 37
+            Toolbox_Row = Getregistrysettinginteger(tempstring2, tempstring)
 
             tempstring = "iAddSymbology"
             tempstring2 = "0"
@@ -270,7 +270,6 @@ Module MPCLinktasks
         Dim tsk As MSProject.Task
         Dim startingrow As Integer
         Dim tasks As MSProject.Tasks
-        ' MPCMILES 46 variables
         Dim bcanceledrun As Boolean = False
         Dim bshowstatus As Boolean = False 'open the status dialog for large runs
         Dim linkedtasks As Integer = 0
@@ -351,7 +350,7 @@ Module MPCLinktasks
                     objMilestonesLinking.inserttaskline(milestonesrow)
                     mSwLinkInsert.Stop()
 
-                    'MPCTAGNEWROWS mark the newly inserted row
+                    'mark the newly inserted row
                     mSwLinkMarker.Start()
                     objMilestonesLinking.putcell(milestonesrow, 10, ".....")
                     mSwLinkMarker.Stop()
@@ -415,7 +414,7 @@ Module MPCLinktasks
             MsgBox("Please review task selection.  A maximum of 500 symbols can be added to any single task row.")
         End If
         objMilestonesLinking.refresh()
-        'MPCMILES 46 message box
+        'message box
 
         If linkedtasks < 1 Then
             linkmessage = "No Microsoft Project tasks were linked."
@@ -429,7 +428,7 @@ Module MPCLinktasks
             End If
         End If
 
-        'MPCTASKMRG System message
+        'System message
         'name the linked tasks so an operator can confirm the right tasks went in
         If linkedtasknames.Count > 0 Then
             ' At most five names are kept, so ", ..." marks that more tasks were linked than are
@@ -458,7 +457,7 @@ Module MPCLinktasks
         Dim columnstring As String
         Dim fieldcontent As String = ""
         Dim symbolnumber As Short
-        Dim nicknamestring As String    'MPCMILES 37 variable
+        Dim nicknamestring As String
         Dim rowtext1, rowtext2, rowtext3 As String
         Dim finishtext1, finishtext2, finishtext3 As String
         Dim startSymbolnumber As Integer
@@ -554,7 +553,6 @@ Module MPCLinktasks
                 tempstring2 = "none"
                 FinishSymbolNoteField = Getregistrysetting(tempstring, tempstring2)
 
-                'MPCTAGNEWROWS
                 If iUseKeyedUniqueID = 0 Then
                     Logthis("retrieve activetask: " & tsk.Name, "linktaskrow3", objmilestones)
                     actualuniqueid = Gettherealuid2(tsk)
@@ -645,7 +643,6 @@ Module MPCLinktasks
                             Next n
 
                             'end import row tags to new row
-                            'MPCNEWROWTHRESHOLD
                             'indentation work for new rows
                             If actualsummarylevel = 0 Then actualsummarylevel = 1
                             If actualsummarylevel > 20 Then actualsummarylevel = 20
@@ -673,7 +670,7 @@ Module MPCLinktasks
             Exit Sub
         End If
 
-        'MPCKEYEDUNIQUEID apparently, this code is only executed more than 1 time when creating new rows
+        'apparently, this code is only executed more than 1 time when creating new rows
         'it adds a task symbol and updates tagging information for the row below
         If iUseKeyedUniqueID = 1 Then
 
@@ -749,7 +746,6 @@ Module MPCLinktasks
                             PutOutSingleRowUsingNumberedSymbologyforCodedSymbolsAndBars(Toolbox_Row, iuid, symbologytypeindex, startSymbolnumber, tsk, objProjectLinking, objMilestonesLinking, statusdatefield)
                         End If
                     Else
-                        'MPCLINK2010
                         If SmartStringToInt(CStr(.getnumberofsymbolsinline(startSymbolnumber)), 0) > 490 Then
                             bTooManySymbols = True
                         End If
@@ -787,8 +783,7 @@ Module MPCLinktasks
         Dim bbegintoolboxrow As Integer
         ' A symbology type outside 1 to 12 leaves the start row at 1.
         bbegintoolboxrow = 1
-        'MPCMILES 37 code
-        Select Case symbologytypeindex 'MPCEDIT 49
+        Select Case symbologytypeindex
             Case Is = 1 'd family like new york
                 bbegintoolboxrow = 17
 
@@ -852,7 +847,7 @@ Module MPCLinktasks
             .settoolboxsymbolproperty(40, "usage", "status")
             .settoolboxhorizontalconnectorproperty(20, "type", 64)
 
-            'baseline 'MPCMILES 37 code
+            'baseline
             .settoolboxsymbolproperty(41, "type", 1)
             .settoolboxsymbolproperty(41, "usage", "normal")
 
@@ -869,7 +864,6 @@ Module MPCLinktasks
 
             .settoolboxsymbolproperty(44, "verticallevel", 1)
             .settoolboxhorizontalconnectorproperty(21, "type", 1)
-            'MPCMILES 37 code
             .settoolboxhorizontalconnectorproperty(22, "type", 9)
             .settoolboxsymbolproperty(47, "type", 1)
             .settoolboxsymbolproperty(47, "usage", "baseline")
@@ -896,7 +890,7 @@ Module MPCLinktasks
         End With
         Return bbegintoolboxrow
     End Function
-    Public Sub Linksymbols2() 'MPCLINK 38 tag one row in MPP file with sequence reference and then link the other one
+    Public Sub Linksymbols2() 'tag one row in MPP file with sequence reference and then link the other one
         Dim milestonesrow As Short
         Dim tempstring, tempstring2 As String
         Dim startSymbolnumber As Short
@@ -909,7 +903,7 @@ Module MPCLinktasks
         Dim startsymboltext2 As String
         Dim startsymboltext3 As String
         Dim startsymbolnote As String
-        Dim nicknamestring As String = ""   'MPCMILES 37 variable
+        Dim nicknamestring As String = ""
         Dim mppfilename As String
         Dim bsymbolselected As Boolean = False
         tempstring = "iupdatetextanddates"
@@ -934,7 +928,7 @@ Module MPCLinktasks
             startsymboltext1 = Getregistrysetting(tempstring2, tempstring)
             tempstring = "projectrefreshvariable"
             tempstring2 = "uniqueid"
-            TaskIDField_Linking = Getregistrysetting(tempstring, tempstring2) ' MPCEDIT build 49
+            TaskIDField_Linking = Getregistrysetting(tempstring, tempstring2)
             projectrefreshvariable = TaskIDField_Linking
             tempstring2 = "StartSymbolTextLine1"
             tempstring = "name"
@@ -1022,7 +1016,7 @@ Module MPCLinktasks
             ' interface then tags all 20 cells with the ID, fills the tagged columns and returns.
             ' Any other interface falls through to "No task selected".
             If startSymbolnumber <= 0 Then
-                If ProjectInterfaceType = "linktaskrow" Then 'MPCMILES9
+                If ProjectInterfaceType = "linktaskrow" Then
                     For i As Short = 1 To 20
                         objMilestonesLinking.putcelltag(milestonesrow, i, Trim(actualuniqueid))
                         Dim columntag As String = objMilestonesLinking.getcolumnproperty(i, "columntag")
@@ -1067,7 +1061,7 @@ Module MPCLinktasks
                 startminute = Minute(startdate)
                 starthour = Hour(startdate)
                 If bGetTaskValueDateValid = False Then
-                    objMilestonesLinking.displaymessagebox("Date field: " & GetFullUpperCaseText(TaskDateField_Linking, TaskDateField_Linking) & " is empty.") 'MPCMILES 37 system message
+                    objMilestonesLinking.displaymessagebox("Date field: " & GetFullUpperCaseText(TaskDateField_Linking, TaskDateField_Linking) & " is empty.") 'system message
                     objMilestonesLinking.keepscheduleopen()
 
                     Cleanupandend()
@@ -1118,7 +1112,7 @@ Module MPCLinktasks
         objProjectLinking = Nothing
         Cleanupandend()
     End Sub
-    Public Sub Linksymbols2KeyedUniqueID() 'MPCLINK 38 tag one row in MPP file with sequence reference and then link the other one
+    Public Sub Linksymbols2KeyedUniqueID() 'tag one row in MPP file with sequence reference and then link the other one
         Dim milestonesrow As Short
         Dim tempstring, tempstring2 As String
         Dim symbolnumber As Short
@@ -1147,7 +1141,7 @@ Module MPCLinktasks
             Getregistrysetting(tempstring, tempstring2)
             tempstring2 = "projectrefreshvariable"
             tempstring = "uniqueid"
-            TaskIDField_Linking = Getregistrysetting(tempstring2, tempstring) ' MPCEDIT build 49
+            TaskIDField_Linking = Getregistrysetting(tempstring2, tempstring)
 
             projectrefreshvariable = TaskIDField_Linking
             Setcommonuniqueid(projectrefreshvariable)
@@ -1177,7 +1171,7 @@ Module MPCLinktasks
             tempstring = "milestonessymbol"
             tempstring2 = "0"
             symbolnumber = Getregistrysetting(tempstring, tempstring2)
-            If milestonesrow < 1 Then 'MPCMILES9
+            If milestonesrow < 1 Then
                 Exit Try
             End If
 
@@ -1231,7 +1225,7 @@ Module MPCLinktasks
 
     End Sub
     Public Function Gettherealfieldtext2(ByVal whichfield As String, ByVal tsk As MSProject.Task) As String
-        'MPCMILES9 testcode
+        'testcode
         'should test value to see if empty and periods then tab and append one tab before adding cell text
         'and subtract 1 from j to set back to same value
         Dim othervalue As String = ""
@@ -1255,7 +1249,7 @@ Module MPCLinktasks
 
     End Function
     Public Function Gettherealfieldtext(ByVal whichfield As String) As String
-        'MPCMILES9 testcode
+        'testcode
         'should test value to see if empty and periods then tab and append one tab before adding cell text
         'and subtract 1 from j to set back to same value
         Dim othervalue As String = ""
@@ -1283,7 +1277,6 @@ Module MPCLinktasks
         Return BrasaFen.MPCWizFns.Fixupsymbolnote(symbolnotetoconvert)
     End Function
     Public Function Gettherealuid2(ByVal tsk As MSProject.Task) As String
-        'MPCMILES 35 fix
         Dim therealuid As String = "NA"
         Dim tempstring2, tempstring As String
         Try
@@ -1292,12 +1285,12 @@ Module MPCLinktasks
             therealuid = tsk.UniqueID
             tempstring = "projectrefreshvariable"
             tempstring2 = "uniqueid"
-            TaskIDField_Linking = Getregistrysetting(tempstring, tempstring2) ' MPCEDIT build 49
+            TaskIDField_Linking = Getregistrysetting(tempstring, tempstring2)
             projectrefreshvariable = TaskIDField_Linking
             Setcommonuniqueid(projectrefreshvariable)
             If LCase(TaskIDField_Linking) <> "uniqueid" Then
                 therealuid = GetTaskValue(tsk, TaskIDField_Linking)
-                therealuid = LCase(Replace(therealuid, " ", "")) 'MPCMILESDATABASE2009 fix
+                therealuid = LCase(Replace(therealuid, " ", ""))
             End If
         Catch ex As Exception
             tempstring2 = "E1"
@@ -1308,7 +1301,6 @@ Module MPCLinktasks
 
     End Function
     Public Function Gettherealuid() As String
-        'MPCMILES 35 fix
         Dim therealuid As String = "NA"
         Dim tempstring2, tempstring As String
         Try
@@ -1316,14 +1308,14 @@ Module MPCLinktasks
             therealuid = objProjectLinking.Application.ActiveCell.Task.UniqueID
             tempstring = "projectrefreshvariable"
             tempstring2 = "uniqueid"
-            TaskIDField_Linking = Getregistrysetting(tempstring, tempstring2) ' MPCEDIT build 49
+            TaskIDField_Linking = Getregistrysetting(tempstring, tempstring2)
             projectrefreshvariable = TaskIDField_Linking
             Setcommonuniqueid(projectrefreshvariable)
             If LCase(TaskIDField_Linking) <> "uniqueid" Then
                 Dim tempt As MSProject.Task
                 tempt = objProjectLinking.Application.ActiveCell.Task
                 therealuid = GetTaskValue(tempt, TaskIDField_Linking)
-                therealuid = LCase(Replace(therealuid, " ", "")) 'MPCMILESDATABASE2009 fix
+                therealuid = LCase(Replace(therealuid, " ", ""))
             End If
         Catch ex As Exception
             tempstring2 = "E1"
