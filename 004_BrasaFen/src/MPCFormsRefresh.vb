@@ -618,31 +618,31 @@ Public Module MPCFormsRefresh
                     ' an empty or "none" field only skips that slot.
                     For slot = 1 To 3
                         If UBound(multi) < slot + 1 Then Exit For
-                        Dim xrefreshstritn As String = Trim(multi(slot + 1))
-                        If Len(xrefreshstritn) < 1 OrElse LCase(xrefreshstritn) = "none" Then Continue For
-                        Dim xrefshredlvalhdbd As String
-                        xrefshredlvalhdbd = CStr(GetTaskValuexml(masterIdx, xrefreshstritn, objmilestones))
-                        Dim ccxx123 As String = FormatSymbolText(xrefshredlvalhdbd, xrefreshstritn)
+                        Dim symbolfield As String = Trim(multi(slot + 1))
+                        If Len(symbolfield) < 1 OrElse LCase(symbolfield) = "none" Then Continue For
+                        Dim fieldvalue As String
+                        fieldvalue = CStr(GetTaskValuexml(masterIdx, symbolfield, objmilestones))
+                        Dim newsymboltext As String = FormatSymbolText(fieldvalue, symbolfield)
                         Dim symboltext As String = objmiles.getsymbolproperty(L, S, "SymbolText", slot)
-                        If Not ccxx123 = symboltext Then
-                            objmiles.setsymbolproperty(L, S, "SymbolText", ccxx123, slot)
+                        If Not newsymboltext = symboltext Then
+                            objmiles.setsymbolproperty(L, S, "SymbolText", newsymboltext, slot)
                             nTextNoteChanges = nTextNoteChanges + 1
-                            RecordP6Change(xrefrencefield, masterName, "text (" & xrefreshstritn & "): """ & symboltext & """  ->  """ & ccxx123 & """", changesByUid, nameByUid, uidOrder)
+                            RecordP6Change(xrefrencefield, masterName, "text (" & symbolfield & "): """ & symboltext & """  ->  """ & newsymboltext & """", changesByUid, nameByUid, uidOrder)
                         End If
                     Next
 
                     ' The note field is multi(5); an empty or "none" value leaves the symbol note
                     ' untouched.
                     If UBound(multi) >= 5 Then
-                        Dim xrefreshstritn As String = Trim(multi(5))
-                        If Len(xrefreshstritn) > 0 AndAlso Not LCase(xrefreshstritn) = "none" Then
-                            Dim ccxx123none As String = Fixupsymbolnote(GetTaskValuexml(masterIdx, xrefreshstritn, objmilestones))
+                        Dim symbolfield As String = Trim(multi(5))
+                        If Len(symbolfield) > 0 AndAlso Not LCase(symbolfield) = "none" Then
+                            Dim newsymbolnote As String = Fixupsymbolnote(GetTaskValuexml(masterIdx, symbolfield, objmilestones))
                             Dim symbolnote As String = objmiles.getsymbolproperty(L, S, "SymbolNotes")
 
-                            If Not ccxx123none = symbolnote Then
-                                objmiles.setsymbolproperty(L, S, "SymbolNotes", ccxx123none)
+                            If Not newsymbolnote = symbolnote Then
+                                objmiles.setsymbolproperty(L, S, "SymbolNotes", newsymbolnote)
                                 nTextNoteChanges = nTextNoteChanges + 1
-                                RecordP6Change(xrefrencefield, masterName, "note (" & xrefreshstritn & ") updated", changesByUid, nameByUid, uidOrder)
+                                RecordP6Change(xrefrencefield, masterName, "note (" & symbolfield & ") updated", changesByUid, nameByUid, uidOrder)
                             End If
                         End If
                     End If
