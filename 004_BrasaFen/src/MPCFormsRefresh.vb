@@ -497,7 +497,7 @@ Public Module MPCFormsRefresh
                 ' Keys are trimmed and lowercased, and the first task with a given value wins. A
                 ' refresh-variable value repeated in the XML therefore always resolves to the
                 ' lowest task index. Empty values never become keys.
-                Dim k As String = LCase(Trim(CStr(GetTaskValuexml(t1, projectrefreshvariable, objmilestones))))
+                Dim k As String = LCase(Trim(GetTaskValuexml(t1, projectrefreshvariable, objmilestones)))
                 If Len(k) > 0 AndAlso Not xmlMatchIndex.ContainsKey(k) Then xmlMatchIndex(k) = t1
             Next
             Dim xmlIdIndex As New Dictionary(Of String, Integer)
@@ -506,7 +506,7 @@ Public Module MPCFormsRefresh
                 Dim idvals As String() = {"uniqueid", "activityid", "guid"}
                 Dim idv As String
                 For Each idv In idvals
-                    Dim iv As String = LCase(Trim(CStr(GetTaskValuexml(a1, idv, objmilestones))))
+                    Dim iv As String = LCase(Trim(GetTaskValuexml(a1, idv, objmilestones)))
                     ' First task wins here too, across all three id kinds, so a uniqueid on one
                     ' task and the same text as another task's guid resolve to whichever task
                     ' index comes first.
@@ -621,7 +621,7 @@ Public Module MPCFormsRefresh
                         Dim symbolfield As String = Trim(multi(slot + 1))
                         If Len(symbolfield) < 1 OrElse LCase(symbolfield) = "none" Then Continue For
                         Dim fieldvalue As String
-                        fieldvalue = CStr(GetTaskValuexml(masterIdx, symbolfield, objmilestones))
+                        fieldvalue = GetTaskValuexml(masterIdx, symbolfield, objmilestones)
                         Dim newsymboltext As String = FormatSymbolText(fieldvalue, symbolfield)
                         Dim symboltext As String = objmiles.getsymbolproperty(L, S, "SymbolText", slot)
                         If Not newsymboltext = symboltext Then
