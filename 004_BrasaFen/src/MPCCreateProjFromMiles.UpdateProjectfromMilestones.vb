@@ -141,7 +141,6 @@ Partial Public Module MPCCreateProjFromMiles
         MSProjectFileName = Getregistrysetting("ExportUpdateProjectFileName", "")
         Saveregistrysetting("MSProjectFileName", MSProjectFileName)
         objmilestones = Getmilestonesobjectfile(MilestonesFileName)
-        objmilestones = objmilestones
         With objmilestones
             If objmilestones Is Nothing Then DoStandardMessageBox("Trouble getting Milestones object") : CleanupAndEnd()
             objproject = CType(GetObject(MSProjectFileName), Microsoft.Office.Interop.MSProject.Project)

@@ -128,7 +128,6 @@ Public Module MPCFormsRefresh
             objmilestonestemp = objmilestones
             Try
                 MilesSetStatusMessage("0 %", "", "", objmilestones)
-                objmilestones = objmilestones
                 ' Zeroes AutomationInt on every symbol, so flags left by an earlier run are not
                 ' read as current.
                 ClearAllAutomationIntegers()
@@ -262,7 +261,6 @@ Public Module MPCFormsRefresh
 
         End If
         Try
-            objmilestones = objmilestones
             FormRefreshscreen.CHKRefreshTextAndNotes.Enabled = True
             FormRefreshscreen.CHKRefreshPC.Enabled = True
             iRefreshSymbolText = 1
@@ -379,7 +377,6 @@ Public Module MPCFormsRefresh
                 objmilestones = Getmilestonesobject()
             End If
 
-            objmilestones = objmilestones
             objmilestonestemp = objmilestones
 
             Try
@@ -443,7 +440,6 @@ Public Module MPCFormsRefresh
                 objmilestones = Getmilestonesobject()
             End If
 
-            objmilestones = objmilestones
             objmilestonestemp = objmilestones
 
             Try
@@ -1318,7 +1314,6 @@ Public Module MPCFormsRefresh
                 End If
             End If
         Next tyy
-        Unusedsymbol = Unusedsymbol
     End Function
     ''' <summary>
     ''' Field names must be lowercase with no spaces. Anything not listed falls back to the task's
