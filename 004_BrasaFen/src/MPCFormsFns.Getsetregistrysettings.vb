@@ -3,11 +3,9 @@ Imports BrasaFen
 Partial Public Module MPCFormsFns
 
     Public Function Getnumberdecimalseparator() As String
-        Dim programname As String
         ' This returns the current culture's separator, for example "." under en-US and "," under
         ' de-DE.
-        programname = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
-        Getnumberdecimalseparator = programname
+        Getnumberdecimalseparator = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
     End Function
 
     Public Sub Getsymbolandconnectorbitmapnames(ByVal height As Integer)
