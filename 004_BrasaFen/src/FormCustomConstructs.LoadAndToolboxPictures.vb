@@ -18,13 +18,13 @@ Partial Public Class FormCustomConstructs
         MoveTheForm(Me)
 
 
-        Dim bsw As Integer = BTNSymbol1.Height  'Height of the symbol picture box
-        Dim bsh As Integer = BTNSymbol1.Width   'Width of the symbol picture box
+        Dim bsh As Integer = BTNSymbol1.Height  'Height of the symbol picture box
+        Dim bsw As Integer = BTNSymbol1.Width   'Width of the symbol picture box
 
-        Dim bbw As Integer = BTNBar1.Height     'height of the bar picture box 
-        Dim bbh As Integer = BTNBar1.Width      'width of the bar picture box 
+        Dim bbh As Integer = BTNBar1.Height     'height of the bar picture box 
+        Dim bbw As Integer = BTNBar1.Width      'width of the bar picture box 
 
-        Getcustomsymbolandconnectorbitmapnames(bsw - 2)  'Make the bitmaps for the 1st symbol
+        Getcustomsymbolandconnectorbitmapnames(bsh - 2)  'Make the bitmaps for the 1st symbol
         Gettaskformatbitmapnames()              'Make names for task format dialog
 
         Call Getcustomconstructsettings()          'Get extra user settings

@@ -630,14 +630,14 @@ Module MPCLinktasks
                                 Next i
                                 mLinkColumnTags = columntags
                             End If
-                            Dim antistring As String
+                            Dim columnfield As String
                             For n As Short = 1 To 20
-                                antistring = mLinkColumnTags(n)
+                                columnfield = mLinkColumnTags(n)
                                 ' Columns tagged "none" or with a tag of one character or less are
                                 ' left as they are. For example, the "....." marker in column 10
                                 ' survives unless column 10 carries a field tag.
-                                If antistring <> "none" And Len(antistring) > 1 Then
-                                    fieldcontent = Gettherealfieldtext2(antistring, tsk)
+                                If columnfield <> "none" And Len(columnfield) > 1 Then
+                                    fieldcontent = Gettherealfieldtext2(columnfield, tsk)
                                     objMilestonesLinking.putcell(milestonesrow, n, fieldcontent)
                                 End If
                             Next n

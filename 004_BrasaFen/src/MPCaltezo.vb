@@ -124,7 +124,7 @@ Partial Public Module MPCaltezo
 
     Public Sub PutOutAheadBehind(ByRef tsk As MSProject.Task, ByRef taskno As Integer)
         Dim aheadbehind As Object = objmilestones
-        Dim zstringxxx As String
+        Dim paddedtaskname As String
         Dim dateA As Date
 
         FNname = "PutOutAheadBehind"
@@ -163,7 +163,7 @@ Partial Public Module MPCaltezo
 
             dateA = CType(tsk.Start, Date)
             milesdatestring = FormatTheDateStringShort(objmilestones, dateA)
-            zstringxxx = "  " & tsk.Name & "  "
+            paddedtaskname = "  " & tsk.Name & "  "
             If tsk.Finish <> "" Then
                 milesdatestring = FormatTheDateStringShort(objmilestones, CType(tsk.Finish, Date))
                 ' Symbol 2 marks the finish and symbol 1 the baseline finish. The text positions
