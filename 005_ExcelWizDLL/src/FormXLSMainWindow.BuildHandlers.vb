@@ -156,7 +156,7 @@ Partial Public Class FormXLSMainWindow
 
         StartupTrace("entry: checks done")
         ' Drop any template loaded before, so a cancelled swim lane never shows
-        ' the previous project's chart (#424).
+        ' the previous project's chart.
         ForgetLoadedTemplate()
 
         GetSelections()
@@ -219,7 +219,7 @@ Partial Public Class FormXLSMainWindow
 
     ''' <summary>
     ''' Standard (non swim lane) build from this form: go straight to the Chart
-    ''' Type page (#426).  The form stays open, so Cancel on the following pages
+    ''' Type page.  The form stays open, so Cancel on the following pages
     ''' returns to it with everything entered here intact.
     ''' </summary>
     Public Sub HandleBuiltin()
@@ -296,7 +296,7 @@ Partial Public Class FormXLSMainWindow
 
         StartupTrace("entry: checks done")
         ' Drop any template loaded before, even the last swim lane template, so this
-        ' chart comes from the page chosen on the Chart Type page (#424).
+        ' chart comes from the page chosen on the Chart Type page.
         ForgetLoadedTemplate()
 
         GetSelections()
@@ -305,7 +305,7 @@ Partial Public Class FormXLSMainWindow
         CaptureSelectedRangeForBuild()
 
         ' Keep the columns the entry screen was verified against, so a template
-        ' carrying columns from another list cannot mislead the row boxes (#311 #417 #419).
+        ' carrying columns from another list cannot mislead the row boxes.
         SaveExcelColumns("ExcelCurrentMap")
 
         StartupTrace("entry: selections and map saved")
@@ -320,11 +320,11 @@ Partial Public Class FormXLSMainWindow
             sTemplateName = Getregistrysetting("ptemplatename", "")
             sTemplatePath = Getregistrysetting("excharttemplate", "")
         ElseIf fromBuiltin Then
-            ' This form's built-in button (#433).
+            ' This form's built-in button.
             sTemplateName = Getregistrysetting("xlslastbuiltintemplate", "")
         End If
 
-        ' No template, or a coded one other than birdsonthewire (#427): use the
+        ' No template, or a coded one other than birdsonthewire: use the
         ' default template.
         If Len(Trim(sTemplateName)) < 1 OrElse _
           (IsCodedTemplateKey(sTemplateName) AndAlso _
