@@ -10,7 +10,7 @@ Public Class FormXLSWizardSwimLaneSettings
     Private Sub FormXLSWizardSwimLaneSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         XLSCardStyle.MakeCard(Me)
         ' Esc clicks BTNClose, so it also returns OK.
-        Me.CancelButton = CType(BTNClose, IButtonControl)
+        Me.CancelButton = BTNClose
     End Sub
 
     Private Sub BTNClose_Click(sender As Object, e As EventArgs) Handles BTNClose.Click

@@ -395,7 +395,7 @@ Public Module XLSCardStyle
             g.Clear(backdrop)
             g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
 
-            Dim bodyColor As Color = CType(b, ButtonBase).BackColor
+            Dim bodyColor As Color = b.BackColor
             If Not b.Enabled Then
                 bodyColor = Blend(bodyColor, XLSTheme.Surface, 0.55)
             ElseIf state = 2 Then
@@ -455,7 +455,7 @@ Public Module XLSCardStyle
                 flags = TextFormatFlags.VerticalCenter Or TextFormatFlags.HorizontalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPadding
             End If
             ' Draw the text
-            TextRenderer.DrawText(g, CType(b, ButtonBase).Text, b.Font,
+            TextRenderer.DrawText(g, b.Text, b.Font,
                      tr, textColor, flags)
         Catch
         End Try

@@ -204,7 +204,7 @@ Partial Public Module XLSCommonFunctions
 
         Dim tmpCCSymFixed1List As String
         Saveregistrysetting("PercentCompleteFieldX", PercentCompleteField)
-        Saveregistrysetting("CCSymShowNoteStringX", CStr(sns))
+        Saveregistrysetting("CCSymShowNoteStringX", sns)
         Saveregistrysetting("CCPercentCompleteStringX", pctcompletelist)
         Saveregistrysetting("CCSymShapeStringX", tplist)
         Saveregistrysetting("CCDateFieldStringX", datelist)

@@ -36,7 +36,7 @@ Public Module XLSLinkRows
 
         ' Lower-cased so it can be compared with KindRows and KindSymbol. The & "" turns Nothing
         ' into "".
-        LinkKind = LCase(Trim(CStr(kind) & ""))
+        LinkKind = LCase(Trim(kind & ""))
 
         '--- Start the form 
 

@@ -232,7 +232,7 @@ Public Module ModStartup
     Private Sub RestoreWorkbookWindows(ByVal wb As Object)
         Try
             If wb Is Nothing Then Return
-            For Each w As Object In CType(wb, Object).Windows
+            For Each w As Object In wb.Windows
                 Try
                     ' -4140 is xlMinimized. Minimized workbook windows are set to normal so the
                     ' workbook is visible.
@@ -299,7 +299,7 @@ Public Module ModStartup
             Dim target As String = LCase(Trim(xlfile & ""))
             Dim targetName As String = ""
             Try : targetName = LCase(IO.Path.GetFileName(Trim(xlfile & ""))) : Catch : End Try
-            For Each b As Object In CType(app, Object).Workbooks
+            For Each b As Object In app.Workbooks
                 Dim full As String = ""
                 Dim nm As String = ""
                 Try : full = LCase(CStr(b.FullName)) : Catch : End Try
