@@ -234,9 +234,9 @@ Public Module ModStartup
             If wb Is Nothing Then Return
             For Each w As Object In wb.Windows
                 Try
-                    ' -4140 is xlMinimized. Minimized workbook windows are set to normal so the
+                    ' Minimized workbook windows are set to normal so the
                     ' workbook is visible.
-                    If CInt(w.WindowState) = -4140 Then
+                    If CInt(w.WindowState) = Excel.XlWindowState.xlMinimized Then
                         w.WindowState = Excel.XlWindowState.xlNormal
                     End If
                 Catch : End Try
