@@ -78,7 +78,7 @@ Partial Public Class FormXLSMainWindow
                             ' Only symbols whose type is from 7 to 64, other than 31, are treated
                             ' as icons. Any other type is left untouched, even when its ID matches
                             ' a row.
-                            If symbolType >= 7 AndAlso symbolType <> 31 AndAlso symbolType <= 64 Then
+                            If symbolType >= XLSIconFirstSymbol AndAlso symbolType <> XLSIconPercentSymbol AndAlso symbolType <= 64 Then
                                 'good chance this is icon symbol
                                 useSymbolType = IconSymbolForRow(UniqueToRowOnSelectedSheet(uniqueIDValue), symbolType)
                                 ' Only a changed type is written, so iconsUpdated counts real

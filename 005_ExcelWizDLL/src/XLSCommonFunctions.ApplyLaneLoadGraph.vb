@@ -79,8 +79,8 @@ Partial Public Module XLSCommonFunctions
 
                     ' Slots 1 to 8 are used and slot 0 is left empty, so the chart value-set
                     ' number matches the lane number.
-                    Dim enabled(8) As Integer
-                    Dim laneorders(8) As Dictionary(Of Date, Double)
+                    Dim enabled(XLSLaneLoadMaxLanes) As Integer
+                    Dim laneorders(XLSLaneLoadMaxLanes) As Dictionary(Of Date, Double)
                     Dim numberfound As Integer = 0
                     Dim i As Integer
                     ' Lanes are handed out in code-index order, so the first eight codes that have
@@ -92,7 +92,7 @@ Partial Public Module XLSCommonFunctions
                         acode = Trim(acode)
                         If Len(acode) < 1 Then Continue For
                         If Not laneload.ContainsKey(i) Then Continue For
-                        If numberfound >= 8 Then
+                        If numberfound >= XLSLaneLoadMaxLanes Then
                             Logthis("lane load: code " & codedcode(i) & " is beyond the eighth lane and is not graphed", "ApplyLaneLoadGraph")
                             Continue For
                         End If
@@ -132,7 +132,7 @@ Partial Public Module XLSCommonFunctions
                         fromdate = Nothing
                         todate = Nothing
                     End If
-                    Dim fnames(8) As String
+                    Dim fnames(XLSLaneLoadMaxLanes) As String
                     For i = 1 To numberfound
                         If laneorders(i).Count < 1 Then Continue For
                         Dim j As Integer = enabled(i)

@@ -384,7 +384,7 @@ Partial Public Module XLSCommonFunctions
                     ' Font size has its own Try, so failing to set it does not mark the defaults
                     ' as failed.
                     Try
-                        ms.SetScheduleSymbolNoteDefault("ScheduleNoteFontSize", 6)
+                        ms.SetScheduleSymbolNoteDefault("ScheduleNoteFontSize", XLSNoteFontSize)
                     Catch ex As Exception
                     End Try
                     If noteFrame = 1 Then

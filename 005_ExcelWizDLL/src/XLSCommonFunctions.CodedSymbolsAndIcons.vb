@@ -209,7 +209,7 @@ NextInputrow:
                 End If
                 ' Worked numbers: the first value gets 7; the 24th value gets 7 + 23 = 30; the
                 ' 25th would land on 31 and is moved to 32. The 57th value ends at 64.
-                Dim xsym As Integer = 7 + values.Count
+                Dim xsym As Integer = XLSIconFirstSymbol + values.Count
                 If xsym >= XLSIconPercentSymbol Then xsym += 1   ' keep clear of the percent symbol
                 ' The value is mapped before its toolbox properties are set, so a symbol whose
                 ' setup fails (E2) is still used for that value.

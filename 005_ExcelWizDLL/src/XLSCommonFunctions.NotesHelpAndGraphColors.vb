@@ -20,7 +20,7 @@ Partial Public Module XLSCommonFunctions
             ' The font size has its own Try so a failure here does not skip the rest of the note
             ' settings.
             Try
-                objM.setsymbolproperty(row, symbolno, "SymbolNoteFontSize", 6)
+                objM.setsymbolproperty(row, symbolno, "SymbolNoteFontSize", XLSNoteFontSize)
             Catch
             End Try
 
@@ -105,7 +105,7 @@ Partial Public Module XLSCommonFunctions
         Dim imgs As New System.Collections.Generic.List(Of System.Drawing.Image)
         Dim sfolder As String = LinesAndBarsFolder()
         ' The range 1 to 16 matches combo items 1 to 16; item 0 ("None") has no picture.
-        For n = 1 To 16
+        For n = 1 To NoteConnectorCount
             Dim picture As System.Drawing.Image = Nothing
             Try
                 Dim sfile As String = sfolder & "symbolnoteconnector" & n & ".bmp"
@@ -137,13 +137,13 @@ Partial Public Module XLSCommonFunctions
             cb.ItemHeight = 18
             cb.BeginUpdate()
             cb.Items.Clear()
-            For n = 0 To 16
+            For n = 0 To NoteConnectorCount
                 cb.Items.Add(n)
             Next
             cb.EndUpdate()
             ' An out-of-range value leaves the combo with no selection instead of raising an
             ' error.
-            If selected >= 0 AndAlso selected <= 16 Then
+            If selected >= 0 AndAlso selected <= NoteConnectorCount Then
                 cb.SelectedIndex = selected
             Else
                 cb.SelectedIndex = -1
