@@ -1,7 +1,7 @@
 Imports System.Deployment.Application
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports MSProject = Microsoft.Office.Interop.Excel
+Imports Excel = Microsoft.Office.Interop.Excel
 Imports Office = Microsoft.Office.Core
 Imports System.Text.RegularExpressions
 
@@ -235,7 +235,7 @@ Partial Public Class FormXLSMainWindow
             RememberWorkingSheet(savedSheetName)
             Try : target.Activate() : Catch : End Try
             Try : target.Worksheets(savedSheetName).Activate() : Catch : End Try
-            CurrentWS = CType(WorkingSheet(), MSProject.Worksheet)
+            CurrentWS = CType(WorkingSheet(), Excel.Worksheet)
 
             ' rebuild the current sheet's field picker and field names
             PopulateSheetPicker()
