@@ -35,8 +35,8 @@ Public Class FormXLSWizardAddText
     Private Sub SetSimpleFinishControlsEnabled()
         Try
             Dim coded As Boolean = (iCoded = 1 OrElse IsFinishDatesScattered(ptemplatename)) AndAlso CodedSimpleFinishFormat(ptemplatename)
-            Dim cicdMode As String = FixedUpText(If(ptemplatename, ""))
-            Dim roadmap As Boolean = (iCoded <> 1 AndAlso (cicdMode = "presentationtimeline" OrElse cicdMode = "birdsonthewire"))
+            Dim templateKey As String = FixedUpText(If(ptemplatename, ""))
+            Dim roadmap As Boolean = (iCoded <> 1 AndAlso (templateKey = "presentationtimeline" OrElse templateKey = "birdsonthewire"))
             ' The start text and note controls are disabled for a coded finish
             ' format or a roadmap-style template.
             Dim mirror As Boolean = If(coded, True, roadmap)
