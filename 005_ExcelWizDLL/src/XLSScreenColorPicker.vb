@@ -196,10 +196,10 @@ Public NotInheritable Class XLSScreenColorPicker
 
         Protected Overrides Sub OnDeactivate(e As EventArgs)
             MyBase.OnDeactivate(e)
-            ' mShownOnce ignores deactivation before OnShown has run. DialogResult = 0 (None)
+            ' mShownOnce ignores deactivation before OnShown has run. DialogResult.None
             ' keeps a click's OK or Cancel from being overwritten when closing deactivates the
             ' form.
-            If mShownOnce AndAlso Me.Visible AndAlso DialogResult = 0 Then
+            If mShownOnce AndAlso Me.Visible AndAlso DialogResult = DialogResult.None Then
                 DialogResult = DialogResult.Cancel
             End If
         End Sub
