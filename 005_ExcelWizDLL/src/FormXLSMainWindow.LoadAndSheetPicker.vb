@@ -12,13 +12,13 @@ Partial Public Class FormXLSMainWindow
     Private WithEvents mRaiseTimer As System.Windows.Forms.Timer
 
     Private Sub ApplyCodedProfileSettings(ByVal prof As String)
-        ' E) pick the coded group size for this profile.  This is a session setting --
-        '    we deliberately do NOT write groupcode over top of the user's saved
-        '    registry value for this profile.
+        ' Pick the coded group size for this profile.  This is a session setting --
+        ' we deliberately do NOT write groupcode over top of the user's saved
+        ' registry value for this profile.
         iGroupCode = XLSGroupCodeFromSettings(SmartStringToInt(Getregistrysetting(prof & "_groupcode", "0"), 0))
 
-        ' F) for a coded creation profile we also have to flip the column mapping over
-        '    to the saved symbology, toolbox and row number columns.
+        ' For a coded creation profile we also have to flip the column mapping over
+        ' to the saved symbology, toolbox and row number columns.
         iSymbologyField = FindSpreadsheetColumn(Getregistrysetting("codedsymbolsandbarssymbology"))
         iToolboxRowField = FindSpreadsheetColumn(Getregistrysetting("codedsymbolsandbarstoolbox"))
         iMilestonesRowField = FindSpreadsheetColumn(Getregistrysetting("codedsymbolsandbarsrownumber"))
