@@ -9,7 +9,7 @@ Partial Module XLSCodedFunctions
             CustomConstructInUse = False
         Else
             Dim ct As String = FixedUpText((CCDateField(x)))
-            CustomConstructInUse = CBool(Len(ct) > 0 AndAlso ct <> "none")
+            CustomConstructInUse = Len(ct) > 0 AndAlso ct <> "none"
         End If
 
     End Function
