@@ -152,8 +152,7 @@ Partial Public Module XLSCommonFunctions
 
     Public Sub XLSSetShadowsAndHighlights(objM)
         If objM Is Nothing Then Exit Sub
-        Dim applyshadowsandhighlights As String = "applyshadowsandhighlights"
-        If getregistrysettinginteger(applyshadowsandhighlights, "0") <> 1 Then Exit Sub
+        If getregistrysettinginteger("applyshadowsandhighlights", "0") <> 1 Then Exit Sub
 
         Try
             Dim toolboxcounter As Integer = 1
