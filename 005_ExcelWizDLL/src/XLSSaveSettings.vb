@@ -327,8 +327,8 @@ LeaveFast:
         ' Saving again under the name of the profile that is already loaded skips the overwrite
         ' prompt.
         If Not XLSCommonFunctions.FormXLSMainWindowx Is Nothing AndAlso XLSCommonFunctions.FormXLSMainWindowx.IsProfileLoaded Then
-            Dim sketch As String = XLSCommonFunctions.FormXLSMainWindowx.LoadedProfileName
-            If XLSCommonFunctions.FixedUpText(sketch) = XLSCommonFunctions.FixedUpText(name) Then
+            Dim loadedName As String = XLSCommonFunctions.FormXLSMainWindowx.LoadedProfileName
+            If XLSCommonFunctions.FixedUpText(loadedName) = XLSCommonFunctions.FixedUpText(name) Then
                 Return True
             End If
         End If
