@@ -284,7 +284,7 @@ Public Module MPCIconField
 
             ' Only symbols in the icon range 7..64, minus 31, are remapped; other symbols are left
             ' as they are.
-            If CurrentSymbol >= 7 AndAlso CurrentSymbol <> IconPercentSymbol AndAlso CurrentSymbol <= 64 Then
+            If CurrentSymbol >= IconFirstSymbol AndAlso CurrentSymbol <> IconPercentSymbol AndAlso CurrentSymbol <= 64 Then
                 Dim IconSymbolIndex As Integer = IconSymbolForTask(tsk, CurrentSymbol, ObjProject, ObjMilestones)
 
                 ' When the value has no icon, the fallback is the current symbol, so nothing is

@@ -79,7 +79,7 @@ Partial Public Module MPCTasks
                     ' used when icriticaltasksRed is 1. Otherwise each successor type gets its own
                     ' type (1, 3, 4 or 5).
                     If showCriticalPath Then
-                        ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", 7)
+                        ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", CriticalConnector)
                     ElseIf (icriticaltasksRed = 1) Then
                         ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", 2)
                     Else
@@ -93,7 +93,7 @@ Partial Public Module MPCTasks
                     ObjMilestones.setsymbolproperty(starttask, startstart, "VerticalConnectionLineIndex", targettask, which)
                     ObjMilestones.setsymbolproperty(starttask, startstart, "VerticalConnectionSymbolIndex", targetstart, which)
                     If showCriticalPath Then
-                        ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", 7)
+                        ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", CriticalConnector)
                     ElseIf (icriticaltasksRed = 1) Then
                         ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", 2)
                     Else
@@ -107,7 +107,7 @@ Partial Public Module MPCTasks
                     ObjMilestones.setsymbolproperty(starttask, startstart, "VerticalConnectionLineIndex", targettask, which)
                     ObjMilestones.setsymbolproperty(starttask, startstart, "VerticalConnectionSymbolIndex", targetfinish, which)
                     If showCriticalPath Then
-                        ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", 7)
+                        ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", CriticalConnector)
                     ElseIf (icriticaltasksRed = 1) Then
                         ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", 2)
                     Else
@@ -121,7 +121,7 @@ Partial Public Module MPCTasks
                     ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectionLineIndex", targettask, which)
                     ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectionSymbolIndex", targetfinish, which)
                     If showCriticalPath Then
-                        ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", 7)
+                        ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", CriticalConnector)
                     ElseIf (icriticaltasksRed = 1) Then
                         ObjMilestones.setsymbolproperty(starttask, startfinish, "VerticalConnectorType", 2)
                     Else

@@ -338,11 +338,9 @@ Partial Public Module MPCTasks
 		If mCriticalPathOn Then
 			Try
 				With ObjMilestones
-					' Uses a literal 7 that matches CriticalConnector; keep the two in step if
-					' either changes.
-					.SetToolboxVerticalConnectorProperty(7, "Type", 1)
-					.SetToolboxVerticalConnectorProperty(7, "LinePattern", 8)
-					.SetToolboxVerticalConnectorProperty(7, "Color", RGB(255, 0, 0))
+					.SetToolboxVerticalConnectorProperty(CriticalConnector, "Type", 1)
+					.SetToolboxVerticalConnectorProperty(CriticalConnector, "LinePattern", 8)
+					.SetToolboxVerticalConnectorProperty(CriticalConnector, "Color", RGB(255, 0, 0))
 				End With
 			Catch ex As Exception
 				MPCWizFns.Logerrormessage("E1", "SetUpCriticalConnector")
