@@ -26,23 +26,23 @@ Partial Module MPCResourceGraphs
 					ok2set = True
 				Case 5
 					If flagx <> 2 Then
-						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60), 2)) & " h"
+						tempstring = System.Math.Round(minutesin / 60, 2) & " h"
 					Else
-						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60), 2))
+						tempstring = System.Math.Round(minutesin / 60, 2)
 					End If
 					ok2set = True
 				Case 7
 					If flagx <> 2 Then
-						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60 / MPCMain.HoursPerDay), 2)) & " d"
+						tempstring = System.Math.Round(minutesin / 60 / MPCMain.HoursPerDay, 2) & " d"
 					Else
-						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60 / MPCMain.HoursPerDay), 2))
+						tempstring = System.Math.Round(minutesin / 60 / MPCMain.HoursPerDay, 2)
 					End If
 					ok2set = True
 				Case 9
 					If flagx <> 2 Then
-						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60 / ObjProject.HoursPerWeek), 2)) & " w"
+						tempstring = System.Math.Round(CDbl(minutesin / 60 / ObjProject.HoursPerWeek), 2) & " w"
 					Else
-						tempstring = CDbl(System.Math.Round(CDbl(minutesin / 60 / ObjProject.HoursPerWeek), 2))
+						tempstring = System.Math.Round(CDbl(minutesin / 60 / ObjProject.HoursPerWeek), 2)
 					End If
 					ok2set = True
 			End Select

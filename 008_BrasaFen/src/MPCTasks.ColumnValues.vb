@@ -68,7 +68,7 @@ Partial Public Module MPCTasks
         If IsValuesColumn Then
             Dim tempText As String = Trim(cellstring & "")
             Dim valueOut As Double
-            If CInt(Len(tempText)) > 0 Then
+            If Len(tempText) > 0 Then
                 ' Empty text, or text that fails to parse in the current culture, falls through
                 ' and is written unchanged as a string.
                 If Double.TryParse(tempText, NumberStyles.Any, CultureInfo.CurrentCulture, valueOut) Then

@@ -312,7 +312,7 @@ Partial Public Module MPCWizFns
         If howlong < 0 Or howlong > 10 Then howlong = 5 ' Default to one second just to be safe
         howlong = howlong * 200 ' Use a milliseconds format
         ' For example 3 becomes 600 ms. A value of 0 skips the sleep.
-        If howlong > 0 Then Threading.Thread.Sleep(CInt(howlong))
+        If howlong > 0 Then Threading.Thread.Sleep(howlong)
     End Sub
     '--------------------------------------------------------------------------------------------
     Public Sub PutOutSpiPercentageBar(ByRef tsk As MSProject.Task, ByRef taskno As Integer, ByVal ObjProject As MSProject.Project, ByVal ObjMilestones As Object)

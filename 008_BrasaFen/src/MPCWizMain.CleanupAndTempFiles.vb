@@ -255,7 +255,7 @@ KillTempFilesTmp:
 
         canceled = ObjMilestones.CheckForEscapeKey()
         ' The chart answers with text; only "true" in any letter case means cancel.
-        Checkforescapekey = CBool(If(LCase(canceled) = "true", True, False))
+        Checkforescapekey = If(LCase(canceled) = "true", True, False)
         mEscapeLastAnswer = Checkforescapekey
 
     End Function
@@ -265,7 +265,7 @@ KillTempFilesTmp:
         Checkforescapekeyppt = False
         Logthis("1", "checkforescapekeyppt", ObjMilestones)
         canceled = ObjMilestones.CheckForEscapeKey()
-        Checkforescapekeyppt = CBool(If(LCase(canceled) = "true", True, False))
+        Checkforescapekeyppt = If(LCase(canceled) = "true", True, False)
         If Checkforescapekeyppt Then
             ' Unlike Checkforescapekey, this check is not throttled and cleans up itself when
             ' Escape was pressed.
