@@ -378,9 +378,7 @@ foundend:
 
             End Select
         Catch exe As Exception
-            Dim pstr As String
-            pstr = "E1"
-            Logerrormessage(pstr, "FilterGetSet")
+            Logerrormessage("E1", "FilterGetSet")
         End Try
 
         ' update filter list
@@ -564,8 +562,7 @@ bypass:
             Call Saveregistrysetting(key, pastr)
             Call Deleteregistrysetting(setname)
         Catch exe As Exception
-            Dim fn As String = "E1"
-            Logerrormessage(fn, "DeleteCodedSavedSet")
+            Logerrormessage("E1", "DeleteCodedSavedSet")
             Return False
         End Try
         Return True
@@ -883,8 +880,7 @@ bypass:
             ' on failure.
             Call Logerrormessage(t1, "OutlineCodeDescriptions")
         Catch exe As Exception
-            Dim t2 As String = "E1"
-            Call Logerrormessage(t2, "OutlineCodeDescriptions")
+            Call Logerrormessage("E1", "OutlineCodeDescriptions")
         End Try
         Return map
     End Function
@@ -918,8 +914,7 @@ bypass:
                         Next
                     Next
                 Catch exe As Exception
-                    Dim fn As String = "E1"
-                    Logerrormessage(fn, "ReadLookupTable")
+                    Logerrormessage("E1", "ReadLookupTable")
                 End Try
                 ' Returns True as soon as the field's entry is found, even if reading its table
                 ' failed part way. The caller therefore does not fall through to the next source.
@@ -965,8 +960,7 @@ bypass:
                 End If
             Next
         Catch exe As Exception
-            Dim fn As String = "E1"
-            Logerrormessage(fn, "XmlCodesFromFile")
+            Logerrormessage("E1", "XmlCodesFromFile")
         End Try
         Return res
     End Function
@@ -1011,8 +1005,7 @@ bypass:
                 End If
             Next
         Catch exe As Exception
-            Dim fn As String = "E1"
-            Logerrormessage(fn, "ProjectCodesFromFile")
+            Logerrormessage("E1", "ProjectCodesFromFile")
         End Try
         Return res
     End Function
@@ -1049,8 +1042,7 @@ bypass:
                 End If
             Next
         Catch exe As Exception
-            Dim fn As String = "E1"
-            Logerrormessage(fn, "CodeTableEntriesFromFile")
+            Logerrormessage("E1", "CodeTableEntriesFromFile")
         End Try
         Return res
     End Function
@@ -1175,8 +1167,7 @@ bypass:
             Catch
             End Try
         Catch exe As Exception
-            Dim fn As String = "E1"
-            Call Logerrormessage(fn, "ApplyFinishDateSpread")
+            Call Logerrormessage("E1", "ApplyFinishDateSpread")
         End Try
     End Sub
 

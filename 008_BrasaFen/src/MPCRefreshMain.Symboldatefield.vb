@@ -167,8 +167,7 @@ Partial Public Module MPCRefreshMain
         Catch ex As Exception
             ' The exception is logged under a fixed code and not rethrown, so milestone keeps its
             ' earlier value and a failed read falls through to the general lookup.
-            Dim errtext As String = "E1"
-            MPCWizFns.Logerrormessage(errtext, "Symboldatefield")
+            MPCWizFns.Logerrormessage("E1", "Symboldatefield")
         End Try
 
         ' Reached when no case matched or when reading the field failed.

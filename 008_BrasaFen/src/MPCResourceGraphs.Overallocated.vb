@@ -148,8 +148,7 @@ Partial Module MPCResourceGraphs
                                 x = 1
 
 
-                                Dim taskidS As Integer = CInt(MPCMain.taskid)
-                                wbsstring = GetWBSString(taskuniqueid, taskidS, ObjProject, ObjMilestones)
+                                wbsstring = GetWBSString(taskuniqueid, MPCMain.taskid, ObjProject, ObjMilestones)
                                 .putcell(i, 2, wbsstring)
 
                                 .setoutlinelevel(i, 2)

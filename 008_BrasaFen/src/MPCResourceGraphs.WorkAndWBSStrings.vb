@@ -56,8 +56,7 @@ Partial Module MPCResourceGraphs
 			'routine chronically calls with no decimal places.
 			tempstring = VB.Strings.Trim(VB.Strings.Replace(tempstring, ".", decimalsep))
 		Catch vException As System.Exception
-			Dim str As String = "1"
-			Call Logerrormessage(str, "GetWorkString")
+			Call Logerrormessage("1", "GetWorkString")
 		End Try
 		Return tempstring
 	End Function
@@ -74,8 +73,7 @@ Partial Module MPCResourceGraphs
 			End If
 		Catch vException As System.Exception
 			temp = ""
-			Dim str As String = "1"
-			Call Logerrormessage(str, "GetWBSString")
+			Call Logerrormessage("1", "GetWBSString")
 		End Try
 		Return temp
 

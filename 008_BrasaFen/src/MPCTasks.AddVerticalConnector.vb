@@ -50,9 +50,7 @@ Partial Public Module MPCTasks
                 GoTo Finish
             End If
         Catch ex As Exception
-            Dim ext As String
-            ext = "E1"
-            Logerrormessage(ext, "AddVerticalConnector")
+            Logerrormessage("E1", "AddVerticalConnector")
             GoTo Finish
         End Try
         ' This must run before RowIsCritical so that the row checks below see a resolved critical
@@ -129,9 +127,7 @@ Partial Public Module MPCTasks
                     End If
             End Select
         Catch ex As Exception
-            Dim ext As String
-            ext = "E2"
-            Logerrormessage(ext, "AddVerticalConnector")
+            Logerrormessage("E2", "AddVerticalConnector")
         End Try
 ' The normal and early-exit paths end here so that errortext is reset to "finish".
 Finish:
@@ -193,9 +189,7 @@ Finish:
                 End If
             Next
         Catch ex As Exception
-            Dim ext As String
-            ext = "E1"
-            Logerrormessage(ext, "TargetTask")
+            Logerrormessage("E1", "TargetTask")
 
         End Try
 Finish:
@@ -225,9 +219,7 @@ Finish:
                 End If
             Next
         Catch ex As Exception
-            Dim ext As String
-            ext = "E1"
-            Logerrormessage(ext, "GetFinishSymbolIndex")
+            Logerrormessage("E1", "GetFinishSymbolIndex")
         End Try
     End Function
 End Module

@@ -140,10 +140,9 @@ Partial Public Module MPCTasks
 
             nsuccessors(currenttask) = numberofsuccessors
         Catch ex As Exception
-            Dim errornum As String = "E1"
             ' Errors are logged as "E1" and not rethrown, so this task's entries may be left
             ' unset.
-            Logerrormessage(errornum, "getsuccessors")
+            Logerrormessage("E1", "getsuccessors")
         End Try
         errortext = "finish"
     End Sub 'GetSuccessors

@@ -43,8 +43,7 @@ Partial Public Module MPCTasks
             columncharsright4 = 0
             columncharsright5 = 0
         Catch ex As Exception
-            Dim errorstring As String = "E1"
-            Logerrormessage(errorstring, "PutOutSlippingTasks")
+            Logerrormessage("E1", "PutOutSlippingTasks")
         End Try
         Try
             If isDateSensitive = 1 Then
@@ -57,8 +56,7 @@ Partial Public Module MPCTasks
                 bSummary = True
             End If
         Catch ex As Exception
-            Dim errorstring As String = "E2"
-            Logerrormessage(errorstring, "PutOutSlippingTasks")
+            Logerrormessage("E2", "PutOutSlippingTasks")
         End Try
         Try
             ' The page line count is left alone for the custom major type.
@@ -68,8 +66,7 @@ Partial Public Module MPCTasks
                 End If
             End If
         Catch ex As Exception
-            Dim errorstring As String = "E3"
-            Logerrormessage(errorstring, "PutOutSlippingTasks")
+            Logerrormessage("E3", "PutOutSlippingTasks")
         End Try
 
         newPage = 1
@@ -127,8 +124,7 @@ Partial Public Module MPCTasks
                     ParentPath = Task.Parent.Path
                 End If
             Catch ex As Exception
-                Dim errorstring As String = "E4"
-                Logerrormessage(errorstring, "PutOutSlippingTasks")
+                Logerrormessage("E4", "PutOutSlippingTasks")
             End Try
             Try
                 ' ParentPath keeps the value from the last task that had a parent. If building the
@@ -166,8 +162,7 @@ dofullpath:
                 PutOutSingleTask(Task, totaltasks, ObjProject, ObjMilestones)
                 PutOutColumnValues(Task, totaltasks, ObjProject, ObjMilestones, True)
             Catch ex As Exception
-                Dim errorstring As String = "E5"
-                Logerrormessage(errorstring, "PutOutSlippingTasks")
+                Logerrormessage("E5", "PutOutSlippingTasks")
             End Try
             GoTo NeXTurn
 ' Reached only when Task is Nothing. It marks column 20 and sets the outline one level below the
@@ -210,8 +205,7 @@ Cleanup:
                 ObjMilestones.setcurrentpage(pageoftask)
             End If
         Catch ex As Exception
-            Dim errorstring As String = "E1"
-            Logerrormessage(errorstring, "setthecurrentpagefortask")
+            Logerrormessage("E1", "setthecurrentpagefortask")
         End Try
     End Sub
 #Disable Warning IDE1006 ' Naming Styles
@@ -267,8 +261,7 @@ Cleanup:
             fullpathonly(1) = ObjActiveProject.FullName
             ObjMilestones.ResetEscapeKey()    'allow this form to get control
         Catch ex As Exception
-            Dim errorstring As String = "E1"
-            Logerrormessage(errorstring, "PutOutUnstartedTasks")
+            Logerrormessage("E1", "PutOutUnstartedTasks")
         End Try
         currenttask = 0  '          Keeps track of wbTake row we are processing
         ObjMilestones.SetSummaryBarDisplay(2) 'never allow summary bar display here
@@ -317,8 +310,7 @@ Cleanup:
                     ' only when the concatenation throws.
                     GoTo dofullpath
                 Catch ex As Exception
-                    Dim errorstring As String = "E2"
-                    Logerrormessage(errorstring, "PutOutUnstartedTasks")
+                    Logerrormessage("E2", "PutOutUnstartedTasks")
                 End Try
                 If Task Is Nothing Then GoTo BlankRow
                 If Task.Parent Is Nothing And Task.Subproject = "" Then  'master project

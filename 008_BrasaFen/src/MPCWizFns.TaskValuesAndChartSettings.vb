@@ -66,8 +66,7 @@ Partial Public Module MPCWizFns
                     percentcompletevalue = sp.Smartobjecttostringtodouble2(tsk.PercentComplete)
             End Select
         Catch ex As Exception
-            Dim estring As String = "test"
-            Call mw.Logerrormessage(estring, "tesete")
+            Call mw.Logerrormessage("test", "tesete")
         End Try
         ' An exception leaves the value at 0.
         Return percentcompletevalue

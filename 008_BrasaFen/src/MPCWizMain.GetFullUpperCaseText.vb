@@ -592,9 +592,7 @@ Partial Public Module MPCWizMain
                 ' Only the fixed code "E1" and the function name are logged, not the exception
                 ' text. The function then returns retval as it stood, with no error passed back to
                 ' the caller.
-                Dim msg As String
-                msg = "E1"
-                MPCWizFns.Logerrormessage(msg, "GetFullUpperCaseText")
+                MPCWizFns.Logerrormessage("E1", "GetFullUpperCaseText")
             End Try
         End If
         ' Returned through the function name. The value is "none", defaultstring or the matched
