@@ -104,11 +104,8 @@ Partial Public Module MPCTasks
             ObjMilestones.setconnectorfilltostatus("on")
         End If
         With ObjMilestones
-            'UPGRADE_NOTE: current_Renamed was upgraded to current_Renamed_2. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="A9E4979A-37FA-4718-9994-97DD76ED70A7"'
-            'UPGRADE_NOTE: current_Renamed was upgraded to current_Renamed_2. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="A9E4979A-37FA-4718-9994-97DD76ED70A7"'
             X = 0
-            Dim current_Renamed_2 As Integer = SmartStringToInt(ObjMilestones.getsummarybardisplay(), 0)
-            'UPGRADE_NOTE: current_Renamed was upgraded to current_Renamed_2. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="A9E4979A-37FA-4718-9994-97DD76ED70A7"'
+            Dim summarybardisplay As Integer = SmartStringToInt(ObjMilestones.getsummarybardisplay(), 0)
 
             LinesPerPage = Getregistrysettinginteger("linesperpage", "10")
             ' The registry value, default 10, is applied only when it is between 1 and 299. Custom
