@@ -393,7 +393,7 @@ nextone:
                             If MPCWizFns.MDateChk(tsk.BaselineFinish, ObjMilestones) Then
                                 Dim d2 = CDate(tsk.BaselineFinish)
                                 Dim fmt2 = MPCWizFns.FormatTheDateStringShort(ObjMilestones, d2)
-                                Dim tgg = ScrapColor + ",BaselineFinish"
+                                Dim baselinetag = ScrapColor + ",BaselineFinish"
 
                                 ' The earlier date is added first, and only that first symbol gets
                                 ' the extra 3, 2 arguments. Equal dates put the baseline first.
@@ -403,7 +403,7 @@ nextone:
                                     ObjMilestones.AddSymbol(MPCWizMain.currentrow, fmt2, 5, 3, 2, 0,
                                                                           0,
                                                                           0, Hour(d2), Minute(d2), "",
-                                                                          "", "", tgg)
+                                                                          "", "", baselinetag)
                                     ObjMilestones.AddSymbol(MPCWizMain.currentrow, fmt, 3, 0, 0, 0,
                                                   0,
                                                   0, hr, mn, MPCWizMain.TempFinishSymtext1,
@@ -421,7 +421,7 @@ nextone:
                                     ObjMilestones.AddSymbol(MPCWizMain.currentrow, fmt2, 5, 0, 0, 0,
                                                                           0,
                                                                           0, Hour(d2), Minute(d2), "",
-                                                                          "", "", tgg)
+                                                                          "", "", baselinetag)
                                     offset = 1
 
                                 End If

@@ -40,8 +40,8 @@ Partial Module MPCRefreshMain
         Dim j As Integer
         Dim numberofsymbols As Integer
 
-        Dim CurrentSwzl As Integer 'Currently used symbol
-        Dim zysm As Integer 'Index on the symbols
+        Dim usedsymboltype As Integer 'Currently used symbol
+        Dim typeindex As Integer 'Index on the symbols
         Dim x As Integer 'possible symbol to return
 
         ' This value of 30 is returned when types 1 to 29 are all marked as in use.
@@ -52,8 +52,8 @@ Partial Module MPCRefreshMain
             For i = 1 To numberoflines
                 numberofsymbols = SmartStringToInt(ObjMilestones.getnumberofsymbolsinline(i), 1)
                 For j = 1 To numberofsymbols
-                    CurrentSwzl = SmartStringToInt(ObjMilestones.getsymbolproperty(i, j, "symboltype"), 1)
-                    symboltypes(CurrentSwzl) = True
+                    usedsymboltype = SmartStringToInt(ObjMilestones.getsymbolproperty(i, j, "symboltype"), 1)
+                    symboltypes(usedsymboltype) = True
                 Next
             Next
         Catch ex As Exception
@@ -63,8 +63,8 @@ Partial Module MPCRefreshMain
         ' Scans types 29 down to 1 and returns the highest free type below 29; 29 is kept only
         ' when no lower type is free. Example: with 29, 20 and 12 free the result is 20, with only
         ' 29 free it is 29.
-        For zysm = 1 To 29
-            x = 29 - zysm + 1
+        For typeindex = 1 To 29
+            x = 29 - typeindex + 1
             If symboltypes(x) = False Then
                 Unusedsymbol = x
                 If Unusedsymbol <> 29 Then
@@ -72,7 +72,7 @@ Partial Module MPCRefreshMain
                     Exit Function
                 End If
             End If
-        Next zysm
+        Next typeindex
 
         Unusedsymbol = Unusedsymbol
 

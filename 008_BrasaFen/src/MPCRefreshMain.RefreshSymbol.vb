@@ -27,7 +27,7 @@ Partial Module MPCRefreshMain
 
         Dim taskarray() As String
         Dim bskiprest As Boolean
-        Dim vartaghung() As String
+        Dim tagfields() As String
 
         Dim symbolText1value As String, symbolText2value As String
         Dim symbolText3value As String, symbolnote As String
@@ -92,18 +92,18 @@ Partial Module MPCRefreshMain
         ' Tag layout is comma-separated: 0 unique ID, 1 date field type, 2 to 4 the three texts, 5
         ' the note, 6 the nickname. A tag like "123,finish,none,none,none,none,none" gives UBound
         ' 6.
-        vartaghung = Split(CurrentDataFieldInfo, ",")
+        tagfields = Split(CurrentDataFieldInfo, ",")
         Try
 
             ' A tag without a comma sets bskiprest. That skips the text and note refresh for
             ' setting 1 and the tag rewrite, but percent complete still runs.
-            If UBound(vartaghung) < 1 Then
+            If UBound(tagfields) < 1 Then
                 bskiprest = True
             Else
                 bskiprest = False
-                If UBound(vartaghung) > 0 Then 'first data field, unique ID
-                    currentuniqueid = vartaghung(0)
-                    currentrefreshdatetype = vartaghung(1)
+                If UBound(tagfields) > 0 Then 'first data field, unique ID
+                    currentuniqueid = tagfields(0)
+                    currentrefreshdatetype = tagfields(1)
 
                     ' Any date field whose name contains "start", such as a baseline start field,
                     ' counts as a start type.
@@ -114,30 +114,30 @@ Partial Module MPCRefreshMain
                     End If
 
 
-                    If UBound(vartaghung) > 1 Then   'first symbol text field
-                        symbolText1value = vartaghung(2)
+                    If UBound(tagfields) > 1 Then   'first symbol text field
+                        symbolText1value = tagfields(2)
 
                         currentsymtxt1 = symbolText1value
 
-                        If UBound(vartaghung) > 2 Then
-                            symbolText2value = vartaghung(3)
+                        If UBound(tagfields) > 2 Then
+                            symbolText2value = tagfields(3)
 
                             currentsymtxt1 = symbolText2value
-                            If UBound(vartaghung) > 3 Then
-                                symbolText3value = vartaghung(4)
+                            If UBound(tagfields) > 3 Then
+                                symbolText3value = tagfields(4)
 
                                 currentsymtxt3 = symbolText3value
 
-                                If UBound(vartaghung) > 4 Then
-                                    symbolnote = vartaghung(5)
+                                If UBound(tagfields) > 4 Then
+                                    symbolnote = tagfields(5)
 
                                     currentsymnote = symbolnote
-                                    If UBound(vartaghung) > 5 Then
+                                    If UBound(tagfields) > 5 Then
 
                                         ' A nickname field containing "none" anywhere counts as no
                                         ' nickname.
-                                        If InStr(LCase(vartaghung(6)), "none") = 0 Then
-                                            thissymbolnickname = vartaghung(6)
+                                        If InStr(LCase(tagfields(6)), "none") = 0 Then
+                                            thissymbolnickname = tagfields(6)
 
                                             If iAresymbolstaggedwithNickname = 1 And _
                                                 thissymbolnickname <> LCase(currentrefreshnickname) Then
@@ -180,7 +180,7 @@ Partial Module MPCRefreshMain
         '_________________________________________________
 
         DateFieldValue = "na"
-        If iAresymbolstaggedwithNickname = 1 And UBound(vartaghung) < 6 Then
+        If iAresymbolstaggedwithNickname = 1 And UBound(tagfields) < 6 Then
             ' Nickname tagging is on but this symbol carries no nickname, so leave it alone.
             GoTo badexit
         End If
