@@ -1,10 +1,10 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Imports MSPDI = Microsoft.Office.Interop.MSProject
+Imports MSProject = Microsoft.Office.Interop.MSProject
 Partial Public Module MPCTasks
-        Public Sub GetSuccessors(ByRef tsk As MSPDI.Task,
-                                 ByVal ObjProject As MSPDI.Project,
+        Public Sub GetSuccessors(ByRef tsk As MSProject.Task,
+                                 ByVal ObjProject As MSProject.Project,
                                  ByVal ObjMilestones As Object)
 
         ' Sized 0 to 5 but used from index 1, so slot n holds successor n.
