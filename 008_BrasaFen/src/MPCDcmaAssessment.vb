@@ -15,8 +15,8 @@ Public Module MPCDcmaAssessment
     ' Each test reports what was measured and what it was measured against; the results are written
     ' to a scorecard on a milestones sheet.
     '
-    ' Design: the assessment (Item 1, metrics calculation) returns a structured result carrying
-    ' counts, values and detail rows. Item 2 (writing the milestones sheet) runs separately and is
+    ' Design: the assessment (the metrics calculation) returns a structured result carrying
+    ' counts, values and detail rows. Writing the milestones sheet runs separately and is
     ' driven from that result.
 
     Private Const LINK_FF As Integer = 0
@@ -48,7 +48,8 @@ Public Module MPCDcmaAssessment
     Public DcmaRelationshipFSTarget As Double = 90     ' relationship-mix test passes at or above 90% FS
     Public DcmaIndexThreshold As Double = 0.95         ' CPLI and BEI pass at or above 0.95
 
-    ' Item 2 settings. Empty CPLI milestone name means the program finish is used.
+    ' Settings for the CPLI milestone and the detail rows. Empty CPLI milestone name means the
+    ' program finish is used.
     Public DcmaCpliMilestoneName As String = ""
     ''' <summary>
     ''' Caps the detail rows listed per test. The counts and pass/fail are unaffected.
@@ -1100,8 +1101,8 @@ Public Module MPCDcmaAssessment
 
 
     ' ------------------------------------------------------------------------------------------
-    ' Item 2. Write the assessment to the milestones sheet and format it. Runs separately
-    ' from Item 1 and is driven from the structured result above.
+    ' Write the assessment to the milestones sheet and format it. Runs separately
+    ' from the metrics calculation and is driven from the structured result above.
     '
     ' The template supplies the layout; this code writes one row per test, fills the five test
     ' columns and adds the detail rows under each test. Status colors encode the pass/fail result.
