@@ -513,7 +513,7 @@ Finished:
 
     Public Sub Gettsdata(whichtsdata As Long, whichscale As Integer, vsname As String, ObjProject As Microsoft.Office.Interop.MSProject.Project, ObjMilestones As Object)
         FNname = "gettsdata"
-        Dim tsrservice As Object
+        Dim timescaledvalues As Object
         Dim tempint, i, nn As Integer
         Dim tempdouble As Double
         Dim tempstring, globaltempstring, tempdate As String
@@ -527,31 +527,31 @@ Finished:
                 globaltempstring = .Finish
                 ' The range always spans the summary task's start to finish. whichscale is passed
                 ' as the timescale unit, so the period grid follows valuesetalignmentconstant.
-                tsrservice = .TimeScaleData(tempdate, globaltempstring, whichtsdata, whichscale, 1)
+                timescaledvalues = .TimeScaleData(tempdate, globaltempstring, whichtsdata, whichscale, 1)
             End With
 
             System.GC.Collect()
             'reconstitute data
-            tempint = SmarterC1INT(tsrservice.Count)
+            tempint = SmarterC1INT(timescaledvalues.Count)
             For i = 1 To tempint
                 ' Pressing escape leaves this series only partly filled.
                 If Checkforescapekey(ObjProject, ObjMilestones) = True Then Exit Sub
                 ' Empty period values are skipped, but i still advances, which keeps the weekly
                 ' date arithmetic below in step.
-                If Len(tsrservice(i).Value) < 1 Then
+                If Len(timescaledvalues(i).Value) < 1 Then
                     Continue For
                 End If
-                tempdouble = Smartstringtodouble(tsrservice(i).Value)
+                tempdouble = Smartstringtodouble(timescaledvalues(i).Value)
                 ' A value of exactly -1 stops this series, and later periods are not written.
                 If tempdouble = -1 Then
                     Exit Sub
                 End If
                 ' Zero periods are not written and keep whatever the reset left.
                 If tempdouble <> 0 Then
-                    tempdouble = Smartstringtodouble(tsrservice(i).Value)
+                    tempdouble = Smartstringtodouble(timescaledvalues(i).Value)
                     If Len(tempdouble) < 1 Then Continue For
                     'compute end date
-                    endit = tsrservice(i).EndDate
+                    endit = timescaledvalues(i).EndDate
                     ' Monthly and quarterly end dates are moved back one day before they are
                     ' written.
                     If LCase(valuesetalignment) = "monthly" Or LCase(valuesetalignment) = "quarterly" Then endit = DateAdd("d", -1, CDate(endit))
@@ -568,7 +568,7 @@ Finished:
                         endit = DateAdd("d", nn, CDate(firstweeklydate))
                     End If
                     Setcheckvaluesetvalue(vsname, endit, tempdouble, ObjProject, ObjMilestones)
-                    tempstring = vsname & CStr(i) & " of " & CStr(tsrservice.Count)
+                    tempstring = vsname & CStr(i) & " of " & CStr(timescaledvalues.Count)
                     CommonFunctions.Refreshstatusform(tempstring, ObjMilestones)
                 End If
                 System.GC.Collect()
