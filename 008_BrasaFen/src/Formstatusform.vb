@@ -70,11 +70,7 @@ Public Class FormStatusform
     ''' The label shows "none detected" when no file name is stored in the registry.
     ''' </summary>
     Private Sub FormStatusform_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim x As String
-        Dim y As String
-        x = "MSProjectFileName"
-        y = "none detected"
-        MSProjectFileName = Getregistrysetting(x, y)
+        MSProjectFileName = Getregistrysetting("MSProjectFileName", "none detected")
         FileName.Text = "Project File: " & MSProjectFileName
         MoveTheForm(Me)
     End Sub

@@ -213,9 +213,7 @@ Partial Public Module MPCWizFns
         End Try
     End Sub
     Sub Makenicknamestringfortag()
-        Dim globalphrase As String
-        globalphrase = "nicknameforbuild"
-        st.nicknameforbuild = st.Getregistrysetting(globalphrase, "none")
+        st.nicknameforbuild = st.Getregistrysetting("nicknameforbuild", "none")
         st.nicknamestringfortag = ""
         ' The registry default "none" maps to an empty tag string.
         If st.nicknameforbuild <> "none" Then st.nicknamestringfortag = st.nicknameforbuild

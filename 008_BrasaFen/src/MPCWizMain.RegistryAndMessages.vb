@@ -17,9 +17,7 @@ Partial Public Module MPCWizMain
     Public Function Getregistrysetting(ByRef keyname As String, ByRef defaultvalue As String) As String
         FNname = "getregistrysetting"
 
-        Dim results As String
-        results = GetSetting("milestones", "cyvovex", keyname, defaultvalue)
-        Return results
+        Return GetSetting("milestones", "cyvovex", keyname, defaultvalue)
     End Function
     Public Function GetValuesetalignmentSetting() As String
         'will first look in project file for alignment setting
