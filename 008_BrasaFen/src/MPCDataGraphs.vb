@@ -428,7 +428,6 @@ cleanup:
         '12.1.2 to create the datagraph assumes that the datagraphs are 23 and 24 etc.
         'the valueset numbers are created to be 1-9
 
-        ObjMilestones = ObjMilestones
 
         Try
             With ObjMilestones

@@ -68,13 +68,10 @@ Partial Module MPCRefreshMain
             If symboltypes(x) = False Then
                 Unusedsymbol = x
                 If Unusedsymbol <> 29 Then
-                    Unusedsymbol = Unusedsymbol
                     Exit Function
                 End If
             End If
         Next typeindex
-
-        Unusedsymbol = Unusedsymbol
 
         Exit Function
 
