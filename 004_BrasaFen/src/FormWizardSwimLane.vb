@@ -630,7 +630,7 @@ Partial Public Class FormWizardSwimLane
 
 		MPCWizMain.FNname = "setdrsettings"
 		Try
-			MPCWizMain.iShowBaseline = Getcheckboxvalue(FormWizardSwimLaneSettings.CHKbaseline, "iShowBaseline")
+			MPCWizMain.iShowBaseline = SetCheckBoxValue(FormWizardSwimLaneSettings.CHKbaseline, "iShowBaseline")
 			' SetCheckBoxValue returns the value it applied, so the global and the checkbox stay
 			' in step.
 			iAddCodedGanttChartSummaryBar = SetCheckBoxValue(FormWizardSwimLaneSettings.CHKShowSummary, "iAddCodedGanttChartSummaryBar")

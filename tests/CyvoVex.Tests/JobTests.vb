@@ -60,6 +60,25 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>Swim lane with Birds on the Wire, a type whose page leaves the baseline box as it finds it:
+    ''' the baseline choice saved before goes into the box, and stays saved when the page is cancelled.</summary>
+    <Fact>
+    Public Sub SwimLaneKeepsTheSavedBaselineChoice()
+        Using h As New TestHome()
+            h.Settings("projectinterfacetype") = "build"
+            h.Settings("MSProjectFileName") = h.Data("plan.xml")
+            h.Settings("minortypestring") = "birdsonthewire"
+            h.Settings("iShowBaseline") = "1"
+            Using run As New ProgramRun(h)
+                run.Click("Swimlane ")
+                run.WaitGone("Swimlane ")
+                run.Click("cancel", closes:=True)
+                run.WaitForEnd()
+            End Using
+            Assert.Equal("1", h.Setting("iShowBaseline"))
+        End Using
+    End Sub
+
     ''' <summary>Wizard: the whole wizard from its symbology page (Gantt bars - current): a row per task
     ''' under its outline level, a start and a finish symbol per bar, one symbol per milestone.</summary>
     <Fact>
@@ -272,6 +291,8 @@ Public Class JobTests
             h.Settings("MSProjectFileName") = h.Data("plan.xml")
             h.Settings("milestonesrow") = "1"
             h.Settings("iAddSymbology") = "1"
+            h.Settings("TagSymbolTextAndNotes") = "1"
+            h.Settings("CCSymNoteSTring") = "name,none,none,none,none,none,none"
             Using run As New ProgramRun(h)
                 run.Click("OK", closes:=True)
                 run.WaitForEnd(60)
@@ -279,6 +300,7 @@ Public Class JobTests
             Dim c = New SavedChart(h.Data("link.mlr"))
             Assert.Equal("1:1 2:2 3:2 4:1 5:2 6:2 7:2", String.Join(" ", Enumerable.Range(1, 7).Select(Function(n) c.LineProps(n)("RowTag") & ":" & c.LineProps(n)("OutlineLevel"))))
             Assert.Equal({"start", "baselinestart", "baselinefinish", "finish"}, c.Symbols(1).Select(Function(s) s("SymbolTag").Split(","c)(1)).ToArray())
+            Assert.Equal("Survey", c.Symbols(1)(0)("SymbolNotes"))
             Assert.Equal("Bearings", c.Cells(8)(1))
         End Using
     End Sub
