@@ -32,9 +32,9 @@ Partial Public Module MPCaltezo
             Dim scheduletagstring As String
             scheduletagstring = MPCMainA.objmilestones.getexpandedscheduletag
             Dim varArray() As String
-            ' The tag is positional and comma separated, so a comma inside any stored value would
-            ' shift every later field by one slot.
-            varArray = Split(scheduletagstring, ",")
+            ' The tag is positional and comma separated. SaveScheduleTags writes a comma inside a
+            ' value as %2C, which is turned back here.
+            varArray = Split(scheduletagstring, ",").Select(Function(s) Replace(s, "%2C", ",")).ToArray()
 
             Dim UpperLimit As Integer
 

@@ -86,7 +86,7 @@ Partial Public Module MPCAltezo
         Try
 
             'okay let's do this. 
-            strings = Split(ObjMilestones.getexpandedscheduletag, ",")
+            strings = Split(ObjMilestones.getexpandedscheduletag, ",").Select(Function(s) Replace(s, "%2C", ",")).ToArray()
             ' Both bounds hold the last index of the split tag, and slot p exists only while p is
             ' at most this value. Each read below exits once it is passed, leaving the later
             ' settings unchanged.
@@ -555,10 +555,9 @@ RecountValueSets:
             ' Every slot except the last gets a trailing comma. The last is appended below, so the
             ' tag holds iSetIFvariable + 1 fields (256) with no trailing comma.
             For l = 0 To iSetIFvariable - 1
-                ' Values must not contain commas. Fields are joined on commas as they are, so such
-                ' a value becomes two slots when split again and shifts every later field in
-                ' GetScheduleTags.
-                sString = sString & strings(l) & ","
+                ' A comma inside a value is written as %2C, which GetScheduleTags turns back into
+                ' a comma after splitting, so the value keeps one slot.
+                sString = sString & Replace(strings(l), ",", "%2C") & ","
             Next l
             sString = sString & FixedUpText(strings(iSetIFvariable))
 

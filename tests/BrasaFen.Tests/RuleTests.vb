@@ -156,6 +156,21 @@ Public Class RuleTests
         End Try
     End Sub
 
+    ''' <summary>A code title with a comma comes back whole from the chart's schedule tag, and the
+    ''' settings saved after it come back in their own places.</summary>
+    <Fact>
+    Public Sub ScheduleTagKeepsACommaInsideACodeTitle()
+        Dim chart As Object = NewChart()
+        MPCCodedFunctions.codedtitle(1) = "Steel, north"
+        MPCCodedFunctions.CompareCodeLength = 7
+        MPCAltezo.SaveScheduleTags(chart)
+        MPCCodedFunctions.codedtitle(1) = ""
+        MPCCodedFunctions.CompareCodeLength = 4
+        MPCAltezo.GetScheduleTags(chart)
+        Assert.Equal("Steel, north", MPCCodedFunctions.codedtitle(1))
+        Assert.Equal(7, MPCCodedFunctions.CompareCodeLength)
+    End Sub
+
     ''' <summary>Specification lasts 80 hours, ten 480-minute days, with no actual duration recorded.</summary>
     <Fact>
     Public Sub XmlRemainingDurationIsTheDurationNotYetDone()
