@@ -65,6 +65,8 @@ Partial Public Module MPCTasks
         End If
 
         percentcompleteifused = MPCWizFns.Getpercentcompletevalue(PercentCompleteField, tsk, ObjProject, ObjMilestones)
+        ' The link routes save whether symbols get their text and notes under this key.
+        ITagSymbolTextAndNotes = Getregistrysettinginteger("TagSymbolTextAndNotes", "0")
 
 
         'querying the symbol info for the row using CC fields
