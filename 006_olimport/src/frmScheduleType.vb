@@ -64,7 +64,7 @@ Public Class frmScheduleType
         End If
 
         ScheduleStartDate = CDate(Getregistrysetting("olScheduleStartDate", "01/01/2015"))
-        ScheduleFinishDate = CDate(Getregistrysetting("olScheduleFinishDate", "12/31/2015"))
+        ScheduleFinishDate = CDate(Getregistrysetting("olScheduleFinishDate", "2015-12-31"))
         StartDateAndTimePicker.Value = ScheduleStartDate
         FinishDateAndTimePicker.Value = ScheduleFinishDate
         Call refreshpictures()

@@ -44,6 +44,27 @@ Public Class JobTests
         End Using
     End Sub
 
+    ''' <summary>Day-first dates and no finish date saved yet: the wizard opens on its default range, to
+    ''' the end of 2015, and imports what falls in it.</summary>
+    <Fact>
+    Public Sub TheDefaultRangeOpensWithDayFirstDates()
+        Using h As New TestHome()
+            h.Folder("Calendar", TestHome.Appt("Review", "20150610T090000", "20150610T100000"))
+            ImportSettings(h)
+            h.Settings.Remove("olScheduleFinishDate")
+            Using run As New ProgramRun(h, "en_GB.UTF-8")
+                run.Click("To Do List", "Up Up") ' the chart type: Milestone Chart
+                run.Click("Next >")
+                run.WaitFor("Outlook to Milestones wizard - choose fields for columns")
+                run.Click("Next >")
+                run.WaitFor("Outlook to Milestones wizard - choose text and notes")
+                run.Click("Finish")
+                run.WaitForEnd()
+            End Using
+            Assert.Equal("Review", Chart(h).Cells(1)(1))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TasksBecomeAGanttChartWithFolderOutline()
         Using h As New TestHome()

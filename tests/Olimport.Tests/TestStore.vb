@@ -59,9 +59,12 @@ End Class
 ''' <summary>Runs olimport.exe from its start with HOME (and TEMP) set to a TestHome, and works its windows with
 ''' xdotool.</summary>
 Partial Friend Class ProgramRun
-    Public Sub New(ByVal home As TestHome)
+    ''' <summary>lang, when given, is the program's LANG, and so its culture.</summary>
+    Public Sub New(ByVal home As TestHome, Optional ByVal lang As String = Nothing)
         home.WriteSettings()
-        Start("olimport", home.Home, New Dictionary(Of String, String) From {{"OUTLOOK_STORE", Nothing}, {"TEMP", home.Home}})
+        Dim environment As New Dictionary(Of String, String) From {{"OUTLOOK_STORE", Nothing}, {"TEMP", home.Home}}
+        If lang IsNot Nothing Then environment("LANG") = lang
+        Start("olimport", home.Home, environment)
     End Sub
 
     ''' <summary>Waits until exactly count visible windows (a form or its controls; an editable combo box
