@@ -68,8 +68,8 @@ Partial Public Module MPCAltezo
 
             If tmppercentcomplete < 0 Then tmppercentcomplete = 0
 
-            ' Only a line with two or more normal bars gets a write here. A line with one normal
-            ' bar or none is left unchanged.
+            ' Only a line with two or more normal symbols, such as a bar's start and finish, gets a
+            ' write here. A line with one normal symbol (a milestone) or none is left unchanged.
             If symbolstoupdate > 1 Then
                 ' A registry value of 1 writes the override on the first normal bar only. Any
                 ' other value sets percent complete for the whole line.
