@@ -32,9 +32,9 @@ Partial Public Module MPCaltezo
             Dim scheduletagstring As String
             scheduletagstring = MPCMainA.objmilestones.getexpandedscheduletag
             Dim varArray() As String
-            ' The tag is positional and comma separated. SaveScheduleTags writes a comma inside a
-            ' value as %2C, which is turned back here.
-            varArray = Split(scheduletagstring, ",").Select(Function(s) Replace(s, "%2C", ",")).ToArray()
+            ' The tag is positional and comma separated. ScheduleTagFields turns back the commas
+            ' that SaveScheduleTags wrote inside values.
+            varArray = BrasaFen.MPCAltezo.ScheduleTagFields(scheduletagstring)
 
             Dim UpperLimit As Integer
 

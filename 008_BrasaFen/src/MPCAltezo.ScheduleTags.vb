@@ -65,6 +65,13 @@ Partial Public Module MPCAltezo
         Return -1
     End Function
     ''' <summary>
+    ''' The fields of an expanded schedule tag, with each comma that SaveScheduleTags wrote as %2C
+    ''' turned back into a comma.
+    ''' </summary>
+    Public Function ScheduleTagFields(tag As String) As String()
+        Return Split(tag, ",").Select(Function(s) Replace(s, "%2C", ",")).ToArray()
+    End Function
+    ''' <summary>
     ''' Reads the expanded tag back into the display globals in the order SaveScheduleTags writes
     ''' it, stopping quietly wherever the tag ends.
     ''' </summary>
@@ -86,7 +93,7 @@ Partial Public Module MPCAltezo
         Try
 
             'okay let's do this. 
-            strings = Split(ObjMilestones.getexpandedscheduletag, ",").Select(Function(s) Replace(s, "%2C", ",")).ToArray()
+            strings = ScheduleTagFields(ObjMilestones.getexpandedscheduletag)
             ' Both bounds hold the last index of the split tag, and slot p exists only while p is
             ' at most this value. Each read below exits once it is passed, leaving the later
             ' settings unchanged.
@@ -555,7 +562,7 @@ RecountValueSets:
             ' Every slot except the last gets a trailing comma. The last is appended below, so the
             ' tag holds iSetIFvariable + 1 fields (256) with no trailing comma.
             For l = 0 To iSetIFvariable - 1
-                ' A comma inside a value is written as %2C, which GetScheduleTags turns back into
+                ' A comma inside a value is written as %2C, which ScheduleTagFields turns back into
                 ' a comma after splitting, so the value keeps one slot.
                 sString = sString & Replace(strings(l), ",", "%2C") & ","
             Next l
